@@ -1,0 +1,35 @@
+using System;
+
+namespace Autodesk.Gis.Map.Classification
+{
+  /// <summary>
+  /// Event data for a deleted class: the definition file and the class name, both stored as passed.
+  /// </summary>
+  public class FeatureClassDefinitionDeletedEventArgs : EventArgs
+  {
+    private string m_psFileName;
+    private string m_psClsName;
+
+    public string FileName
+    {
+      get
+      {
+        return m_psFileName;
+      }
+    }
+
+    public string ClassName
+    {
+      get
+      {
+        return m_psClsName;
+      }
+    }
+
+    public FeatureClassDefinitionDeletedEventArgs(string fileName, string className)
+    {
+      m_psFileName = fileName;
+      m_psClsName = className;
+    }
+  }
+}

@@ -1,0 +1,56 @@
+using System;
+using Autodesk.AutoCAD.DatabaseServices;
+using Autodesk.AutoCAD.Runtime;
+using Autodesk.AutoCAD.Geometry;
+using Autodesk.Gis.Map.Internal;
+
+namespace Autodesk.Gis.Map.DisplayManagement
+{
+  /// <summary>
+  /// Thematic linetype item, copied with Assign. Its hash code comes from the native pointer.
+  /// </summary>
+  [Wrapper("AcMapDMThematicTableItemLinetype")]
+  public class ThematicTableItemLinetype : DBObject
+  {
+    internal virtual unsafe AcMapDMThematicTableItemLinetype* GetImpObj()
+    {
+      unsafe
+      {
+        System.IntPtr ptr = UnmanagedObject;
+        void* pUnmanagedObject = (void*)ptr;
+        GC.KeepAlive(this);
+        return (AcMapDMThematicTableItemLinetype*)pUnmanagedObject;
+      }
+    }
+    protected internal ThematicTableItemLinetype(IntPtr unmanagedObjPtr, bool autoDelete):
+      base(unmanagedObjPtr, autoDelete)
+    {
+    }
+    /// <summary>
+    /// Copies the other item's native state into this one. A null other throws before any native
+    /// call.
+    /// </summary>
+    public unsafe void Assign(ThematicTableItemLinetype other)
+    {
+      unsafe
+      {
+        AcMapDMThematicTableItemLinetype* pThisPtr = GetImpObj();
+        AcMapDMThematicTableItemLinetype* pOtherPtr = other.GetImpObj();
+        AcMapDMThematicTableItemLinetype.assign(pThisPtr, pOtherPtr);
+      }
+      GC.KeepAlive(this);
+    }
+    /// <summary>
+    /// Hash is the native pointer, so wrappers sharing a native object hash equally.
+    /// </summary>
+    public override int GetHashCode()
+    {
+      unsafe
+      {
+        int retValue = (int)UnmanagedObject;
+        GC.KeepAlive(this);
+        return retValue;
+      }
+    }
+  }
+}
