@@ -522,11 +522,11 @@ Err_Handler:
     ''' <summary>
     ''' Dropping the event source stops events from the drawing that is closing.
     ''' </summary>
-    Private Sub DocEvents_BeginDocClose(ByRef Cancel As Boolean)
+    Private Sub DocEvents_BeginDocClose(ByRef Cancel As Boolean) Handles DocEvents.BeginDocClose
         DocEvents = Nothing
     End Sub
 
-    Private Sub DocEvents_EndCommand(ByVal CommandName As String)
+    Private Sub DocEvents_EndCommand(ByVal CommandName As String) Handles DocEvents.EndCommand
         On Error GoTo Err_Handler
 
         SetActiveDocument()
@@ -900,7 +900,7 @@ Err_Handler:
         For i As Integer = 0 To doc.Blocks.Count() - 1
             blk = doc.Blocks.Item(i)
             If blk.Name = fieldname Then
-                attribute = False
+                attribute = True
                 Exit For
             End If
         Next
@@ -1181,6 +1181,8 @@ Err_Handler:
 
         ' aColors must exist before SetLayerStyle or SetFeatureStyle convert colours.
         aColors = New AcadColors()
+        acadApp = Autodesk.AutoCAD.ApplicationServices.Application.AcadApplication
+        SetActiveDocument()
 
         ' These handlers keep doc in step with the drawing that is activated or closed.
         AddHandler Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.DocumentActivated, AddressOf ActivatedDocumentChanged
@@ -1418,6 +1420,7 @@ Err_Handler:
                 ' replace it, so a switch to another drawing is noticed there and not here.
                 If doc Is Nothing Then
                     doc = acadApp.ActiveDocument
+                    DocEvents = doc
                 End If
             Else
                 doc = Nothing
