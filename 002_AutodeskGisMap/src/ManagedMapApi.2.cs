@@ -6,7 +6,7 @@ using Autodesk.AutoCAD.Runtime;
 /// <summary>
 /// Both entry points are empty, so loading or unloading the add-on does no work.
 /// </summary>
-public class ManagedMapApi : IExtensionApplication {
+public partial class ManagedMapApi : IExtensionApplication {
     public virtual void Initialize() {}
     public virtual void Terminate() {}
 }

@@ -1081,6 +1081,9 @@ namespace Autodesk.Gis.Map
             throw new MapPlotSetException(errorStatus);
         }
 
+        public static void Check(int errorStatus) => Autodesk.AutoCAD.Runtime.Interop.Check(errorStatus);
+        internal static unsafe void CreateStringCollectionFromResBuf(resbuf* rb, ref System.Collections.Specialized.StringCollection sc) { sc = new System.Collections.Specialized.StringCollection(); for (; rb != null; rb = rb->rbnext) sc.Add(new string(rb->rstring)); }
+
         /// <summary>Checks the result of an unmanaged call against traditional Map error result codes.</summary>
         /// <param name="errorCode">The error code returned by an unmanaged call.</param>
         /// <exception cref="T:Autodesk.Gis.Map.MapException">Thrown when the error code is not a value MapReasonCodes.MapSuccess, indicating failure.</exception>

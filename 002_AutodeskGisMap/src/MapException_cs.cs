@@ -10,7 +10,8 @@ namespace Autodesk.Gis.Map
     [Serializable]
     public class MapException : Exception, ISerializable
     {
-        private int m_es;
+        protected int m_es;
+        protected MapException(System.Runtime.Serialization.SerializationInfo info, System.Runtime.Serialization.StreamingContext context) : base(info, context) { }
         public MapException(string message, Exception innerException)
             : base(message, innerException)
         {

@@ -11,7 +11,7 @@ namespace Autodesk.AutoCAD.DatabaseServices
         readonly IntPtr m_id;
         public ObjectId(IntPtr id) { m_id = id; }
         public static ObjectId Null => default;
-        public long OldId => (long)m_id;
+        public int OldId => (int)(long)m_id;
         public bool Equals(ObjectId o) => m_id == o.m_id;
         public override bool Equals(object o) => o is ObjectId i && Equals(i);
         public override int GetHashCode() => m_id.GetHashCode();
@@ -58,8 +58,35 @@ namespace Autodesk.AutoCAD.DatabaseServices
     public class AttributeDefinition : Entity { protected internal AttributeDefinition(IntPtr p, bool a) : base(p, a) { } }
     [Wrapper("AcDbTable")]
     public class Table : BlockReference { protected internal Table(IntPtr p, bool a) : base(p, a) { } }
+    [Wrapper("AcDbDictionary")]
+    public class DBDictionary : DBObject, IDictionary
+    {
+        readonly SortedDictionary<string, ObjectId> m_entries = new SortedDictionary<string, ObjectId>(StringComparer.OrdinalIgnoreCase);
+        protected internal DBDictionary(IntPtr p, bool a) : base(p, a) { }
+        public int Count => m_entries.Count;
+        public bool Contains(string key) => m_entries.ContainsKey(key);
+        public ObjectId SetAt(string key, ObjectId id) { m_entries[key] = id; return id; }
+        public void Remove(string key) => m_entries.Remove(key);
+        public IDictionaryEnumerator GetEnumerator() => ((IDictionary)new Hashtable(m_entries)).GetEnumerator();
+        object IDictionary.this[object key] { get => m_entries.TryGetValue((string)key, out var v) ? (object)v : null; set => m_entries[(string)key] = (ObjectId)value; }
+        ICollection IDictionary.Keys => m_entries.Keys;
+        ICollection IDictionary.Values => m_entries.Values;
+        bool IDictionary.IsReadOnly => false;
+        bool IDictionary.IsFixedSize => false;
+        void IDictionary.Add(object key, object value) => m_entries.Add((string)key, (ObjectId)value);
+        void IDictionary.Clear() => m_entries.Clear();
+        bool IDictionary.Contains(object key) => key is string k && Contains(k);
+        void IDictionary.Remove(object key) => Remove((string)key);
+        void ICollection.CopyTo(Array a, int i) => ((ICollection)m_entries).CopyTo(a, i);
+        bool ICollection.IsSynchronized => false;
+        object ICollection.SyncRoot => m_entries;
+        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+    }
     [Wrapper("AcDbDictionaryWithDefaultDictionary")]
-    public class DictionaryWithDefaultDictionary : DBObject { protected internal DictionaryWithDefaultDictionary(IntPtr p, bool a) : base(p, a) { } }
+    public class DictionaryWithDefaultDictionary : DBDictionary { protected internal DictionaryWithDefaultDictionary(IntPtr p, bool a) : base(p, a) { } }
+
+    [Wrapper("AcDbDataTable")]
+    public class DataTable : DBObject { protected internal DataTable(IntPtr p, bool a) : base(p, a) { } }
 
     [Wrapper("AcDbDatabase")]
     public sealed class Database : RXObject

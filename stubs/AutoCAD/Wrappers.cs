@@ -6,7 +6,7 @@ using System.Reflection;
 
 namespace Autodesk.AutoCAD.Runtime
 {
-    [AttributeUsage(AttributeTargets.Class | AttributeTargets.Struct, Inherited = false)]
+    [AttributeUsage(AttributeTargets.All, Inherited = false)]
     public sealed class WrapperAttribute : Attribute
     {
         public WrapperAttribute(string unmanagedClassName) { UnmanagedClassName = unmanagedClassName; }

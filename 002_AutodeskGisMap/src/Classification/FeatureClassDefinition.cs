@@ -28,7 +28,7 @@ namespace Autodesk.Gis.Map.Classification
 				char* ptr = Module1.FeatureClassDefinition_GetFeatureDefinitionFile(GetImpObj());
 				// Checked before building the string, because new string(char*) needs a valid
 				// pointer.
-				Interop.CheckNull(new nint(ptr));
+				Interop.CheckNull(new IntPtr(ptr));
 				string result = new string(ptr);
 				GC.KeepAlive(this);
 				return result;

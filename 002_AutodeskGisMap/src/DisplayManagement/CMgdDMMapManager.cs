@@ -80,7 +80,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
     }
 
     [Autodesk.AutoCAD.Runtime.Wrapper("AcMapDMMapManager")]
-    unsafe public class MapManager : Autodesk.AutoCAD.DatabaseServices.DictionaryWithDefaultDictionary
+    unsafe public class MapManager : Autodesk.AutoCAD.DatabaseServices.DictionaryWithDefaultDictionary, System.Collections.IDictionary
     {
         /// <summary>
         /// Copying into an array is always rejected.

@@ -902,7 +902,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
 			// pairs.
 			Interop.Check(impObj2->DeepCloneObjects(impObj));
 		}
-		private sealed partial class DrawOrderEnumerator : DisposableWrapper, IEnumerator
+		internal sealed partial class DrawOrderEnumerator : DisposableWrapper, IEnumerator
 		{
 			internal AcMapDMAllDrawOrderItemsIterator* GetImpObj()
 			{

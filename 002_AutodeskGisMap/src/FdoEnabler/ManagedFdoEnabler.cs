@@ -72,7 +72,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			// The sub-entity index is dropped, so ids that differ only in SubEntityId give the
 			// same ObjectId.
-			return new ObjectId(m_id);
+			return new ObjectId((IntPtr)m_id);
 		}
 		#endregion
 

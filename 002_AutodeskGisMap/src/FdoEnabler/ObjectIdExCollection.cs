@@ -148,6 +148,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 			{
 				return this[index];
 			}
+			set { throw new NotSupportedException(); }
 		}
 
 		public unsafe ObjectIdEx this[int index]

@@ -225,6 +225,7 @@ namespace Autodesk.Gis.Map.MapBook
     object IList.this[int i]
     {
       get { return (object) this[i]; }
+      set { throw new NotSupportedException(); }
     }
 
     public unsafe void RemoveAt(int index)

@@ -7,7 +7,7 @@ namespace Autodesk.Gis.Map.MapBook
 /// Wraps the native container type nested in AcMapMbTileSet; ContainerIterator below walks it.
 /// </summary>
 [Autodesk.AutoCAD.Runtime.Wrapper("AcMapMbTileSet::AcMapContainer")]
-public sealed class Container:Autodesk.AutoCAD.Runtime.DisposableWrapper
+public sealed partial class Container:Autodesk.AutoCAD.Runtime.DisposableWrapper
 {
   internal unsafe AcMapMbTileSet.AcMapContainer *GetImpObj()
   {
@@ -25,7 +25,7 @@ public sealed class Container:Autodesk.AutoCAD.Runtime.DisposableWrapper
   }
 #region AcMapMbIterator
 [Autodesk.AutoCAD.Runtime.Wrapper("AcMapMbTileSet::AcMapContainerIterator")]
-sealed class ContainerIterator:Autodesk.AutoCAD.Runtime.DisposableWrapper, System.Collections.IEnumerator
+sealed partial class ContainerIterator:Autodesk.AutoCAD.Runtime.DisposableWrapper, System.Collections.IEnumerator
 {
   private bool m_bBeforeFirst;
 

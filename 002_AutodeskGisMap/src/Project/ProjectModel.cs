@@ -643,7 +643,7 @@ namespace Autodesk.Gis.Map.Project
     ///  End Sub 
     ///  </code>
     /// </example>
-    public Autodesk.Gis.Map.Project.MapUtility MapUtility
+    public Autodesk.Gis.Map.MapUtility MapUtility
     {
       get
       {

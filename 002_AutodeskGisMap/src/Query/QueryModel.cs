@@ -16,7 +16,7 @@ namespace Autodesk.Gis.Map.Query
 /// <include file="ManagedMapAPI-doc.xml" path="Wrapper[@name='QueryModel']/remarks" />
 
 	[Wrapper("AcMapQuery")]
-	public class QueryModel : DisposableWrapper
+	public partial class QueryModel : DisposableWrapper
 	{
 		/// <summary>
 		/// Returns the native query pointer; KeepAlive keeps this wrapper alive while the pointer

@@ -37,7 +37,7 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void SetResistance(bool goForward, double resistance)
 		{
-			global::Autodesk.Gis.Map.Topology.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngi(GetImpObj(), goForward, resistance));
+			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngi(GetImpObj(), goForward, resistance));
 
 			global::System.GC.KeepAlive(this);
 		}
@@ -71,7 +71,7 @@ namespace Autodesk.Gis.Map.Topology
 			{
 				// The value is cast straight to the native enum, so a number outside the named
 				// members is passed on unchanged.
-				global::Autodesk.Gis.Map.Topology.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngg(GetImpObj(), (AcMapTopoFullEdge.EDirection)value));
+				global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngg(GetImpObj(), (AcMapTopoFullEdge.EDirection)value));
 
 				global::System.GC.KeepAlive(this);
 			}

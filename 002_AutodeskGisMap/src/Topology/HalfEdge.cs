@@ -38,7 +38,7 @@ namespace Autodesk.Gis.Map.Topology
 			{
 				// The setter passes the native result code through CheckMapError, unlike the
 				// getter.
-				global::Autodesk.Gis.Map.Topology.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngq(GetImpObj(), value));
+				global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngq(GetImpObj(), value));
 
 				// Keeps the wrapper alive until the native setter has returned.
 				global::System.GC.KeepAlive(this);

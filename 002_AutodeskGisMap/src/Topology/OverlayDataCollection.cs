@@ -140,7 +140,7 @@ namespace Autodesk.Gis.Map.Topology
         /// Walks the collection by index only. It asks for Count again on every step, so items
         /// added or removed during enumeration change where it stops.
         /// </summary>
-        private class Enumerator : IEnumerator
+        private partial class Enumerator : IEnumerator
         {
             private OverlayDataCollection m_col;
             private int m_i;
@@ -190,6 +190,7 @@ namespace Autodesk.Gis.Map.Topology
         
         public unsafe OverlayData this[int i]
         {
+            get { return new OverlayData((IntPtr)(i * 16L + *(long*)GetImpObj()), false); }
             set
             {
                 AcMapTopoOverlayData* temp1;

@@ -39,7 +39,7 @@ namespace Autodesk.Gis.Map.Topology
 			var outVar = retVar.GetImpObj();
 			// outVar is retVar's own native array, so the edges land in the collection the caller
 			// receives.
-			global::Autodesk.Gis.Map.Topology.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.nkk(thisVar, outVar));
+			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.nkk(thisVar, outVar));
 
 			global::System.GC.KeepAlive(this);
 

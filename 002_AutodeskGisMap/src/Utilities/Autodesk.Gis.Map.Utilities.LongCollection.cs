@@ -11,7 +11,7 @@ public sealed partial class LongCollection : DisposableWrapper, IList, ICollecti
 	/// Enumerator only moves an index; Count is read on every step, so adding or removing items
 	/// while enumerating changes how far it runs.
 	/// </summary>
-	private class Enumerator : IEnumerator
+	private partial class Enumerator : IEnumerator
 	{
 		private LongCollection m_col;
 

@@ -7,7 +7,7 @@ using Autodesk.AutoCAD.Runtime;
 
 namespace Autodesk.Gis.Map.Utilities
 {
-  public sealed class MapValue : DisposableWrapper
+  public sealed partial class MapValue : DisposableWrapper
   {
     /// <summary>
     /// Returns the raw native value pointer; it stays valid only while this wrapper is alive and

@@ -1,0 +1,12 @@
+using System;
+using System.Collections;
+
+namespace Autodesk.Gis.Map.ImportExport
+{
+	internal sealed unsafe partial class ColumnIterator { public bool MoveNext() => Module1.IterNext(GetImpObj()); public void Reset() => Module1.IterReset(GetImpObj()); public object Current => Module1.IterCurrent(GetImpObj()); }
+	internal sealed unsafe partial class InputLayerIterator { public bool MoveNext() => Module1.IterNext(GetImpObj()); public void Reset() => Module1.IterReset(GetImpObj()); public object Current => Module1.IterCurrent(GetImpObj()); }
+	public sealed unsafe partial class InputLayer { public IEnumerator GetEnumerator() => new ColumnIterator((IntPtr)Module1.NewIterator<AcMapIEColumnIterator>(GetImpObj()), true); }
+	public sealed unsafe partial class Importer { public IEnumerator GetEnumerator() => new InputLayerIterator((IntPtr)Module1.NewIterator<AcMapIEInputLayerIterator>(GetImpObj()), true); }
+	public sealed unsafe partial class NameValueCollection { public void CopyTo(Array a, int i) => Module1.CopyItems(this, a, i); public void Clear() => Module1.Items(GetImpObj()).Clear(); public bool Done => Module1.PairDone(GetImpObj()); public void Rewind() => Module1.PairRewind(GetImpObj()); public void Step() => Module1.PairStep(GetImpObj()); public bool Get(ref string name, ref string value) => Module1.PairGet(GetImpObj(), ref name, ref value); public bool Find(ref string value, string name) => Module1.PairFind(GetImpObj(), ref value, name); public void Set(string name, string value) => Module1.PairSet(GetImpObj(), name, value); public int Add(string name, string value) => Module1.PairAdd(GetImpObj(), name, value); public void Remove(string name) => Module1.PairRemove(GetImpObj(), name); }
+	public sealed unsafe partial class ExpressionTargetCollection { public void CopyTo(Array a, int i) => Module1.CopyItems(this, a, i); public void Clear() => Module1.Items(GetImpObj()).Clear(); public bool Done => Module1.PairDone(GetImpObj()); public void Rewind() => Module1.PairRewind(GetImpObj()); public void Step() => Module1.PairStep(GetImpObj()); public bool Get(ref string name, ref string value) => Module1.PairGet(GetImpObj(), ref name, ref value); public bool Find(ref string value, string name) => Module1.PairFind(GetImpObj(), ref value, name); public void Set(string name, string value) => Module1.PairSet(GetImpObj(), name, value); public int Add(string name, string value) => Module1.PairAdd(GetImpObj(), name, value); public void Remove(string name) => Module1.PairRemove(GetImpObj(), name); }
+}

@@ -1,0 +1,50 @@
+using System;
+using System.Globalization;
+using Autodesk.AutoCAD.Geometry;
+using Autodesk.Gis.Map.Constants;
+using Autodesk.Gis.Map.Utilities;
+
+namespace Autodesk.Gis.Map.Utilities
+{
+	public sealed unsafe partial class MapValue
+	{
+		MapValue(object v, DataType type) : base((IntPtr)Module1.NewObject<AcMapValue>(), true)
+		{
+			Module1.SetValue(GetImpObj(), "Type", type);
+			Module1.SetValue(GetImpObj(), "String", Convert.ToString(v, CultureInfo.InvariantCulture));
+			if (v is IConvertible && type != DataType.Character) { Module1.SetValue(GetImpObj(), "Int16", Convert.ToInt16(v)); Module1.SetValue(GetImpObj(), "Int32", Convert.ToInt32(v)); Module1.SetValue(GetImpObj(), "Double", Convert.ToDouble(v)); }
+			if (v is Point3d p) Module1.SetValue(GetImpObj(), "Point", p);
+		}
+		public MapValue(string value) : this(value, DataType.Character) { }
+		public MapValue(double value) : this(value, DataType.Real) { }
+		public MapValue(int value) : this(value, DataType.Integer) { }
+		public MapValue(Point3d value) : this(value, DataType.Point) { }
+	}
+}
+namespace Autodesk.Gis.Map.ObjectData
+{
+	public sealed unsafe partial class FieldDefinition
+	{
+		FieldDefinition() : base((IntPtr)Module1.NewObject<AcMapODColumnDefinition>(), true) { }
+		public FieldDefinition(string name, string description, MapValue defaultValue) : this() { Module1.SetValue(GetImpObj(), "Name", name); Module1.SetValue(GetImpObj(), "Description", description); Module1.SetValue(GetImpObj(), "DefaultValue", defaultValue.UnmanagedObject); }
+		public FieldDefinition(string name, DataType type, string description) : this() { Module1.SetValue(GetImpObj(), "Name", name); Module1.SetValue(GetImpObj(), "Description", description); Module1.SetValue(GetImpObj(), "Type", type); }
+		public FieldDefinition(FieldDefinition other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
+	}
+	public sealed unsafe partial class FieldDefinitions
+	{
+		public FieldDefinitions() : base((IntPtr)Module1.NewObject<AcMapODTableDefinition>(), true) { }
+		public FieldDefinitions(FieldDefinitions other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
+		void AddColumn(FieldDefinition def, int position) { var l = Module1.Items(GetImpObj()); l.Insert(position < 0 || position > l.Count ? l.Count : position, def.UnmanagedObject); }
+	}
+	public sealed unsafe partial class Record
+	{
+		public Record() : base((IntPtr)Module1.NewObject<AcMapODTableRecord>(), true) { }
+		public Record(Record other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
+	}
+	public sealed unsafe partial class Records
+	{
+		public bool Rewind() { Module1.IterReset(GetImpObj()); return Module1.IterNext(GetImpObj()); }
+		public bool Next() => Module1.IterNext(GetImpObj());
+		public Record Record => (Record)Module1.IterCurrent(GetImpObj());
+	}
+}

@@ -1,0 +1,151 @@
+// Stand-in for the C runtime, Win32 and COM helpers the compiled C++ glue calls (memory, errno, variants, critical sections).
+using System;
+using System.Runtime.InteropServices;
+
+internal unsafe partial class Module1
+{
+	static int s_errno, s_lastError;
+	internal static void* @new(ulong size) => (void*)Marshal.AllocHGlobal((IntPtr)(long)Math.Max(size, 1));
+	internal static void* @new(uint size) => @new((ulong)size);
+	internal static void* gsf(uint size) => @new((ulong)size);
+	internal static void* ifi(ulong size) => @new(size);
+	internal static void* AllocateLargeBlock(ulong size) => @new(size);
+	internal static void delete(void* p) { if (p != null) Marshal.FreeHGlobal((IntPtr)p); }
+	internal static void delete(void* p, ulong size) => delete(p);
+	internal static void delete(ulong p, ulong size) => delete((void*)p);
+	internal static void FreeStringBuffer(ulong p) => delete((void*)p);
+	internal static void memmove(void* dst, void* src, ulong n) => Buffer.MemoryCopy(src, dst, n, n);
+	static void CopyChecked(void* dst, ulong dstSize, void* src, ulong n) { if (n > dstSize) throw new IndexOutOfRangeException(); memmove(dst, src, n); }
+	internal static void igl(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void ina(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void ipw(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void iuz(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void kqo(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void kxa(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void mcj(AcGePoint3d* d, ulong ds, AcGePoint3d* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void mdm(AcDbObject** d, ulong ds, AcDbObject** s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static int* _errno() { fixed (int* p = &s_errno) return p; }
+	internal static void _invalid_parameter_noinfo() { }
+	internal static delegate*<void>* EncodePointer(void* p) => (delegate*<void>*)p;
+	internal static uint GetLastError() => (uint)s_lastError;
+	internal static void ThrowBadArrayLength() => throw new OutOfMemoryException("bad array new length");
+	internal static void AfxThrowMemoryException() => throw new OutOfMemoryException();
+	internal static void AfxThrowOleException(int hr) => Marshal.ThrowExceptionForHR(hr);
+	internal static void _com_issue_error(int hr) => Marshal.ThrowExceptionForHR(hr);
+	internal static void VariantInit(tagVARIANT* v) => *v = default;
+	internal static void VariantClear(tagVARIANT* v) { Marshal.GetObjectForNativeVariant((IntPtr)v); *v = default; }
+	internal static int VariantCopy(tagVARIANT* d, tagVARIANT* s) { Marshal.GetNativeVariantForObject(Marshal.GetObjectForNativeVariant((IntPtr)s), (IntPtr)d); return 0; }
+	internal static char* SysAllocStringByteLen(long s, uint len) { byte* b = (byte*)@new(len + 6); *(uint*)b = len; if (s != 0) memmove(b + 4, (void*)s, len); b[len + 4] = b[len + 5] = 0; return (char*)(b + 4); }
+	internal static char* SysAllocStringByteLen(int s, uint len) => SysAllocStringByteLen((long)s, len);
+	internal static uint SysStringByteLen(long s) => s == 0 ? 0 : *(uint*)(s - 4);
+	internal static int InitializeCriticalSectionEx(_RTL_CRITICAL_SECTION* cs, uint spin, uint flags) { *cs = default; return 1; }
+	internal static void DeleteCriticalSection(_RTL_CRITICAL_SECTION* cs) { }
+	internal static void DestroyFullEdgeStore(NativeFullEdgeStore* a0) { }
+	internal static void DestroyHalfEdgeStore(NativeHalfEdgeStore* a0) { }
+	internal static void DestroyNodeStore(NativeNodeStore* a0) { }
+	internal static void DestroyPolygonStore(NativePolygonStore* a0) { }
+	internal static void DisposeFullEdgeStoreStorageCore(std.FullEdgeStoreStorageCore* a0) { }
+	internal static void DisposeHalfEdgeStoreStorageCore(std.HalfEdgeStoreStorageCore* a0) { }
+	internal static void DisposeNodeStoreStorageCore(std.NodeStoreStorageCore* a0) { }
+	internal static void DisposePolygonStoreStorageCore(std.PolygonStoreStorageCore* a0) { }
+	internal static long FindInFullEdgeStore(NativeFullEdgeStore* a0, void** a1) => default;
+	internal static long FindInHalfEdgeStore(NativeHalfEdgeStore* a0, void** a1) => default;
+	internal static long FindInNodeStore(NativeNodeStore* a0, void** a1) => default;
+	internal static long FindInPolygonStore(NativePolygonStore* a0, void** a1) => default;
+	internal static void ResetFullEdgeStoreIteratorBase(std.FullEdgeStoreIteratorBase* a0) { }
+	internal static void ResetHalfEdgeStoreIteratorBase(std.HalfEdgeStoreIteratorBase* a0) { }
+	internal static void ResetNodeStoreIteratorBase(std.NodeStoreIteratorBase* a0) { }
+	internal static void ResetPolygonStoreIteratorBase(std.PolygonStoreIteratorBase* a0) { }
+	internal static void __ExceptionPtrDestroy(std.exception_ptr* a0) { }
+	internal static void ___CxxCallUnwindDelDtor(delegate*<void> a0, void* a1) { }
+	internal static void ___CxxCallUnwindDelDtor(object a0, void* a1) { }
+	internal static int __exit_list_size_app_domain ;
+	internal static delegate*<void>* __onexitbegin_app_domain ;
+	internal static delegate*<void>* __onexitend_app_domain ;
+	internal static __scrt_native_startup_state __scrt_current_native_startup_state;
+	internal static uint __scrt_native_dllmain_reason ;
+	internal static void _app_exit_callback() { }
+	internal static void _cexit() { }
+	internal static void _exit_callback() { }
+	internal static void far() { }
+	internal static void fml(vj* a0) { }
+	internal static void fmq(vj* a0, int a1) { }
+	internal static void fmv(vj* a0, int a1) { }
+	internal static char* hbh ;
+	internal static bool hbi ;
+	internal static int hyn ;
+	internal static b.Progress hyp ;
+	internal static b.Progress hyr ;
+	internal static bool hys ;
+	internal static bool hyu ;
+	internal static int hyv ;
+	internal static int hyw ;
+	internal static bool hyx ;
+	internal static bool hyy ;
+	internal static b.Progress hyz ;
+	internal static bool hza ;
+	internal static b.Progress hzb ;
+	internal static delegate*<void>* iau ;
+	internal static int iav ;
+	internal static int iaw ;
+	internal static int iax ;
+	internal static delegate*<void>* iay ;
+	internal static void ifh() { }
+	internal static long ijp(std.om* a0, void** a1) => default;
+	internal static void ila(std.op* a0, std.os* a1) { }
+	internal static long ilc(std.os* a0) => default;
+	internal static void ilm(std.pg* a0) { }
+	internal static long isz(std.TreeBaseRef* a0, void** a1) => default;
+	internal static void ity(std.SlotRef* a0, std.NodeAllocator* a1) { }
+	internal static long iua(std.NodeAllocator* a0) => default;
+	internal static void ixl(std.RootNodeD* a0) { }
+	internal static void ixn(std.RootNodeC* a0) { }
+	internal static void ixp(std.RootNodeB* a0) { }
+	internal static void ixr(std.RootNodeA* a0) { }
+	internal static void iyu(std.RootNodePtrA* a0, std.RootAllocatorA* a1) { }
+	internal static void iyv(std.RootNodePtrB* a0, std.RootAllocatorB* a1) { }
+	internal static void iyw(std.RootNodePtrC* a0, std.RootAllocatorC* a1) { }
+	internal static void iyx(std.RootNodePtrD* a0, std.RootAllocatorD* a1) { }
+	internal static long izg(std.RootAllocatorA* a0) => default;
+	internal static long izh(std.RootAllocatorB* a0) => default;
+	internal static long izi(std.RootAllocatorC* a0) => default;
+	internal static long izj(std.RootAllocatorD* a0) => default;
+	internal static long jci(std.ToNodeBaseA* a0, void** a1) => default;
+	internal static long jcj(std.ToNodeBaseB* a0, void** a1) => default;
+	internal static void jfp(std.NodeBaseA* a0, std.ToNode* a1) { }
+	internal static void jfr(std.NodeBaseB* a0, std.TbNode* a1) { }
+	internal static long jfu(std.ToNode* a0) => default;
+	internal static long jfv(std.TbNode* a0) => default;
+	internal static void jgn(std.TzNode* a0) { }
+	internal static void jgo(std.UcNode* a0) { }
+	internal static void kmx(std.NativeBlock8N120* a0) { }
+	internal static long knx(std.NativeAdapterBase* a0, AcDbObjectFilter** a1) => default;
+	internal static void knz(std.ListBase* a0, std.AllocatorBase2* a1) { }
+	internal static long kog(std.AllocatorBase2* a0) => default;
+	internal static void koq(std.NativeAdapterBase* a0, std.NativeBlock01* a1, std.ValueSlot* a2) { }
+	internal static void kpr(std.RingStorage* a0) { }
+	internal static char*** lmp(char*** a0, char*** a1, char*** a2) => default;
+	internal static char* lqg(std.StdNode* a0) => default;
+	internal static void mre() { }
+	internal static void mtu(ATL.AtlAwfPointer* a0) { }
+	internal static bool mvh() => default;
+	internal static bool mvi() => default;
+	internal static void mvl() { }
+	internal static void mvz(b.LanguageSupport* a0) { }
+	internal static void mwc() { }
+	internal static void mwo(object a0) { }
+	internal static object mwp() => default;
+	internal static void mwq() { }
+	internal static void __ehvec_ctor(void* a0, ulong a1, ulong a2, delegate*<void*, void> a3, delegate*<void*, void> a4) { }
+	internal static void __ehvec_dtor(void* a0, ulong a1, ulong a2, delegate*<void*, void> a3) { }
+	internal static void ClearFullEdgeStorage(NativeFullEdgeStorage* a0) => E.Set(a0, "FullEdgeStorage", null);
+	internal static void ClearHalfEdgeStorage(NativeHalfEdgeStorage* a0) => E.Set(a0, "HalfEdgeStorage", null);
+	internal static void ClearNodeStorage(NativeNodeStorage* a0) => E.Set(a0, "NodeStorage", null);
+	internal static void ClearPolygonStorage(NativePolygonStorage* a0) => E.Set(a0, "PolygonStorage", null);
+}
+[StructLayout(LayoutKind.Sequential, Size = 24)] internal struct tagVARIANT { }
+internal static unsafe class Allocator
+{
+	internal static void* Allocate(ulong size) => Module1.@new(size);
+	internal static void Free(void* p, ulong size) => Module1.delete(p);
+}

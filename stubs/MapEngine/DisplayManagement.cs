@@ -1,0 +1,296 @@
+// Stand-in for the native GIS engine: display management (maps, styles, elements).
+using System;
+using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
+
+[StructLayout(LayoutKind.Sequential, Size = 24)] internal unsafe struct AcCmColor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbDatabase { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping
+{
+	public int DeepCloneObjects(NativeObjectIdArray* a0) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAnnotAlteration { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllDrawOrderItemsIterator { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllItemsIterator { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllStyleReferencesIterator { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAttachedDwgsQueryDataSourceDescriptor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAttachedDwgsQueryElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMBaseElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMCurrentDwgQueryElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDataSourceDescriptor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDefaultStyle
+{
+	public int ClearFade() { fixed (void* p = &this) return E.Set(p, "Fade", null); }
+	public AcMapDMDefaultStyle.DefaultStyleType GetStyleType() { fixed (void* p = &this) return E.Get<AcMapDMDefaultStyle.DefaultStyleType>(p, "StyleType"); }
+	public bool IsFadeCleared() { fixed (void* p = &this) return E.Get<bool>(p, "FadeCleared"); }
+	public int SetFade(byte a0) { fixed (void* p = &this) return E.Set(p, "Fade", a0); }
+	public int SetStyleType(AcMapDMDefaultStyle.DefaultStyleType a0) { fixed (void* p = &this) return E.Set(p, "StyleType", a0); }
+	internal enum DefaultStyleType {  }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMElement
+{
+	public int ExcludeEntitiesFromStylization(NativeObjectIdArray* a0) => default;
+	public void FilterOutStylizationEntities(NativeObjectIdArray* a0, NativeObjectIdArray* a1) { }
+	public AcMapDMAllStyleReferencesIterator* GetStyleReferenceIterator(double a0, bool a1, bool a2) => default;
+	public bool IsStylized() { fixed (void* p = &this) return E.Get<bool>(p, "Stylized"); }
+	public bool IsUniqueStyleSet(double a0) => default;
+	public int MakeStyleSetUnique(bool a0, double a1) => default;
+	public int QueueObjectsForRegenerate() => default;
+	public int RemoveEntitiesFromStylizationExclusion(NativeObjectIdArray* a0) => default;
+	public int RemoveStyle(AcMapDMAllStyleReferencesIterator* a0) => default;
+	public int SetAcquiredEntities(NativeObjectIdArray* a0) { fixed (void* p = &this) return E.Set(p, "AcquiredEntities", (IntPtr)a0); }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMEntityStyle
+{
+	internal static int clearColor(AcMapDMEntityStyle* a0) => E.Set(a0, "Color", null);
+	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => E.Set(a0, "LineWeight", null);
+	internal static int clearLinetype(AcMapDMEntityStyle* a0) => E.Set(a0, "Linetype", null);
+	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => E.Set(a0, "LinetypeScale", null);
+	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => E.Set(a0, "PlotstyleName", null);
+	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "ColorCleared");
+	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "LineWeightCleared");
+	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "LinetypeCleared");
+	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "LinetypeScaleCleared");
+	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "PlotstyleNameCleared");
+	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
+	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => E.Set(a0, "LinetypeScale", a1);
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureDataSourceDescriptor
+{
+	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGisDataSourceDescriptor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGisElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGisGridElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGroup
+{
+	public bool HasChildrenInSpecifiedVisibleState(bool a0, double a1) => default;
+	public int NewIterator(bool a0, bool a1) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMItem
+{
+	public AcMapDMItem.ELegendDetailLevel GetLegendDetailLevel() { fixed (void* p = &this) return E.Get<AcMapDMItem.ELegendDetailLevel>(p, "LegendDetailLevel"); }
+	public AcMapProject* GetMapProject() { fixed (void* p = &this) return (AcMapProject*)E.Ptr(p, "MapProject"); }
+	public void SetLegendDetailLevel(AcMapDMItem.ELegendDetailLevel a0) { fixed (void* p = &this) E.Set(p, "LegendDetailLevel", a0); }
+	internal enum ELegendDetailLevel {  }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerDataSourceDescriptor
+{
+	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLegend { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMap
+{
+	public void ActivateDrawOrder() { }
+	public int GetReverseEnumerator(bool a0, bool a1) => default;
+	public int addScaleThreshold(double a0, double a1) => default;
+	public int copyScaleThreshold(double a0, double a1) => default;
+	public double currentScaleThreshold() => default;
+	public bool drawOrderFixingSuspended() => default;
+	public double getCurrentScale() { fixed (void* p = &this) return E.Get<double>(p, "CurrentScale"); }
+	public int getDrawOrderMode() { fixed (void* p = &this) return E.Get<int>(p, "DrawOrderMode"); }
+	public double getLinetypeScale(double a0) => default;
+	public char* getTableStyle() { fixed (void* p = &this) return E.Str(p, "TableStyle"); }
+	public double getThresholdFor(double a0) => default;
+	public bool getThumbnailFraming() { fixed (void* p = &this) return E.Get<bool>(p, "ThumbnailFraming"); }
+	public bool isDrawOrderDefined() { fixed (void* p = &this) return E.Get<bool>(p, "DrawOrderDefined"); }
+	public bool isLinkToFileEnabled(double a0) => default;
+	public bool isStylized() { fixed (void* p = &this) return E.Get<bool>(p, "Stylized"); }
+	public int modifyScaleThreshold(double a0, double a1) => default;
+	public int removeScaleThreshold(double a0) => default;
+	public int removeScaleThreshold(ulong a0) => default;
+	public int requery() => default;
+	public int resumeFixingDrawOrder(bool a0) => default;
+	public int save(void* a0, int a1) => default;
+	public int scaleThresholdCount() => default;
+	public int setCurrentScale(double a0, bool a1) => default;
+	public int setCurrentScaleThresholdIndex(ulong a0) { fixed (void* p = &this) return E.Set(p, "CurrentScaleThresholdIndex", a0); }
+	public void setDrawOrderMode(int a0) { fixed (void* p = &this) E.Set(p, "DrawOrderMode", a0); }
+	public int setLinetypeScale(double a0, double a1) => default;
+	public int setLinkToFileEnabled(bool a0, double a1) => default;
+	public int setThumbnailDimensions(double a0, double a1) => default;
+	public void setThumbnailFraming(bool a0) { fixed (void* p = &this) E.Set(p, "ThumbnailFraming", a0); }
+	public int suspendFixingDrawOrder() => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapIterator { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapManager { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapReactor
+{
+	internal enum AcAcMapDMMapReactor0 { DMMAP_REACTOR_CURRENTSCALE_MODIFIED_CB_MASK, DMMAP_REACTOR_ITEM_APPENDED_CB_MASK, DMMAP_REACTOR_ITEM_ERASED_CB_MASK, DMMAP_REACTOR_ITEM_MODIFIED_CB_MASK, DMMAP_REACTOR_SCALE_ADDED_CB_MASK, DMMAP_REACTOR_SCALE_ERASED_CB_MASK, DMMAP_REACTOR_SCALE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLE_APPENDED_CB_MASK, DMMAP_REACTOR_STYLE_ERASED_CB_MASK, DMMAP_REACTOR_STYLE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_APPENDED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_ERASED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_BEGIN_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_CANCEL_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_END_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_BEGIN_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_CANCEL_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_END_CB_MASK }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMQueryDataSourceDescriptor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterDataSourceDescriptor
+{
+	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
+{
+	internal static int clearBrightness(AcMapDMRasterStyle* a0) => E.Set(a0, "Brightness", null);
+	internal static int clearContrast(AcMapDMRasterStyle* a0) => E.Set(a0, "Contrast", null);
+	internal static int clearFade(AcMapDMRasterStyle* a0) => E.Set(a0, "Fade", null);
+	internal static int clearTransparency(AcMapDMRasterStyle* a0) => E.Set(a0, "Transparency", null);
+	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "BrightnessCleared");
+	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "ContrastCleared");
+	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "FadeCleared");
+	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "TransparencyCleared");
+	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Brightness", a1);
+	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Contrast", a1);
+	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Fade", a1);
+	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => E.Set(a0, "Transparency", a1);
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEAnnotationStyle
+{
+	internal static bool colorIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
+	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => default;
+	internal static bool isSymbolStyle(AcMapDMSEAnnotationStyle* a0) => E.Get<bool>(a0, "SymbolStyle");
+	internal static bool layerIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
+	internal static bool lineWeightIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
+	internal static bool linetypeIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
+	internal static bool rotationIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
+	internal static bool scaleIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
+	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => E.Set(a0, "Color", (IntPtr)a1);
+	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
+	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
+	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Scale", a1);
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEHatchStyle
+{
+	internal static bool colorIsExpression(AcMapDMSEHatchStyle* a0) => default;
+	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => default;
+	internal static bool layerIsExpression(AcMapDMSEHatchStyle* a0) => default;
+	internal static bool rotationIsExpression(AcMapDMSEHatchStyle* a0) => default;
+	internal static bool scaleIsExpression(AcMapDMSEHatchStyle* a0) => default;
+	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => E.Set(a0, "Color", (IntPtr)a1);
+	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
+	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Scale", a1);
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSETextStyle
+{
+	internal static bool colorIsExpression(AcMapDMSETextStyle* a0) => default;
+	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => default;
+	internal static bool heightIsExpression(AcMapDMSETextStyle* a0) => default;
+	internal static bool justificationIsExpression(AcMapDMSETextStyle* a0) => default;
+	internal static bool layerIsExpression(AcMapDMSETextStyle* a0) => default;
+	internal static bool rotationIsExpression(AcMapDMSETextStyle* a0) => default;
+	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => E.Set(a0, "Height", a1);
+	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => E.Set(a0, "Justification", a1);
+	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
+	internal static bool styleIsExpression(AcMapDMSETextStyle* a0) => default;
+	internal enum Justification {  }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyle
+{
+	public long DecrementRef() => default;
+	public AcMapProject* GetProject() { fixed (void* p = &this) return (AcMapProject*)E.Ptr(p, "Project"); }
+	public long IncrementRef() => default;
+	public bool IsMultiplyReferenced() { fixed (void* p = &this) return E.Get<bool>(p, "MultiplyReferenced"); }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleCategory { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleLibrary { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleReference
+{
+	public bool GetEnabled() { fixed (void* p = &this) return E.Get<bool>(p, "Enabled"); }
+	public bool IsUnique() { fixed (void* p = &this) return E.Get<bool>(p, "Unique"); }
+	public void MakeUnique() { }
+	public int SetEnabled(bool a0) { fixed (void* p = &this) return E.Set(p, "Enabled", a0); }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStylizationEntityStyle { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicStyle { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTable { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemAnnotation { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemBlock
+{
+	internal static void assign(AcMapDMThematicTableItemBlock* a0, AcMapDMThematicTableItemBlock* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemColor
+{
+	internal static void assign(AcMapDMThematicTableItemColor* a0, AcMapDMThematicTableItemColor* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemDataValue
+{
+	internal static void assign(AcMapDMThematicTableItemDataValue* a0, AcMapDMThematicTableItemDataValue* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemHatch
+{
+	internal static void assign(AcMapDMThematicTableItemHatch* a0, AcMapDMThematicTableItemHatch* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemLegendText
+{
+	internal static void assign(AcMapDMThematicTableItemLegendText* a0, AcMapDMThematicTableItemLegendText* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemLinestyle
+{
+	internal static void assign(AcMapDMThematicTableItemLinestyle* a0, AcMapDMThematicTableItemLinestyle* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemLinetype
+{
+	internal static void assign(AcMapDMThematicTableItemLinetype* a0, AcMapDMThematicTableItemLinetype* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemLineweight
+{
+	internal static void assign(AcMapDMThematicTableItemLineweight* a0, AcMapDMThematicTableItemLineweight* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemPlotstyle
+{
+	internal static void assign(AcMapDMThematicTableItemPlotstyle* a0, AcMapDMThematicTableItemPlotstyle* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableItemText
+{
+	internal static void assign(AcMapDMThematicTableItemText* a0, AcMapDMThematicTableItemText* a1) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicTableRow { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElementDataSourceDescriptor
+{
+	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryDataSourceDescriptor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryElement { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDisplayManager
+{
+	internal static uint getStatus() => default;
+	internal static bool hasDMData(AcMapProject* a0) => E.Get<bool>(a0, "DMData");
+	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) { }
+	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapHatchAlteration { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapProject { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapPropertyAlteration { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapPropertyAlterationDefinition { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapRangeLibrary { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapRangeLine { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapRangeTable { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapTextAlteration { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CDMMapReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMMapManager
+{
+	internal static uint mapCount(AcMapDMMapManager* a0) => default;
+	internal static nint mapGetEnumerator(AcMapDMMapManager* a0) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleCategory
+{
+	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => default;
+	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => default;
+	internal static ushort styleCount(AcMapDMStyleCategory* a0) => default;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleLibrary
+{
+	internal static ushort categoryCount(AcMapDMStyleLibrary* a0) => default;
+	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => default;
+	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => default;
+}
+namespace AcDb
+{
+	internal enum LineWeight {  }
+}
+internal unsafe partial class Module1
+{
+	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => default;
+	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => default;
+	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => default;
+	internal static void lvh(AcMapDMThematicTableRow* a0) { }
+	internal static void nwd(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
+}

@@ -1,0 +1,155 @@
+// Stand-in for the native GIS engine: the session, projects, drawing sets, options and the other root objects.
+global using static ProjectNative;
+using System;
+using System.Runtime.CompilerServices;
+using System.Runtime.InteropServices;
+
+[StructLayout(LayoutKind.Sequential, Size = 4)] internal unsafe struct AcCmEntityColor { }
+[StructLayout(LayoutKind.Sequential, Size = 4)] internal unsafe struct AcCmTransparency { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbEntity { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbHandle
+{
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct iw { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbStub { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAliases { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAttachedDrawing { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDataSources { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDrawingSet { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDriveAlias { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapErrorEntry { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapErrorParameter { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapErrorStack { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapEventReactor { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapHostApplicationServices { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapProjectIterator
+{
+	public int dereference() => default;
+	public bool done() => default;
+	public void step() { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapQueryLibrary { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapQueryUnit { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapSaveSet { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapSession { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapTopoOverlayData { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapTopologySource { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapValue
+{
+	public double getDouble() { fixed (void* p = &this) return E.Get<double>(p, "Double"); }
+	public short getInt16() { fixed (void* p = &this) return E.Get<short>(p, "Int16"); }
+	public int getInt32() { fixed (void* p = &this) return E.Get<int>(p, "Int32"); }
+	public char* getString() { fixed (void* p = &this) return E.Str(p, "String"); }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMgObjectFactoryBase { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcRxClass { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcString { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CAliasesReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CDrawingSetEvents
+{
+	public const int kDrawingActivated  = 1;
+	public const int kDrawingActivationCancelled  = 2;
+	public const int kDrawingAttachCancelled  = 4;
+	public const int kDrawingAttached  = 8;
+	public const int kDrawingDeactivated  = 16;
+	public const int kDrawingDetached  = 32;
+	public const int kDrawingSettingsModified  = 64;
+	public const int kDrawingToBeActivated  = 128;
+	public const int kDrawingToBeAttached  = 256;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CDrawingSetReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CEventReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct COptionsReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CProjectReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CQueryLibraryEvents
+{
+	public const int kQueryAdded  = 1;
+	public const int kQueryCategoryAdded  = 2;
+	public const int kQueryCategoryDeleted  = 4;
+	public const int kQueryCategoryRenamed  = 8;
+	public const int kQueryDeleted  = 16;
+	public const int kQueryModified  = 32;
+	public const int kQueryRenamed  = 64;
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CQueryLibraryReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CSessionOptionsReactorImpl { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CSessionReactorImpl { }
+internal static unsafe class NativeMethods
+{
+	internal static resbuf* acutBuildList(int a0, double a1, int a2) => default;
+	internal static resbuf* acutBuildList(int a0, int a1) => default;
+	internal static void acutRelRb(resbuf* a0) { }
+	internal static resbuf* map_pltBlkList() => default;
+	internal static int map_pltCleanup() => default;
+	internal static int map_pltCurrSave() => default;
+	internal static int map_pltCurrSet(char* a0, resbuf* a1) => default;
+	internal static int map_pltDefRead() => default;
+	internal static int map_pltDefSave() => default;
+	internal static int map_pltInit() => default;
+	internal static int map_pltPlot() => default;
+	internal static int map_pltRestore() => default;
+	internal static void Delete(std.NativeCallbackAdapter* a0, int a1) { }
+	internal static void DestroyAdapter(std.NativeAdapterBase* a0) { }
+}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct TopologySourceNative { }
+namespace AcDb
+{
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct OpenMode { }
+}
+namespace Acad
+{
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ErrorStatus { }
+}
+internal unsafe partial class Module1
+{
+	internal static void CopyOverlayData(AcMapTopoOverlayData* a0, AcMapTopoOverlayData* a1) { }
+	internal static void __ctor(GisStringP* a0, GisStringP* a1) { }
+	internal static void __dtor(GisStringP* a0) { }
+	internal static Acad.ErrorStatus acdbOpenObject(AcDbObject** a0, AcDbObjectId a1, AcDb.OpenMode a2, bool a3, long a4) => default;
+	internal static void acutDelBuffer(void** a0) { }
+	internal static void msp(AcString* a0) { }
+	internal static int FindIndexFrom(NativeLongList* a0, int* a1, int a2) => default;
+	internal static void RemoveAt(NativeLongList* a0, int a1) { }
+	internal static void inn(NativeRXClassCollection* a0, int a1) { }
+	internal static void ioa(ErrCodeArray* a0, int a1) { }
+	internal static void iom(NativePropertyCollection* a0, int a1) { }
+	internal static NativeRXClassCollection* iov(NativeRXClassCollection* a0, int a1, AcRxClass** a2) => default;
+	internal static int iow(NativeRXClassCollection* a0, AcRxClass** a1, int a2) => default;
+	internal static ErrCodeArray* ioz(ErrCodeArray* a0, int a1, AcMapObjClass.EErrCode* a2) => default;
+	internal static int ipa(ErrCodeArray* a0, AcMapObjClass.EErrCode* a1, int a2) => default;
+	internal static NativePropertyCollection* ipe(NativePropertyCollection* a0, int a1, AcMapObjClassProperty** a2) => default;
+	internal static int ipf(NativePropertyCollection* a0, AcMapObjClassProperty** a1, int a2) => default;
+	internal static void kse(NativeElementArrayEdit* a0, int a1) { }
+	internal static void ksp(NativeHalfEdgeArrayEdit* a0, int a1) { }
+	internal static void kta(NativeFullEdgeArrayEdit* a0, int a1) { }
+	internal static void ktl(NativePolygonArrayEdit* a0, int a1) { }
+	internal static void ktw(NativeNodeArrayEdit* a0, int a1) { }
+	internal static void kuh(NativeRingArrayEdit* a0, int a1) { }
+	internal static NativeElementArrayEdit* kut(NativeElementArrayEdit* a0, int a1, AcMapTopoElement** a2) => default;
+	internal static int kuu(NativeElementArrayEdit* a0, AcMapTopoElement** a1, int a2) => default;
+	internal static NativeHalfEdgeArrayEdit* kva(NativeHalfEdgeArrayEdit* a0, int a1, AcMapTopoHalfEdge** a2) => default;
+	internal static int kvb(NativeHalfEdgeArrayEdit* a0, AcMapTopoHalfEdge** a1, int a2) => default;
+	internal static NativeFullEdgeArrayEdit* kvh(NativeFullEdgeArrayEdit* a0, int a1, AcMapTopoFullEdge** a2) => default;
+	internal static int kvi(NativeFullEdgeArrayEdit* a0, AcMapTopoFullEdge** a1, int a2) => default;
+	internal static NativePolygonArrayEdit* kvo(NativePolygonArrayEdit* a0, int a1, AcMapTopoPolygon** a2) => default;
+	internal static int kvp(NativePolygonArrayEdit* a0, AcMapTopoPolygon** a1, int a2) => default;
+	internal static NativeNodeArrayEdit* kvv(NativeNodeArrayEdit* a0, int a1, AcMapTopoNode** a2) => default;
+	internal static int kvw(NativeNodeArrayEdit* a0, AcMapTopoNode** a1, int a2) => default;
+	internal static NativeRingArrayEdit* kwc(NativeRingArrayEdit* a0, int a1, AcMapTopoRing** a2) => default;
+	internal static int kwd(NativeRingArrayEdit* a0, AcMapTopoRing** a1, int a2) => default;
+	internal static EntryArray* lnn(EntryArray* a0, int a1, AcMapValue** a2) => default;
+	internal static void mcc(qi* a0, qi* a1) { }
+	internal static void mcg(NativeObjectIdArray* a0, NativeObjectIdArray* a1) { }
+}
+internal static unsafe class ProjectNative
+{
+	internal static void DataSourcesClearDataSourcesVariable(AcMapDataSources* a0) { }
+	internal static void DataSourcesDetachAllDataSources(AcMapDataSources* a0) { }
+	internal static void DataSourcesDisconnectAllDataSources(AcMapDataSources* a0) { }
+	internal static int DataSourcesGetAttachedDataSourcesCount(AcMapDataSources* a0) => default;
+	internal static int DataSourcesGetConnectedDataSourcesCount(AcMapDataSources* a0) => default;
+	internal static int AcMapExportFormatIterator() => default;
+	internal static int AcMapExporter() => default;
+	internal static int AcMapImportFormatIterator() => default;
+	internal static int AcMapImporter() => default;
+}
