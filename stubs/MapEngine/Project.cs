@@ -22,12 +22,6 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapErrorStack { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapEventReactor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapHostApplicationServices { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapProjectIterator
-{
-	public int dereference() => default;
-	public bool done() => default;
-	public void step() { }
-}
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapQueryLibrary { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapQueryUnit { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapSaveSet { }
