@@ -45,3 +45,54 @@ internal unsafe partial class Module1
 	internal static int PairAdd(void* it, string name, string value) { if (PairIndex(it, name) >= 0) throw new ArgumentException(name); Items(it).Add(new System.Collections.DictionaryEntry(name, value)); return Items(it).Count - 1; }
 	internal static void PairRemove(void* it, string name) { int i = PairIndex(it, name); if (i >= 0) Items(it).RemoveAt(i); }
 }
+
+internal unsafe partial class Module1
+{
+	/// <summary>The SDK array templates the wrapper inlines: set, find from an index, remove, clear, assign.</summary>
+	static int FindFrom(void* a, object v, int start) { var l = Items(a); for (int i = Math.Max(start, 0); i < l.Count; i++) if (Equals(l[i], v)) return i; return -1; }
+	internal static void FeatureClassErrorCodeCollection_RemoveAt(ErrCodeArray* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void FeatureClassPropertyCollection_RemoveAt(NativePropertyCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static int FindIndexFrom(NativeLongList* a0, int* a1, int a2) => FindFrom(a0, *a1, a2);
+	internal static void RXClassCollection_RemoveAt(NativeRXClassCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void RemoveAt(NativeLongList* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void inn(NativeRXClassCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void ioa(ErrCodeArray* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void iom(NativePropertyCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static NativeRXClassCollection* iov(NativeRXClassCollection* a0, int a1, AcRxClass** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int iow(NativeRXClassCollection* a0, AcRxClass** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static ErrCodeArray* ioz(ErrCodeArray* a0, int a1, AcMapObjClass.EErrCode* a2) { Items(a0)[a1] = *a2; return a0; }
+	internal static int ipa(ErrCodeArray* a0, AcMapObjClass.EErrCode* a1, int a2) => FindFrom(a0, *a1, a2);
+	internal static NativePropertyCollection* ipe(NativePropertyCollection* a0, int a1, AcMapObjClassProperty** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int ipf(NativePropertyCollection* a0, AcMapObjClassProperty** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static void kcw(NativeTileIdCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void kdb(NativeTileIdCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void kse(NativeElementArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void ksp(NativeHalfEdgeArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void kta(NativeFullEdgeArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void ktl(NativePolygonArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void ktw(NativeNodeArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void kuh(NativeRingArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static NativeElementArrayEdit* kut(NativeElementArrayEdit* a0, int a1, AcMapTopoElement** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int kuu(NativeElementArrayEdit* a0, AcMapTopoElement** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static NativeHalfEdgeArrayEdit* kva(NativeHalfEdgeArrayEdit* a0, int a1, AcMapTopoHalfEdge** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int kvb(NativeHalfEdgeArrayEdit* a0, AcMapTopoHalfEdge** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static NativeFullEdgeArrayEdit* kvh(NativeFullEdgeArrayEdit* a0, int a1, AcMapTopoFullEdge** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int kvi(NativeFullEdgeArrayEdit* a0, AcMapTopoFullEdge** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static NativePolygonArrayEdit* kvo(NativePolygonArrayEdit* a0, int a1, AcMapTopoPolygon** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int kvp(NativePolygonArrayEdit* a0, AcMapTopoPolygon** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static NativeNodeArrayEdit* kvv(NativeNodeArrayEdit* a0, int a1, AcMapTopoNode** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int kvw(NativeNodeArrayEdit* a0, AcMapTopoNode** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static NativeRingArrayEdit* kwc(NativeRingArrayEdit* a0, int a1, AcMapTopoRing** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static int kwd(NativeRingArrayEdit* a0, AcMapTopoRing** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
+	internal static EntryArray* lnn(EntryArray* a0, int a1, AcMapValue** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
+	internal static void mcc(qi* a0, qi* a1) { Items(a0).Clear(); Items(a0).AddRange(Items(a1)); }
+	internal static void mcg(NativeObjectIdArray* a0, NativeObjectIdArray* a1) { Items(a0).Clear(); Items(a0).AddRange(Items(a1)); }
+	internal static void RemoveOverlayDataAt(NativeOverlayDataArray* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void krn(NativeElementArray* a0) => Items(a0).Clear();
+	internal static void krp(NativePolygonArray* a0) => Items(a0).Clear();
+	internal static void krr(NativeNodeArray* a0) => Items(a0).Clear();
+	internal static void krt(NativeFullEdgeArray* a0) => Items(a0).Clear();
+	internal static void krv(HalfEdgeCollectionImp* a0) => Items(a0).Clear();
+	internal static void krx(NativeRingArray* a0) => Items(a0).Clear();
+	internal static void lhz(TopologySourceNative* a0, int a1) => Items(a0).RemoveAt(a1);
+}

@@ -38,7 +38,4 @@ internal unsafe partial class Module1
 	internal static AcMapObjClass.EErrCode FeatureClassProperty_PutDefaultValue(AcMapObjClassProperty* a0, tagVARIANT* a1) => (AcMapObjClass.EErrCode)E.Set(a0, "DefaultValue", (IntPtr)a1);
 	internal static int FeatureClassProperty_PutReadOnly(AcMapObjClassProperty* a0, bool a1) => E.Set(a0, "ReadOnly", a1);
 	internal static int FeatureClassProperty_PutVisible(AcMapObjClassProperty* a0, bool a1) => E.Set(a0, "Visible", a1);
-	internal static void FeatureClassErrorCodeCollection_RemoveAt(ErrCodeArray* a0, int a1) { }
-	internal static void FeatureClassPropertyCollection_RemoveAt(NativePropertyCollection* a0, int a1) { }
-	internal static void RXClassCollection_RemoveAt(NativeRXClassCollection* a0, int a1) { }
 }

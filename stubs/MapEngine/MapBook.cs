@@ -52,8 +52,6 @@ internal unsafe partial class Module1
 	internal static int nzq(AcMapMbTileGeneratorSettings* a0) => default;
 	internal static int nzr(AcMapMbMapBook* a0) => default;
 	internal static char* odp(AcMapMbTileNameGeneratorSettingsGrid* a0) => default;
-	internal static void kcw(NativeTileIdCollection* a0, int a1) { }
-	internal static void kdb(NativeTileIdCollection* a0, int a1) { }
 }
 internal static unsafe class MapBookNative
 {

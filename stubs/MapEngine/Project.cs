@@ -102,38 +102,6 @@ internal unsafe partial class Module1
 	internal static Acad.ErrorStatus acdbOpenObject(AcDbObject** a0, AcDbObjectId a1, AcDb.OpenMode a2, bool a3, long a4) => default;
 	internal static void acutDelBuffer(void** a0) { }
 	internal static void msp(AcString* a0) { }
-	internal static int FindIndexFrom(NativeLongList* a0, int* a1, int a2) => default;
-	internal static void RemoveAt(NativeLongList* a0, int a1) { }
-	internal static void inn(NativeRXClassCollection* a0, int a1) { }
-	internal static void ioa(ErrCodeArray* a0, int a1) { }
-	internal static void iom(NativePropertyCollection* a0, int a1) { }
-	internal static NativeRXClassCollection* iov(NativeRXClassCollection* a0, int a1, AcRxClass** a2) => default;
-	internal static int iow(NativeRXClassCollection* a0, AcRxClass** a1, int a2) => default;
-	internal static ErrCodeArray* ioz(ErrCodeArray* a0, int a1, AcMapObjClass.EErrCode* a2) => default;
-	internal static int ipa(ErrCodeArray* a0, AcMapObjClass.EErrCode* a1, int a2) => default;
-	internal static NativePropertyCollection* ipe(NativePropertyCollection* a0, int a1, AcMapObjClassProperty** a2) => default;
-	internal static int ipf(NativePropertyCollection* a0, AcMapObjClassProperty** a1, int a2) => default;
-	internal static void kse(NativeElementArrayEdit* a0, int a1) { }
-	internal static void ksp(NativeHalfEdgeArrayEdit* a0, int a1) { }
-	internal static void kta(NativeFullEdgeArrayEdit* a0, int a1) { }
-	internal static void ktl(NativePolygonArrayEdit* a0, int a1) { }
-	internal static void ktw(NativeNodeArrayEdit* a0, int a1) { }
-	internal static void kuh(NativeRingArrayEdit* a0, int a1) { }
-	internal static NativeElementArrayEdit* kut(NativeElementArrayEdit* a0, int a1, AcMapTopoElement** a2) => default;
-	internal static int kuu(NativeElementArrayEdit* a0, AcMapTopoElement** a1, int a2) => default;
-	internal static NativeHalfEdgeArrayEdit* kva(NativeHalfEdgeArrayEdit* a0, int a1, AcMapTopoHalfEdge** a2) => default;
-	internal static int kvb(NativeHalfEdgeArrayEdit* a0, AcMapTopoHalfEdge** a1, int a2) => default;
-	internal static NativeFullEdgeArrayEdit* kvh(NativeFullEdgeArrayEdit* a0, int a1, AcMapTopoFullEdge** a2) => default;
-	internal static int kvi(NativeFullEdgeArrayEdit* a0, AcMapTopoFullEdge** a1, int a2) => default;
-	internal static NativePolygonArrayEdit* kvo(NativePolygonArrayEdit* a0, int a1, AcMapTopoPolygon** a2) => default;
-	internal static int kvp(NativePolygonArrayEdit* a0, AcMapTopoPolygon** a1, int a2) => default;
-	internal static NativeNodeArrayEdit* kvv(NativeNodeArrayEdit* a0, int a1, AcMapTopoNode** a2) => default;
-	internal static int kvw(NativeNodeArrayEdit* a0, AcMapTopoNode** a1, int a2) => default;
-	internal static NativeRingArrayEdit* kwc(NativeRingArrayEdit* a0, int a1, AcMapTopoRing** a2) => default;
-	internal static int kwd(NativeRingArrayEdit* a0, AcMapTopoRing** a1, int a2) => default;
-	internal static EntryArray* lnn(EntryArray* a0, int a1, AcMapValue** a2) => default;
-	internal static void mcc(qi* a0, qi* a1) { }
-	internal static void mcg(NativeObjectIdArray* a0, NativeObjectIdArray* a1) { }
 }
 internal static unsafe class ProjectNative
 {

@@ -139,14 +139,6 @@ internal unsafe partial class Module1
 	internal static double nkh(AcMapTopoRing* a0) => default;
 	internal static bool nki(AcMapTopoRing* a0) => default;
 	internal static int nkk(AcMapTopoRing* a0, HalfEdgeCollectionImp* a1) => default;
-	internal static void RemoveOverlayDataAt(NativeOverlayDataArray* a0, int a1) { }
-	internal static void krn(NativeElementArray* a0) { }
-	internal static void krp(NativePolygonArray* a0) { }
-	internal static void krr(NativeNodeArray* a0) { }
-	internal static void krt(NativeFullEdgeArray* a0) { }
-	internal static void krv(HalfEdgeCollectionImp* a0) { }
-	internal static void krx(NativeRingArray* a0) { }
-	internal static void lhz(TopologySourceNative* a0, int a1) { }
 }
 internal unsafe partial class Module1
 {
