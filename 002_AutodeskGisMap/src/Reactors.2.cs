@@ -71,9 +71,9 @@ namespace Autodesk.Gis.Map.Ose
 {
 	public sealed unsafe partial class Connection
 	{
-		private void ConnectionReactorRelease(long f) => Module1.ReactorRelease(ref m_ConnectionReactor, f);
-		private void ImportReactorRelease(long f) => Module1.ReactorRelease(ref m_ImportReactor, f);
-		private void ExportReactorRelease(long f) => Module1.ReactorRelease(ref m_ExportReactor, f);
+		private void ConnectionReactorRelease(long f) { if (m_ConnectionReactor == null) return; m_ConnectionReactor->m_nInitializedEvents &= ~f; if (m_ConnectionReactor->m_nInitializedEvents == 0) { Module1.delete(m_ConnectionReactor); m_ConnectionReactor = null; } }
+		private void ImportReactorRelease(long f) { if (m_ImportReactor == null) return; m_ImportReactor->m_nInitializedEvents &= ~f; if (m_ImportReactor->m_nInitializedEvents == 0) { Module1.delete(m_ImportReactor); m_ImportReactor = null; } }
+		private void ExportReactorRelease(long f) { if (m_ExportReactor == null) return; m_ExportReactor->m_nInitializedEvents &= ~f; if (m_ExportReactor->m_nInitializedEvents == 0) { Module1.delete(m_ExportReactor); m_ExportReactor = null; } }
 	}
 }
 namespace Autodesk.Gis.Map.PE

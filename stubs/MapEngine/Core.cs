@@ -26,16 +26,19 @@ internal static unsafe class E
 		foreach (var k in State(p)) if (k.Key[0] != '\0') State(q)[k.Key] = k.Value is List<object> l ? new List<object>(l) : k.Value;
 		return q;
 	}
-	internal static void Free(void* p)
+	/// <summary>Drops a block's state; frees the block when the engine handed it out. False for memory it did not allocate.</summary>
+	internal static bool Free(void* p)
 	{
-		if (p == null || !s_state.TryGetValue((IntPtr)p, out var d)) return;
-		foreach (var k in d) if (k.Key[0] == '\0') Marshal.FreeHGlobal((IntPtr)k.Value);
+		if (p == null) return false;
+		if (s_state.TryGetValue((IntPtr)p, out var d)) foreach (var k in d) if (k.Key[0] == '\0') Marshal.FreeHGlobal((IntPtr)k.Value);
 		s_state.Remove((IntPtr)p);
 		s_size.Remove((IntPtr)p);
-		if (!RXObject.NativeClass.Remove((IntPtr)p)) return;
+		if (!RXObject.NativeClass.Remove((IntPtr)p)) return false;
 		Marshal.FreeHGlobal((IntPtr)p);
+		return true;
 	}
-	internal static bool Has(void* p) => s_state.ContainsKey((IntPtr)p);
+	internal static bool Has(void* p, string key) => State(p).ContainsKey(key);
+	internal static int Remove(void* p, string key) { State(p).Remove(key); return 0; }
 	internal static Dictionary<string, object> State(void* p)
 	{
 		if (!s_state.TryGetValue((IntPtr)p, out var d)) s_state[(IntPtr)p] = d = new Dictionary<string, object>();

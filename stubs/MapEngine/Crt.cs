@@ -10,7 +10,7 @@ internal unsafe partial class Module1
 	internal static void* gsf(uint size) => @new((ulong)size);
 	internal static void* ifi(ulong size) => @new(size);
 	internal static void* AllocateLargeBlock(ulong size) => @new(size);
-	internal static void delete(void* p) { if (p != null) Marshal.FreeHGlobal((IntPtr)p); }
+	internal static void delete(void* p) { if (p != null && !E.Free(p)) Marshal.FreeHGlobal((IntPtr)p); }
 	internal static void delete(void* p, ulong size) => delete(p);
 	internal static void delete(ulong p, ulong size) => delete((void*)p);
 	internal static void FreeStringBuffer(ulong p) => delete((void*)p);

@@ -20,9 +20,9 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDefaultStyle
 {
-	public int ClearFade() { fixed (void* p = &this) return E.Set(p, "Fade", null); }
+	public int ClearFade() { fixed (void* p = &this) return E.Remove(p, "Fade"); }
 	public AcMapDMDefaultStyle.DefaultStyleType GetStyleType() { fixed (void* p = &this) return E.Get<AcMapDMDefaultStyle.DefaultStyleType>(p, "StyleType"); }
-	public bool IsFadeCleared() { fixed (void* p = &this) return E.Get<bool>(p, "FadeCleared"); }
+	public bool IsFadeCleared() { fixed (void* p = &this) return !E.Has(p, "Fade"); }
 	public int SetFade(byte a0) { fixed (void* p = &this) return E.Set(p, "Fade", a0); }
 	public int SetStyleType(AcMapDMDefaultStyle.DefaultStyleType a0) { fixed (void* p = &this) return E.Set(p, "StyleType", a0); }
 	internal enum DefaultStyleType {  }
@@ -42,16 +42,16 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMEntityStyle
 {
-	internal static int clearColor(AcMapDMEntityStyle* a0) => E.Set(a0, "Color", null);
-	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => E.Set(a0, "LineWeight", null);
-	internal static int clearLinetype(AcMapDMEntityStyle* a0) => E.Set(a0, "Linetype", null);
-	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => E.Set(a0, "LinetypeScale", null);
-	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => E.Set(a0, "PlotstyleName", null);
-	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "ColorCleared");
-	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "LineWeightCleared");
-	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "LinetypeCleared");
-	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "LinetypeScaleCleared");
-	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => E.Get<bool>(a0, "PlotstyleNameCleared");
+	internal static int clearColor(AcMapDMEntityStyle* a0) => E.Remove(a0, "Color");
+	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => E.Remove(a0, "LineWeight");
+	internal static int clearLinetype(AcMapDMEntityStyle* a0) => E.Remove(a0, "Linetype");
+	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => E.Remove(a0, "LinetypeScale");
+	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => E.Remove(a0, "PlotstyleName");
+	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Color");
+	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LineWeight");
+	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Linetype");
+	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LinetypeScale");
+	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "PlotstyleName");
 	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
 	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => E.Set(a0, "LinetypeScale", a1);
 }
@@ -128,14 +128,14 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
 {
-	internal static int clearBrightness(AcMapDMRasterStyle* a0) => E.Set(a0, "Brightness", null);
-	internal static int clearContrast(AcMapDMRasterStyle* a0) => E.Set(a0, "Contrast", null);
-	internal static int clearFade(AcMapDMRasterStyle* a0) => E.Set(a0, "Fade", null);
-	internal static int clearTransparency(AcMapDMRasterStyle* a0) => E.Set(a0, "Transparency", null);
-	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "BrightnessCleared");
-	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "ContrastCleared");
-	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "FadeCleared");
-	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => E.Get<bool>(a0, "TransparencyCleared");
+	internal static int clearBrightness(AcMapDMRasterStyle* a0) => E.Remove(a0, "Brightness");
+	internal static int clearContrast(AcMapDMRasterStyle* a0) => E.Remove(a0, "Contrast");
+	internal static int clearFade(AcMapDMRasterStyle* a0) => E.Remove(a0, "Fade");
+	internal static int clearTransparency(AcMapDMRasterStyle* a0) => E.Remove(a0, "Transparency");
+	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Brightness");
+	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Contrast");
+	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Fade");
+	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Transparency");
 	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Brightness", a1);
 	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Contrast", a1);
 	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Fade", a1);

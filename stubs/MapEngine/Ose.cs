@@ -47,7 +47,11 @@ internal unsafe partial class Module1
 	internal static char* jgm(AcMapOSEObject* a0) => default;
 	internal static void* jgo(AcMapOSEObject* a0) => default;
 	internal static bool jgs(AcMapOSEProject* a0, AcDbDatabase* a1) => default;
-	internal static CConnectionReactorImpl* hgc(CConnectionReactorImpl* a0, Autodesk.Gis.Map.Ose.Connection a1) => default;
-	internal static CImportReactorImpl* hgm(CImportReactorImpl* a0, Autodesk.Gis.Map.Ose.Connection a1) => default;
-	internal static CExportReactorImpl* hgt(CExportReactorImpl* a0, Autodesk.Gis.Map.Ose.Connection a1) => default;
+}
+internal unsafe partial class Module1
+{
+	/// <summary>The connection reactors' constructors: the reactor keeps the connection whose events it raises.</summary>
+	internal static CConnectionReactorImpl* hgc(CConnectionReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { E.Set(p, "owner", c); return p; }
+	internal static CImportReactorImpl* hgm(CImportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { E.Set(p, "owner", c); return p; }
+	internal static CExportReactorImpl* hgt(CExportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { E.Set(p, "owner", c); return p; }
 }
