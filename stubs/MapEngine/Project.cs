@@ -110,8 +110,4 @@ internal static unsafe class ProjectNative
 	internal static void DataSourcesDisconnectAllDataSources(AcMapDataSources* a0) { }
 	internal static int DataSourcesGetAttachedDataSourcesCount(AcMapDataSources* a0) => default;
 	internal static int DataSourcesGetConnectedDataSourcesCount(AcMapDataSources* a0) => default;
-	internal static int AcMapExportFormatIterator() => default;
-	internal static int AcMapExporter() => default;
-	internal static int AcMapImportFormatIterator() => default;
-	internal static int AcMapImporter() => default;
 }

@@ -7,6 +7,12 @@ internal static unsafe class Session
 {
 	static AcMapSession* s_session;
 	internal static AcMapSession* AcMapGetSession() => s_session != null ? s_session : (s_session = E.New<AcMapSession>());
+	/// <summary>An object the session owns, made on first request.</summary>
+	static T* Owned<T>(string key) where T : unmanaged { var s = AcMapGetSession(); var p = E.Get<IntPtr>(s, key); if (p == IntPtr.Zero) E.Set(s, key, p = (IntPtr)E.New<T>()); return (T*)p; }
+	internal static AcMapIEImporter* AcMapImporter() => Owned<AcMapIEImporter>("Importer");
+	internal static AcMapIEExporter* AcMapExporter() => Owned<AcMapIEExporter>("Exporter");
+	internal static AcMapIEFormatIterator* AcMapImportFormatIterator() => Module1.NewIterator<AcMapIEFormatIterator>(Owned<AcMapIEFormatIterator>("ImportFormats"));
+	internal static AcMapIEFormatIterator* AcMapExportFormatIterator() => Module1.NewIterator<AcMapIEFormatIterator>(Owned<AcMapIEFormatIterator>("ExportFormats"));
 }
 
 internal unsafe partial class Module1
