@@ -51,3 +51,11 @@ namespace Autodesk.Gis.Map.Query
 		public void LoadFromCurrent() => Module1.SetValue(GetImpObj(), "Source", "");
 	}
 }
+namespace Autodesk.Gis.Map.Project
+{
+	public sealed partial class ProjectCollection { private partial class Enumerator { public virtual void Reset() => throw new InvalidOperationException(); } }
+}
+namespace Autodesk.Gis.Map.Project
+{
+	public sealed unsafe partial class AttachedDrawing { public int GetNumInSaveSet(Constants.SaveSetObjectTypes type, bool countErased) => Module1.GetValue<int>(GetImpObj(), "SaveSet:" + type); }
+}

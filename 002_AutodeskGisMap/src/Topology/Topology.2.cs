@@ -44,3 +44,21 @@ namespace Autodesk.Gis.Map.Query
 {
 	public partial class QueryBranch { public unsafe QueryBranch() : base((IntPtr)Module1.NewObject<AcMapQueryBranch>(), true) { } }
 }
+namespace Autodesk.Gis.Map.Topology
+{
+	public sealed unsafe partial class OverlayDataCollection
+	{
+		public int Count => Module1.Items(GetImpObj()).Count;
+		public void Clear() => Module1.Items(GetImpObj()).Clear();
+		public void CopyTo(Array a, int i) => Module1.CopyItems(this, a, i);
+		private partial class Enumerator { public object Current => m_col[m_i]; }
+	}
+	public sealed unsafe partial class TopologySourceCollection
+	{
+		public int Count => Module1.Items(GetImpObj()).Count;
+		public void Clear() => Module1.Items(GetImpObj()).Clear();
+		public void RemoveAt(int i) => Module1.Items(GetImpObj()).RemoveAt(i);
+		public void CopyTo(Array a, int i) => Module1.CopyItems(this, a, i);
+	}
+	public sealed unsafe partial class OverlayData { public object Clone() => new OverlayData((IntPtr)Module1.CopyObject(GetImpObj()), true); }
+}
