@@ -185,9 +185,8 @@ Public Class MultiMapFrame
     End Function
 
     Private Function LayersOf(name As String, viewIndex As Integer) As List(Of VectorLayer)
-        Dim r = ViewsOf(viewIndex, False).SelectMany(Function(v) v.Layers).Where(Function(l) l.Name = name).ToList()
-        If r.Count = 0 Then Throw New ArgumentException("No vector layer " & name & " in view " & viewIndex)
-        Return r
+        ' A layer the view does not hold takes nothing: its features and styles are dropped.
+        Return ViewsOf(viewIndex, False).SelectMany(Function(v) v.Layers).Where(Function(l) l.Name = name).ToList()
     End Function
 
     Private Sub Dirty(redraw As Boolean)
