@@ -1,12 +1,63 @@
 // Stand-in for the native GIS engine's session: the one session object of the process.
 global using static Session;
 using System;
+using System.Collections.Generic;
+using System.Linq;
 using System.Runtime.InteropServices;
+using Autodesk.AutoCAD.ApplicationServices;
+using Autodesk.Gis.Map;
+using Autodesk.Gis.Map.Project;
 
 internal static unsafe class Session
 {
 	static AcMapSession* s_session;
-	internal static AcMapSession* AcMapGetSession() => s_session != null ? s_session : (s_session = E.New<AcMapSession>());
+	internal static AcMapSession* AcMapGetSession()
+	{
+		if (s_session != null) return s_session;
+		s_session = E.New<AcMapSession>();
+		Application.DocumentManager.DocumentActivated += (s, e) => SyncProjects();
+		Application.DocumentManager.DocumentDestroyed += (s, e) => SyncProjects();
+		return s_session;
+	}
+	/// <summary>Keeps one project per drawing open in the host, the active drawing's project active; fires the session and project reactors.</summary>
+	internal static List<object> SyncProjects()
+	{
+		var l = Module1.Items(AcMapGetSession());
+		var dm = Application.DocumentManager;
+		var docs = dm.Cast<Document>().ToList();
+		foreach (IntPtr p in l.ToArray())
+		{
+			if (docs.Contains(E.Get<Document>((void*)p, "Document"))) continue;
+			E.Set((void*)p, "Active", false);
+			Fire("CSessionReactorImpl", 32, o => ((MapApplication)o).FireProjectBeginClose(new ProjectBeginCloseEventArgs(ProjectModel.Create(p))));
+			FireProject(p, "CProjectReactorImpl", 16, m => m.FireBeginClose(EventArgs.Empty));
+			l.Remove(p);
+			FireProject(p, "CProjectReactorImpl", 32, m => m.FireEndClose(EventArgs.Empty));
+			Fire("CSessionReactorImpl", 64, o => ((MapApplication)o).FireProjectEndClose(new ProjectEndCloseEventArgs(ProjectModel.Create(p))));
+			FireProject(p, "CProjectReactorImpl", 256, m => m.FireBeginDestroy(EventArgs.Empty));
+			ProjectModel.Remove(p);
+			E.Free((void*)p);
+		}
+		foreach (var d in docs)
+		{
+			if (l.Any(p => E.Get<Document>((void*)(IntPtr)p, "Document") == d)) continue;
+			var p = (IntPtr)E.New<AcMapProject>();
+			E.Set((void*)p, "Document", d);
+			E.Set((void*)p, "Name", d.Name);
+			l.Add(p);
+			Fire("CSessionReactorImpl", 8, o => ((MapApplication)o).FireProjectCreated(new ProjectCreatedEventArgs(ProjectModel.Create(p))));
+			Fire("CSessionReactorImpl", 16, o => ((MapApplication)o).FireProjectOpened(new ProjectOpenedEventArgs(ProjectModel.Create(p))));
+		}
+		foreach (IntPtr p in l) E.Set((void*)p, "Active", E.Get<Document>((void*)p, "Document") == dm.MdiActiveDocument);
+		return l;
+	}
+	/// <summary>Calls back the owner of each live reactor of the native class that asked for the event.</summary>
+	internal static void Fire(string cls, long flag, Action<object> f)
+	{
+		foreach (var k in Autodesk.AutoCAD.Runtime.RXObject.NativeClass.ToList())
+			if (k.Value == cls && (E.Get<long>((void*)k.Key, "mask") & flag) != 0) f(E.Get<object>((void*)k.Key, "owner"));
+	}
+	internal static void FireProject(IntPtr p, string cls, long flag, Action<ProjectModel> f) => Fire(cls, flag, o => { if (o is ProjectModel m && m.UnmanagedObject == p) f(m); });
 	/// <summary>An object the session owns, made on first request.</summary>
 	static T* Owned<T>(string key) where T : unmanaged { var s = AcMapGetSession(); var p = E.Get<IntPtr>(s, key); if (p == IntPtr.Zero) E.Set(s, key, p = (IntPtr)E.New<T>()); return (T*)p; }
 	internal static AcMapIEImporter* AcMapImporter() => Owned<AcMapIEImporter>("Importer");

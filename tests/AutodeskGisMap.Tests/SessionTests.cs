@@ -1,6 +1,7 @@
 using Autodesk.Gis.Map;
 using Xunit;
 
+[Collection("Host")]
 public class SessionTests
 {
     [Fact]

@@ -41,7 +41,7 @@ namespace Autodesk.Gis.Map.Project
 		public void set_IntOptionValue(string name, int value) => Module1.SetValue(GetImpObj(), "opt:" + name, value);
 		public string this[string name] { get => Module1.GetValue<string>(GetImpObj(), "opt:" + name) ?? ""; set => Module1.SetValue(GetImpObj(), "opt:" + name, value); }
 	}
-	public sealed partial class ProjectCollection { private partial class Enumerator { public unsafe Enumerator() { m_pIterator = Module1.NewIterator<AcMapProjectIterator>(AcMapGetSession()); m_bBeforeFirst = true; } private unsafe void FinalizeUnmanagedObject() { Module1.FreeObject(m_pIterator); m_pIterator = null; } } }
+	public sealed partial class ProjectCollection { private partial class Enumerator { public unsafe Enumerator() { SyncProjects(); m_pIterator = Module1.NewIterator<AcMapProjectIterator>(AcMapGetSession()); m_bBeforeFirst = true; } private unsafe void FinalizeUnmanagedObject() { Module1.FreeObject(m_pIterator); m_pIterator = null; } } }
 }
 namespace Autodesk.Gis.Map.Query
 {
