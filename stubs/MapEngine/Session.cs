@@ -62,8 +62,8 @@ internal static unsafe class Session
 	static T* Owned<T>(string key) where T : unmanaged { var s = AcMapGetSession(); var p = E.Get<IntPtr>(s, key); if (p == IntPtr.Zero) E.Set(s, key, p = (IntPtr)E.New<T>()); return (T*)p; }
 	internal static AcMapIEImporter* AcMapImporter() => Owned<AcMapIEImporter>("Importer");
 	internal static AcMapIEExporter* AcMapExporter() => Owned<AcMapIEExporter>("Exporter");
-	internal static AcMapIEFormatIterator* AcMapImportFormatIterator() => Module1.NewIterator<AcMapIEFormatIterator>(Owned<AcMapIEFormatIterator>("ImportFormats"));
-	internal static AcMapIEFormatIterator* AcMapExportFormatIterator() => Module1.NewIterator<AcMapIEFormatIterator>(Owned<AcMapIEFormatIterator>("ExportFormats"));
+	internal static AcMapIEFormatIterator* AcMapImportFormatIterator() => Module1.NewIterator<AcMapIEFormatIterator>(Module1.Formats(Owned<AcMapIEFormatIterator>("ImportFormats"), Module1.ImportFormatNames));
+	internal static AcMapIEFormatIterator* AcMapExportFormatIterator() => Module1.NewIterator<AcMapIEFormatIterator>(Module1.Formats(Owned<AcMapIEFormatIterator>("ExportFormats"), Module1.ExportFormatNames));
 }
 
 internal unsafe partial class Module1

@@ -91,7 +91,10 @@ namespace Autodesk.Gis.Map.MapBook
         internal static unsafe BookManager GetBookManager(Autodesk.AutoCAD.DatabaseServices.Database db)
         {
             IntPtr dbPtr = db.UnmanagedObject;
-            return GetBookManager((AcDbDatabase*)(void*)dbPtr);
+            BookManager bookMgr = GetBookManager((AcDbDatabase*)(void*)dbPtr);
+            if (bookMgr != null && bookMgr.m_goodByeEventHandler == null)
+                db.Disposed += bookMgr.m_goodByeEventHandler = new EventHandler(bookMgr.GoodBye);
+            return bookMgr;
         }
 
         /// <summary>
@@ -126,7 +129,7 @@ namespace Autodesk.Gis.Map.MapBook
         private unsafe void RemoveGoodByeHandler()
         {
             Autodesk.AutoCAD.DatabaseServices.Database database = (Autodesk.AutoCAD.DatabaseServices.Database)RXObject.Create((IntPtr)this.m_db, false);
-            if (this.m_goodByeEventHandler != null)
+            if (this.m_goodByeEventHandler != null && database != null)
                 database.Disposed -= this.m_goodByeEventHandler;
             // Keeps this object reachable until the unsubscribe finishes, because only m_db is
             // used after the first line.
@@ -140,7 +143,7 @@ namespace Autodesk.Gis.Map.MapBook
         public static unsafe void SetMapBookEnvironment(Book mapBook)
         {
             // Interop.Check turns a failing native status into an exception.
-            Interop.Check(Module1.nzr(mapBook.GetImpObj()));
+            Autodesk.AutoCAD.Runtime.Interop.Check(Module1.nzr(mapBook.GetImpObj()));
         }
 
         /// <summary>
@@ -149,7 +152,7 @@ namespace Autodesk.Gis.Map.MapBook
         /// <param name="tileGeneratorSettings">The setting parameter for the tile generator.</param>
         public static unsafe void SetMapBookDMEnvironment(TileGeneratorSettings tileGeneratorSettings)
         {
-            Interop.Check(Module1.nzq(tileGeneratorSettings.GetImpObj()));
+            Autodesk.AutoCAD.Runtime.Interop.Check(Module1.nzq(tileGeneratorSettings.GetImpObj()));
         }
 
         /// <summary>

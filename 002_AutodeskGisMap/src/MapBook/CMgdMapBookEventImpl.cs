@@ -303,9 +303,7 @@ namespace Autodesk.Gis.Map.MapBook
         /// </summary>
         public unsafe void GoodBye(object sender, System.EventArgs e)
         {
-            // Looks itself up again through the cache rather than using this, so an entry removed
-            // earlier by release is recreated here and then disposed.
-            CMgdMapBookEventImpl eventImp = CMgdMapBookEventImpl.GetEventImpl(this.m_db);
+            CMgdMapBookEventImpl eventImp = (CMgdMapBookEventImpl)m_db2EventImpl[(IntPtr)this.m_db];
             if (eventImp != (CMgdMapBookEventImpl)null)
             {
                 // Removes the entry before disposing so no later lookup returns a disposed object.
@@ -324,7 +322,7 @@ namespace Autodesk.Gis.Map.MapBook
                 MapBookAppendedEventHandler appendedEventHandler = this.m_mapBookAppendedEvent;
                 // Handlers receive the database wrapped without ownership as the sender, not this
                 // object.
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 appendedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -335,7 +333,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookModifiedEvent != null)
             {
                 MapBookModifiedEventHandler modifiedEventHandler = this.m_mapBookModifiedEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 modifiedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -346,7 +344,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookErasedEvent != null)
             {
                 MapBookErasedEventHandler erasedEventHandler = this.m_mapBookErasedEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 erasedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -357,7 +355,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookSetCurrentEvent != null)
             {
                 MapBookSetCurrentEventHandler currentEventHandler = this.m_mapBookSetCurrentEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 currentEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -368,7 +366,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookTileModifiedEvent != null)
             {
                 MapBookTileModifiedEventHandler modifiedEventHandler = this.m_mapBookTileModifiedEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 modifiedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -379,7 +377,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookWillBeErasedEvent != null)
             {
                 MapBookWillBeErasedEventHandler willBeErasedEventHandler = this.m_mapBookWillBeErasedEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 willBeErasedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -390,7 +388,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookTreeNodeModifiedEvent != null)
             {
                 MapBookTreeNodeModifiedEventHandler modifiedEventHandler = this.m_mapBookTreeNodeModifiedEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 modifiedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);
@@ -401,7 +399,7 @@ namespace Autodesk.Gis.Map.MapBook
             if (this.m_mapBookTileWillBeErasedEvent != null)
             {
                 MapBookTileWillBeErasedEventHandler willBeErasedEventHandler = this.m_mapBookTileWillBeErasedEvent;
-                Autodesk.AutoCAD.Runtime.RXObject obj = Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
+                Autodesk.AutoCAD.Runtime.RXObject obj = (Autodesk.AutoCAD.Runtime.RXObject)Autodesk.AutoCAD.Runtime.RXObject.Create((IntPtr)this.m_db, false);
                 willBeErasedEventHandler(obj, e);
             }
             GC.KeepAlive((object)this);

@@ -268,8 +268,7 @@ public sealed class ErrorManager:Autodesk.AutoCAD.Runtime.DisposableWrapper
   {
     get
     {
-      // ErrorType is always the same fixed constant.
-      return -1190117293;
+      return AcMapMbError_errorType();
     }
   }
 
