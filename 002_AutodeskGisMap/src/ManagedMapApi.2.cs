@@ -4,9 +4,9 @@ using Autodesk.AutoCAD.Geometry;
 using Autodesk.AutoCAD.Runtime;
 
 /// <summary>
-/// Both entry points are empty, so loading or unloading the add-on does no work.
+/// Loading does no work; unloading tells the engine's session, which raises UnloadApp.
 /// </summary>
 public partial class ManagedMapApi : IExtensionApplication {
     public virtual void Initialize() {}
-    public virtual void Terminate() {}
+    public virtual void Terminate() { AcMapUnload(); }
 }

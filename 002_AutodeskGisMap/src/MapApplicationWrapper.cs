@@ -201,7 +201,7 @@ namespace Autodesk.Gis.Map
       {
         // Not guarded by a lock; two threads reaching this at once could each build a wrapper. The
         // wrapper uses autoDelete false, so disposing it never frees the native session.
-        if (null == m_pApplication) 
+        if (null == m_pApplication || m_pApplication.IsDisposed) 
         {
           IntPtr pUnmgdObj = new IntPtr(AcMapGetSession());
           m_pApplication = new MapApplication(pUnmgdObj, false);

@@ -1,6 +1,7 @@
 // Stand-in for the native GIS engine: the session, projects, drawing sets, options and the other root objects.
 global using static ProjectNative;
 using System;
+using System.Linq;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
@@ -106,8 +107,8 @@ internal unsafe partial class Module1
 internal static unsafe class ProjectNative
 {
 	internal static void DataSourcesClearDataSourcesVariable(AcMapDataSources* a0) { }
-	internal static void DataSourcesDetachAllDataSources(AcMapDataSources* a0) { }
-	internal static void DataSourcesDisconnectAllDataSources(AcMapDataSources* a0) { }
-	internal static int DataSourcesGetAttachedDataSourcesCount(AcMapDataSources* a0) => default;
-	internal static int DataSourcesGetConnectedDataSourcesCount(AcMapDataSources* a0) => default;
+	internal static void DataSourcesDetachAllDataSources(AcMapDataSources* a0) => DataSourceList().Clear();
+	internal static void DataSourcesDisconnectAllDataSources(AcMapDataSources* a0) { var l = DataSourceList(); for (int i = 0; i < l.Count; i++) l[i] = false; }
+	internal static int DataSourcesGetAttachedDataSourcesCount(AcMapDataSources* a0) => DataSourceList().Count;
+	internal static int DataSourcesGetConnectedDataSourcesCount(AcMapDataSources* a0) => DataSourceList().Count(c => (bool)c);
 }

@@ -29,11 +29,11 @@ internal static unsafe class Session
 		{
 			if (docs.Contains(E.Get<Document>((void*)p, "Document"))) continue;
 			E.Set((void*)p, "Active", false);
-			Fire("CSessionReactorImpl", 32, o => ((MapApplication)o).FireProjectBeginClose(new ProjectBeginCloseEventArgs(ProjectModel.Create(p))));
+			FireSession(32, o => o.FireProjectBeginClose(new ProjectBeginCloseEventArgs(ProjectModel.Create(p))));
 			FireProject(p, "CProjectReactorImpl", 16, m => m.FireBeginClose(EventArgs.Empty));
 			l.Remove(p);
 			FireProject(p, "CProjectReactorImpl", 32, m => m.FireEndClose(EventArgs.Empty));
-			Fire("CSessionReactorImpl", 64, o => ((MapApplication)o).FireProjectEndClose(new ProjectEndCloseEventArgs(ProjectModel.Create(p))));
+			FireSession(64, o => o.FireProjectEndClose(new ProjectEndCloseEventArgs(ProjectModel.Create(p))));
 			FireProject(p, "CProjectReactorImpl", 256, m => m.FireBeginDestroy(EventArgs.Empty));
 			ProjectModel.Remove(p);
 			E.Free((void*)p);
@@ -43,21 +43,41 @@ internal static unsafe class Session
 			if (l.Any(p => E.Get<Document>((void*)(IntPtr)p, "Document") == d)) continue;
 			var p = (IntPtr)E.New<AcMapProject>();
 			E.Set((void*)p, "Document", d);
-			E.Set((void*)p, "Name", d.Name);
 			l.Add(p);
-			Fire("CSessionReactorImpl", 8, o => ((MapApplication)o).FireProjectCreated(new ProjectCreatedEventArgs(ProjectModel.Create(p))));
-			Fire("CSessionReactorImpl", 16, o => ((MapApplication)o).FireProjectOpened(new ProjectOpenedEventArgs(ProjectModel.Create(p))));
+			FireSession(8, o => o.FireProjectCreated(new ProjectCreatedEventArgs(ProjectModel.Create(p))));
+			FireProject(p, "CProjectReactorImpl", 4, m => m.FireBeginOpen(EventArgs.Empty));
+			FireProject(p, "CProjectReactorImpl", 8, m => m.FireEndOpen(EventArgs.Empty));
+			FireSession(16, o => o.FireProjectOpened(new ProjectOpenedEventArgs(ProjectModel.Create(p))));
 		}
 		foreach (IntPtr p in l) E.Set((void*)p, "Active", E.Get<Document>((void*)p, "Document") == dm.MdiActiveDocument);
 		return l;
 	}
+	/// <summary>The project of the host's active drawing (null with no drawing open).</summary>
+	internal static AcMapProject* AcMapActiveProject() => (AcMapProject*)(IntPtr)(SyncProjects().FirstOrDefault(p => E.Get<bool>((void*)(IntPtr)p, "Active")) ?? IntPtr.Zero);
+	/// <summary>The session unloads: its unload reactors are called back.</summary>
+	internal static void AcMapUnload() => FireSession(4, o => o.FireUnloadApp(EventArgs.Empty));
 	/// <summary>Calls back the owner of each live reactor of the native class that asked for the event.</summary>
 	internal static void Fire(string cls, long flag, Action<object> f)
 	{
 		foreach (var k in Autodesk.AutoCAD.Runtime.RXObject.NativeClass.ToList())
 			if (k.Value == cls && (E.Get<long>((void*)k.Key, "mask") & flag) != 0) f(E.Get<object>((void*)k.Key, "owner"));
 	}
+	static void FireSession(long flag, Action<MapApplication> f) => Fire("CSessionReactorImpl", flag, o => f((MapApplication)o));
 	internal static void FireProject(IntPtr p, string cls, long flag, Action<ProjectModel> f) => Fire(cls, flag, o => { if (o is ProjectModel m && m.UnmanagedObject == p) f(m); });
+	/// <summary>Session and project option stores: a key never set reads as its kind's default (0, "", 0.0); a change calls back the options reactors.</summary>
+	internal static T GetOption<T>(void* o, string name) => E.State(o).TryGetValue("opt:" + name, out var v) && v is T t ? t : typeof(T) == typeof(string) ? (T)(object)"" : default;
+	internal static void SetOption<T>(void* o, string name, T value)
+	{
+		T old = GetOption<T>(o, name);
+		E.Set(o, "opt:" + name, value);
+		object e = value is int i ? new IntOptionModifiedEventArgs(name, (int)(object)old, i) : value is string s ? new StringOptionModifiedEventArgs(name, (string)(object)old, s) : null;
+		if (e == null) return;
+		long flag = e is IntOptionModifiedEventArgs ? 2 : 1;
+		if (o == AcMapGetSession()) Fire("CSessionOptionsReactorImpl", flag, x => { if (e is IntOptionModifiedEventArgs ie) ((MapApplication)x).FireIntOptionModified(ie); else ((MapApplication)x).FireStringOptionModified((StringOptionModifiedEventArgs)e); });
+		else FireProject((IntPtr)o, "COptionsReactorImpl", flag, m => { if (e is IntOptionModifiedEventArgs ie) m.FireIntOptionModified(ie); else m.FireStringOptionModified((StringOptionModifiedEventArgs)e); });
+	}
+	/// <summary>The session's data sources: one connected flag each.</summary>
+	internal static List<object> DataSourceList() { var s = AcMapGetSession(); var l = E.Get<List<object>>(s, "DataSources"); if (l == null) E.Set(s, "DataSources", l = new List<object>()); return l; }
 	/// <summary>An object the session owns, made on first request.</summary>
 	static T* Owned<T>(string key) where T : unmanaged { var s = AcMapGetSession(); var p = E.Get<IntPtr>(s, key); if (p == IntPtr.Zero) E.Set(s, key, p = (IntPtr)E.New<T>()); return (T*)p; }
 	internal static AcMapIEImporter* AcMapImporter() => Owned<AcMapIEImporter>("Importer");

@@ -14,12 +14,12 @@ namespace Autodesk.Gis.Map
 	public sealed unsafe partial class MapApplication
 	{
 		public string GetCurrentUser(bool loginName) => Module1.SessionUser(GetImpObj(), loginName);
-		public int GetIntOptionValue(string name) => Module1.GetValue<int>(GetImpObj(), "opt:" + name);
-		public void SetIntOptionValue(string name, int value) => Module1.SetValue(GetImpObj(), "opt:" + name, value);
-		public string GetStringOptionValue(string name) => Module1.GetValue<string>(GetImpObj(), "opt:" + name) ?? "";
-		public void SetStringOptionValue(string name, string value) => Module1.SetValue(GetImpObj(), "opt:" + name, value);
-		public double GetDoubleOptionValue(string name) => Module1.GetValue<double>(GetImpObj(), "opt:" + name);
-		public void SetDoubleOptionValue(string name, double value) => Module1.SetValue(GetImpObj(), "opt:" + name, value);
+		public int GetIntOptionValue(string name) => GetOption<int>(GetImpObj(), name);
+		public void SetIntOptionValue(string name, int value) => SetOption(GetImpObj(), name, value);
+		public string GetStringOptionValue(string name) => GetOption<string>(GetImpObj(), name);
+		public void SetStringOptionValue(string name, string value) => SetOption(GetImpObj(), name, value);
+		public double GetDoubleOptionValue(string name) => GetOption<double>(GetImpObj(), name);
+		public void SetDoubleOptionValue(string name, double value) => SetOption(GetImpObj(), name, value);
 		public bool IsOptionNodeEnabled(string name) => Module1.GetValue<bool>(GetImpObj(), "node:" + name);
 		public void SetActiveOptionPage(Constants.PreferenceType page) => Module1.SetValue(GetImpObj(), "ActiveOptionPage", page);
 		internal ImportExport.Importer NewImporter(IntPtr p) => new ImportExport.Importer(p, false);
@@ -37,9 +37,9 @@ namespace Autodesk.Gis.Map.Project
 	{
 		public bool Active => Module1.GetValue<bool>(GetImpObj(), "Active");
 		public Query.QueryModel CreateQuery(bool makeCurrent) { var q = new Query.QueryModel((IntPtr)Module1.NewObject<AcMapQuery>(), true); if (makeCurrent) m_pCurQuery = q; return q; }
-		public int get_IntOptionValue(string name) => Module1.GetValue<int>(GetImpObj(), "opt:" + name);
-		public void set_IntOptionValue(string name, int value) => Module1.SetValue(GetImpObj(), "opt:" + name, value);
-		public string this[string name] { get => Module1.GetValue<string>(GetImpObj(), "opt:" + name) ?? ""; set => Module1.SetValue(GetImpObj(), "opt:" + name, value); }
+		public int get_IntOptionValue(string name) => GetOption<int>(GetImpObj(), name);
+		public void set_IntOptionValue(string name, int value) => SetOption(GetImpObj(), name, value);
+		public string this[string name] { get => GetOption<string>(GetImpObj(), name); set => SetOption(GetImpObj(), name, value); }
 	}
 	public sealed partial class ProjectCollection { private partial class Enumerator { public unsafe Enumerator() { SyncProjects(); m_pIterator = Module1.NewIterator<AcMapProjectIterator>(AcMapGetSession()); m_bBeforeFirst = true; } private unsafe void FinalizeUnmanagedObject() { Module1.FreeObject(m_pIterator); m_pIterator = null; } } }
 }
@@ -53,7 +53,7 @@ namespace Autodesk.Gis.Map.Query
 }
 namespace Autodesk.Gis.Map.Project
 {
-	public sealed partial class ProjectCollection { private partial class Enumerator { public virtual void Reset() => throw new InvalidOperationException(); } }
+	public sealed partial class ProjectCollection { private partial class Enumerator { public virtual unsafe void Reset() { Module1.SetValue(m_pIterator, "pos", 0); m_bBeforeFirst = true; } } }
 }
 namespace Autodesk.Gis.Map.Project
 {
