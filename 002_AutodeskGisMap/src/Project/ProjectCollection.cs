@@ -41,7 +41,7 @@ namespace Autodesk.Gis.Map.Project
           if (!m_bBeforeFirst && !Done())
           {
             IntPtr impObj = new IntPtr(m_pIterator->dereference());
-            // Each read of Current builds a new ProjectModel wrapper from the native pointer.
+            // Every read of Current gives the one wrapper ManagedMapApi keeps for the native project.
             ProjectModel ret = ProjectModel.Create(impObj);
             GC.KeepAlive(this);
             return ret;
