@@ -8,7 +8,7 @@ namespace Autodesk.Gis.Map
 	{
 		static readonly Dictionary<IntPtr, ProjectModel> s_projects = new Dictionary<IntPtr, ProjectModel>();
 		/// <summary>The one wrapper of a native project, made on first request.</summary>
-		internal static ProjectModel ProjectModel(IntPtr p) { if (p == IntPtr.Zero) return null; if (!s_projects.TryGetValue(p, out var m)) s_projects[p] = m = new ProjectModel(p, false); return m; }
+		internal static ProjectModel ProjectModel(IntPtr p) { if (p == IntPtr.Zero) return null; if (!s_projects.TryGetValue(p, out var m) || m.IsDisposed) s_projects[p] = m = new ProjectModel(p, false); return m; }
 		internal static void ProjectModelDeletedOrAborted(IntPtr p) { if (s_projects.TryGetValue(p, out var m)) { s_projects.Remove(p); m.Dispose(); } }
 	}
 	public sealed unsafe partial class MapApplication
