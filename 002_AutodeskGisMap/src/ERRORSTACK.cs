@@ -71,9 +71,8 @@ public sealed partial class ErrorStack : DisposableWrapper, IEnumerable
 						return result;
 					}
 				}
-				// Reading Current before MoveNext or past the end throws StackOverflowException,
-				// not InvalidOperationException.
-				throw new StackOverflowException();
+				// Reading Current before MoveNext or past the end is an invalid operation.
+				throw new InvalidOperationException();
 			}
 		}
 
