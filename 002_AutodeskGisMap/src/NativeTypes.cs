@@ -36,7 +36,7 @@ using System.Runtime.InteropServices;
 internal enum ETopologyMarkType {  }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct EntryArray
 {
-	public void removeAt(int a0) { }
+	public void removeAt(int a0) { fixed (void* p = &this) Module1.Items(p).RemoveAt(a0); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ErrCodeArray { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct FullEdgeHandle { }
@@ -77,7 +77,7 @@ internal enum ETopologyMarkType {  }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePolygonArray { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePolygonArrayEdit { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePolygonStorage { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePolylineVertex { }
+[StructLayout(LayoutKind.Sequential)] internal unsafe struct NativePolylineVertex { public AcGePoint3d pt; public double bulge; }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePolylineVertexArray { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePropertyCollection { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativeRXClassCollection { }

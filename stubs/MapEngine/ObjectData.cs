@@ -11,6 +11,15 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapODTableRecord { }
 internal unsafe partial class Module1
 {
+	/// <summary>Adds a column at the position (the end when out of range); a name the definition already has is a duplicate.</summary>
+	internal static int ODAddColumn(AcMapODTableDefinition* d, AcMapODColumnDefinition* c, int position)
+	{
+		var l = Items(d);
+		string name = E.Get<string>(c, "Name");
+		if (l.Exists(o => string.Equals(E.Get<string>((void*)(IntPtr)o, "Name"), name, StringComparison.OrdinalIgnoreCase))) return 20;
+		l.Insert(position < 0 || position > l.Count ? l.Count : position, (IntPtr)c);
+		return 0;
+	}
 	internal static void nch(AcMapODTableRecord* a0) { }
 	internal static int nci(AcMapODTableRecord* a0) => default;
 	internal static AcMapProject* ncj(AcMapODTableRecord* a0) => default;

@@ -12,7 +12,7 @@ namespace Autodesk.Gis.Map.Utilities
 		{
 			Module1.SetValue(GetImpObj(), "Type", type);
 			Module1.SetValue(GetImpObj(), "String", Convert.ToString(v, CultureInfo.InvariantCulture));
-			if (v is IConvertible && type != DataType.Character) { Module1.SetValue(GetImpObj(), "Int16", Convert.ToInt16(v)); Module1.SetValue(GetImpObj(), "Int32", Convert.ToInt32(v)); Module1.SetValue(GetImpObj(), "Double", Convert.ToDouble(v)); }
+			if (v is int || v is double) { double d = Convert.ToDouble(v); Module1.SetValue(GetImpObj(), "Int16", unchecked((short)(int)d)); Module1.SetValue(GetImpObj(), "Int32", (int)d); Module1.SetValue(GetImpObj(), "Double", d); }
 			if (v is Point3d p) Module1.SetValue(GetImpObj(), "Point", p);
 		}
 		public MapValue(string value) : this(value, DataType.Character) { }
@@ -33,8 +33,8 @@ namespace Autodesk.Gis.Map.ObjectData
 	public sealed unsafe partial class FieldDefinitions
 	{
 		public FieldDefinitions() : base((IntPtr)Module1.NewObject<AcMapODTableDefinition>(), true) { }
-		public FieldDefinitions(FieldDefinitions other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
-		void AddColumn(FieldDefinition def, int position) { var l = Module1.Items(GetImpObj()); l.Insert(position < 0 || position > l.Count ? l.Count : position, def.UnmanagedObject); }
+		public FieldDefinitions(FieldDefinitions other) : base((IntPtr)Module1.DeepCopy(other.GetImpObj()), true) { }
+		void AddColumn(FieldDefinition def, int position) => Interop.CheckMapError(Module1.ODAddColumn(GetImpObj(), def.GetImpObj(), position));
 	}
 	public sealed unsafe partial class Record
 	{

@@ -1,4 +1,5 @@
 using System;
+using Autodesk.AutoCAD.Geometry;
 
 namespace Autodesk.Gis.Map.Query
 {
@@ -15,5 +16,11 @@ namespace Autodesk.Gis.Map.Query
 		public void Clear() => Module1.Items(GetImpObj()).Clear();
 		public void RemoveAt(int i) => Module1.Items(GetImpObj()).RemoveAt(i);
 	}
-	public partial class PolylineVertex { internal unsafe PolylineVertex(AcMapPolylineVertex* value) { unmgdData = *(NativePolylineVertex*)value; } }
+	public partial class PolylineVertex
+	{
+		internal unsafe PolylineVertex(AcMapPolylineVertex* value) { unmgdData = *(NativePolylineVertex*)value; }
+		public PolylineVertex(Point3d point, double bulge) { unmgdData.pt = new AcGePoint3d { x = point.X, y = point.Y, z = point.Z }; unmgdData.bulge = bulge; }
+		public override bool Equals(object obj) => obj is PolylineVertex v && unmgdData.Equals(v.unmgdData);
+		public override int GetHashCode() => unmgdData.GetHashCode();
+	}
 }

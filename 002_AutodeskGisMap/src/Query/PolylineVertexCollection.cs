@@ -31,9 +31,8 @@ namespace Autodesk.Gis.Map.Query
                 throw new ArgumentNullException();
             if(startAt<0)
                 throw new ArgumentOutOfRangeException();
-            // Same bounds rule as the typed copy: one dimension, startAt less than the length, and
-            // room for Count items.
-            if(array.Rank==1 && startAt < array.Length && (this.Count+startAt) <= array.Length)
+            // One dimension and room for Count items from startAt.
+            if(array.Rank==1 && (this.Count+startAt) <= array.Length)
             {
                 for(int i=0; i<this.Count; i++)
                     array.SetValue(this[i], i+startAt);
@@ -51,7 +50,7 @@ namespace Autodesk.Gis.Map.Query
                 throw new ArgumentNullException();
             if(index < 0)
                 throw new ArgumentOutOfRangeException();
-            if(array.Rank == 1 && index < array.Length && (this.Count+index) <= array.Length)
+            if(array.Rank == 1 && (this.Count+index) <= array.Length)
             {
                 for(int i=0; i<this.Count; i++)
                     array.SetValue(this[i], i+index);

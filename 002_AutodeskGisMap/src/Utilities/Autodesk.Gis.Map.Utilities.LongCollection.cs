@@ -62,9 +62,7 @@ public sealed partial class LongCollection : DisposableWrapper, IList, ICollecti
 		{
 			throw new ArgumentOutOfRangeException();
 		}
-		// Also rejects startAt equal to the array length even when the collection is empty, so
-		// copying zero items into an empty array throws.
-		if (array.Rank != 1 || startAt >= array.Length || Count + startAt > array.Length)
+		if (array.Rank != 1 || Count + startAt > array.Length)
 		{
 			throw new ArgumentException();
 		}
@@ -93,7 +91,7 @@ public sealed partial class LongCollection : DisposableWrapper, IList, ICollecti
 		{
 			throw new ArgumentOutOfRangeException();
 		}
-		if (array.Rank != 1 || size >= array.Length || Count + size > array.Length)
+		if (array.Rank != 1 || Count + size > array.Length)
 		{
 			throw new ArgumentException();
 		}

@@ -51,9 +51,8 @@ namespace Autodesk.Gis.Map.Utilities
 
     public sealed override unsafe int GetHashCode()
     {
-      // The hash comes from the native pointer address, so two equal ids held in different
-      // wrappers can hash differently.
-      int hash = (int)GetImpObj();
+      // The hash comes from the drawing id, so equal ids hash alike whatever wrapper holds them.
+      int hash = GetImpObj()->drawingId().GetHashCode();
       GC.KeepAlive(this);
       return (hash);
     }

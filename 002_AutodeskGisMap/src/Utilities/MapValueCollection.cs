@@ -29,10 +29,10 @@ namespace Autodesk.Gis.Map.Utilities
 
     int IList.Add(object value) { return (Add((MapValue)value)); }
     [return: MarshalAs(UnmanagedType.U1)]
-    bool IList.Contains(object value) { return (((IList)this).Contains((MapValue)value)); }
-    int IList.IndexOf(object value) { return (((IList)this).IndexOf((MapValue)value)); }
+    bool IList.Contains(object value) { return (Contains((MapValue)value)); }
+    int IList.IndexOf(object value) { return (IndexOf((MapValue)value)); }
     void IList.Insert(int index, object value) { Insert(index, (MapValue)value); }
-    void IList.Remove(object value) { ((IList)this).Remove((MapValue)value); }
+    void IList.Remove(object value) { Remove((MapValue)value); }
 
     /// <summary>
     /// The object indexer casts on set, so a non-MapValue value throws InvalidCastException.
