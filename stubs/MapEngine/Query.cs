@@ -1,5 +1,6 @@
 // Stand-in for the native GIS engine: queries.
 using System;
+using System.IO;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Autodesk.AutoCAD.Runtime;
@@ -84,6 +85,23 @@ using Autodesk.AutoCAD.Runtime;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapWindowBoundary { }
 internal unsafe partial class Module1
 {
+	/// <summary>A query of the project; the current one reads and writes the project's current query.</summary>
+	internal static AcMapQuery* NewQuery(AcMapProject* p, bool current) { var q = E.New<AcMapQuery>(); if (current) E.Set(q, "Project", (IntPtr)p); return q; }
+	/// <summary>Loads the query file; a path that is no file is the engine's ErrorInvalidPathOrFileName.</summary>
+	internal static int QueryLoad(AcMapQuery* q, string path)
+	{
+		if (!File.Exists(path)) return 21;
+		KeepQuery(q, Path.GetFullPath(path), File.ReadAllText(path));
+		return 0;
+	}
+	internal static void QueryLoadFromCurrent(AcMapQuery* q) { var p = E.Ptr(q, "Project"); if (p != null) KeepQuery(q, E.Get<string>(p, "QuerySource"), E.Get<string>(p, "QueryDefinition")); }
+	static void KeepQuery(void* q, string source, string definition)
+	{
+		E.Set(q, "Source", source);
+		E.Set(q, "Definition", definition);
+		var p = E.Ptr(q, "Project");
+		if (p != null) { E.Set(p, "QuerySource", source); E.Set(p, "QueryDefinition", definition); }
+	}
 	/// <summary>A copy of an object and, at any depth, of the objects it holds as items.</summary>
 	internal static void* DeepCopy(void* p)
 	{

@@ -26,7 +26,7 @@ namespace Autodesk.Gis.Map.ObjectData
 	public sealed unsafe partial class FieldDefinition
 	{
 		FieldDefinition() : base((IntPtr)Module1.NewObject<AcMapODColumnDefinition>(), true) { }
-		public FieldDefinition(string name, string description, MapValue defaultValue) : this() { Module1.SetValue(GetImpObj(), "Name", name); Module1.SetValue(GetImpObj(), "Description", description); Module1.SetValue(GetImpObj(), "DefaultValue", defaultValue.UnmanagedObject); }
+		public FieldDefinition(string name, string description, MapValue defaultValue) : this() { Module1.SetValue(GetImpObj(), "Name", name); Module1.SetValue(GetImpObj(), "Description", description); Module1.SetValue(GetImpObj(), "DefaultValue", defaultValue.UnmanagedObject); Module1.SetValue(GetImpObj(), "Type", Module1.GetValue<DataType>(defaultValue.GetImpObj(), "Type")); }
 		public FieldDefinition(string name, DataType type, string description) : this() { Module1.SetValue(GetImpObj(), "Name", name); Module1.SetValue(GetImpObj(), "Description", description); Module1.SetValue(GetImpObj(), "Type", type); }
 		public FieldDefinition(FieldDefinition other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
 	}

@@ -36,7 +36,7 @@ namespace Autodesk.Gis.Map.Project
 	public sealed unsafe partial class ProjectModel
 	{
 		public bool Active => Module1.GetValue<bool>(GetImpObj(), "Active");
-		public Query.QueryModel CreateQuery(bool makeCurrent) { var q = new Query.QueryModel((IntPtr)Module1.NewObject<AcMapQuery>(), true); if (makeCurrent) m_pCurQuery = q; return q; }
+		public Query.QueryModel CreateQuery(bool makeCurrent) { var q = new Query.QueryModel((IntPtr)Module1.NewQuery(GetImpObj(), makeCurrent), true); if (makeCurrent) m_pCurQuery = q; return q; }
 		public int get_IntOptionValue(string name) => Module1.GetValue<int>(GetImpObj(), "opt:" + name);
 		public void set_IntOptionValue(string name, int value) => Module1.SetValue(GetImpObj(), "opt:" + name, value);
 		public string this[string name] { get => Module1.GetValue<string>(GetImpObj(), "opt:" + name) ?? ""; set => Module1.SetValue(GetImpObj(), "opt:" + name, value); }
@@ -47,8 +47,8 @@ namespace Autodesk.Gis.Map.Query
 {
 	public unsafe partial class QueryModel
 	{
-		public void Load(string path) => Module1.SetValue(GetImpObj(), "Source", path);
-		public void LoadFromCurrent() => Module1.SetValue(GetImpObj(), "Source", "");
+		public void Load(string path) => Interop.CheckMapError(Module1.QueryLoad(GetImpObj(), path));
+		public void LoadFromCurrent() => Module1.QueryLoadFromCurrent(GetImpObj());
 	}
 }
 namespace Autodesk.Gis.Map.Project
