@@ -26,7 +26,7 @@ internal unsafe partial class Module1
 	internal static void mdm(AcDbObject** d, ulong ds, AcDbObject** s, ulong n) => CopyChecked(d, ds, s, n);
 	internal static int* _errno() { fixed (int* p = &s_errno) return p; }
 	internal static void _invalid_parameter_noinfo() { }
-	internal static delegate*<void>* EncodePointer(void* p) => (delegate*<void>*)p;
+	internal static void* EncodePointer(void* p) => p;
 	internal static uint GetLastError() => (uint)s_lastError;
 	internal static void ThrowBadArrayLength() => throw new OutOfMemoryException("bad array new length");
 	internal static void AfxThrowMemoryException() => throw new OutOfMemoryException();

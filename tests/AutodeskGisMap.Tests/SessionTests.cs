@@ -55,7 +55,7 @@ public class SessionTests
         app.IntOptionModified -= i; app.StringOptionModified -= t;
         app.Options.NumberofOpenDwgs = 5;
         app.UnloadApp += (s, e) => log.Add("unload");
-        new ManagedMapApi().Terminate();
+        Autodesk.AutoCAD.Host.Load(typeof(MapApplication).Assembly).Terminate();
         Assert.Equal(new[] { "NumberofOpenDwgs:0>4", "MapDistUnits:>m", "unload" }, log);
         Assert.True(app.IsDisposed);
         Assert.NotSame(app, HostMapApplicationServices.Application);
