@@ -20,11 +20,11 @@ namespace Autodesk.AutoCAD.DatabaseServices
         public override string ToString() => "(" + (long)m_id + ")";
     }
 
-    public sealed class ObjectIdCollection : DisposableWrapper, IList
+    public sealed partial class ObjectIdCollection : DisposableWrapper, IList
     {
         readonly List<ObjectId> m_ids = new List<ObjectId>();
-        public ObjectIdCollection() { }
-        public ObjectIdCollection(ObjectId[] ids) { m_ids.AddRange(ids); }
+        public ObjectIdCollection() : base(NewArray(), true) { Bind(); }
+        public ObjectIdCollection(ObjectId[] ids) : this() { m_ids.AddRange(ids); }
         public int Count => m_ids.Count;
         public ObjectId this[int i] { get => m_ids[i]; set => m_ids[i] = value; }
         public int Add(ObjectId id) { m_ids.Add(id); return m_ids.Count - 1; }

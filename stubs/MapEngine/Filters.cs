@@ -8,11 +8,11 @@ using System.Runtime.InteropServices;
 	internal static char* GetBlocks(AcDbBasicFilter* a0) => E.Str(a0, "Blocks");
 	internal static char* GetFeatureClasses(AcDbBasicFilter* a0) => E.Str(a0, "FeatureClasses");
 	internal static char* GetLayers(AcDbBasicFilter* a0) => E.Str(a0, "Layers");
-	internal static Autodesk.Gis.Map.Filters.BasicFilter.LayerStatus GetLayersStatusMask(AcDbBasicFilter* a0) => E.Get<Autodesk.Gis.Map.Filters.BasicFilter.LayerStatus>(a0, "LayersStatusMask");
-	internal static int ResetBlocks(AcDbBasicFilter* a0) => default;
-	internal static int ResetFeatureClasses(AcDbBasicFilter* a0) => default;
-	internal static int ResetLayers(AcDbBasicFilter* a0) => default;
-	internal static int SetLayersStatusMask(AcDbBasicFilter* a0, AcDbBasicFilter.LayerStatus a1) => E.Set(a0, "LayersStatusMask", a1);
+	internal static Autodesk.Gis.Map.Filters.BasicFilter.LayerStatus GetLayersStatusMask(AcDbBasicFilter* a0) => (Autodesk.Gis.Map.Filters.BasicFilter.LayerStatus)E.Get<int>(a0, "LayersStatusMask");
+	internal static int ResetBlocks(AcDbBasicFilter* a0) => E.Remove(a0, "Blocks");
+	internal static int ResetFeatureClasses(AcDbBasicFilter* a0) => E.Remove(a0, "FeatureClasses");
+	internal static int ResetLayers(AcDbBasicFilter* a0) => E.Remove(a0, "Layers");
+	internal static int SetLayersStatusMask(AcDbBasicFilter* a0, AcDbBasicFilter.LayerStatus a1) => E.Set(a0, "LayersStatusMask", (int)a1);
 	internal enum LayerStatus {  }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbObjectFilter

@@ -7,7 +7,7 @@ namespace Autodesk.Gis.Map.Topology
 	{
 		public ElementCollection() : base((IntPtr)Module1.NewArray<NativeElementArray>(), true) { }
 		public int Count => Module1.Items(GetImpObj()).Count;
-		public Element this[int i] { get => (Element)DisposableWrapper.Create(typeof(Element), (IntPtr)Module1.Items(GetImpObj())[i], false); set => Module1.Items(GetImpObj())[i] = value.UnmanagedObject; }
+		public Element this[int i] { get => (Element)Module1.Wrap(Module1.Items(GetImpObj())[i]); set => Module1.Items(GetImpObj())[i] = value.UnmanagedObject; }
 		public int Add(Element v) { Module1.Items(GetImpObj()).Add(v.UnmanagedObject); return Count - 1; }
 		public bool Contains(Element v) => IndexOf(v) >= 0;
 		public int IndexOf(Element v) => Module1.Items(GetImpObj()).IndexOf(v.UnmanagedObject);

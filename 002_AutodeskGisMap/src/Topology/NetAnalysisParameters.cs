@@ -47,7 +47,7 @@ namespace Autodesk.Gis.Map.Topology
     ///  To capture trace weights and restrictions. They are used in tracing functions.
     /// </summary>
     [Wrapper("AcMapTraceParameters")]
-    public sealed class TraceParameters: NetAnalysisParameters
+    public sealed partial class TraceParameters: NetAnalysisParameters
     {
             
         /// <summary>
@@ -81,7 +81,7 @@ namespace Autodesk.Gis.Map.Topology
     /// To capture trace weights and restrictions. They are used in tracing functions.
     /// </summary>
     [Wrapper("AcMapFloodParameters")]
-    public sealed class FloodParameters: NetAnalysisParameters
+    public sealed partial class FloodParameters: NetAnalysisParameters
     {
         /// <summary>
         /// This hides the base accessor to give the flood-specific native pointer type.

@@ -4,7 +4,12 @@ namespace Autodesk.Gis.Map.Topology
 {
 	public sealed unsafe partial class TopologyModel
 	{
-		public TopologyModel(string name) : base((IntPtr)Module1.TopologyByName(name), false) { }
+		public TopologyModel(string name) : base((IntPtr)Module1.TopologyByName(name), false)
+		{
+			m_aDisposed = new System.Collections.ArrayList();
+			m_Polygon = Module1.NewObject<NativePolygonStorage>(); m_FullEdge = Module1.NewObject<NativeFullEdgeStorage>();
+			m_HalfEdge = Module1.NewObject<NativeHalfEdgeStorage>(); m_Node = Module1.NewObject<NativeNodeStorage>();
+		}
 		void Overlay(string op, TopologyModel overlay, string name, string description, ObjectDataTable table, OverlayDataCollection sourceData, OverlayDataCollection overlayData) =>
 			Interop.CheckMapError(Module1.TopologyOverlay((AcMapTopology*)UnmanagedObject, op, (AcMapTopology*)overlay.UnmanagedObject, name, description));
 		public void Intersect(TopologyModel overlay, string name, string description, ObjectDataTable table, OverlayDataCollection sourceData, OverlayDataCollection overlayData) => Overlay("Intersect", overlay, name, description, table, sourceData, overlayData);
@@ -15,6 +20,8 @@ namespace Autodesk.Gis.Map.Topology
 		public void Paste(TopologyModel overlay, string name, string description, ObjectDataTable table, OverlayDataCollection sourceData, OverlayDataCollection overlayData) => Overlay("Paste", overlay, name, description, table, sourceData, overlayData);
 	}
 	public sealed partial class Topologies { public bool Exists(string name) => Module1.TopologyExists(name); }
+	public sealed unsafe partial class TraceParameters { public TraceParameters() : base((IntPtr)Module1.NewObject<AcMapTraceParameters>(), true) { } }
+	public sealed unsafe partial class FloodParameters { public FloodParameters() : base((IntPtr)Module1.NewObject<AcMapFloodParameters>(), true) { } }
 	public sealed unsafe partial class OverlayData { public OverlayData() : base((IntPtr)Module1.NewObject<AcMapTopoOverlayData>(), true) { } }
 	public sealed unsafe partial class OverlayDataCollection
 	{
