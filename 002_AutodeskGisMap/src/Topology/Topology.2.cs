@@ -4,12 +4,7 @@ namespace Autodesk.Gis.Map.Topology
 {
 	public sealed unsafe partial class TopologyModel
 	{
-		public TopologyModel(string name) : base((IntPtr)Module1.TopologyByName(name), false)
-		{
-			m_aDisposed = new System.Collections.ArrayList();
-			m_Polygon = Module1.NewObject<NativePolygonStorage>(); m_FullEdge = Module1.NewObject<NativeFullEdgeStorage>();
-			m_HalfEdge = Module1.NewObject<NativeHalfEdgeStorage>(); m_Node = Module1.NewObject<NativeNodeStorage>();
-		}
+		public TopologyModel(string name) : base((IntPtr)Module1.TopologyByName(name), false) { m_aDisposed = new System.Collections.ArrayList(); }
 		void Overlay(string op, TopologyModel overlay, string name, string description, ObjectDataTable table, OverlayDataCollection sourceData, OverlayDataCollection overlayData) =>
 			Interop.CheckMapError(Module1.TopologyOverlay((AcMapTopology*)UnmanagedObject, op, (AcMapTopology*)overlay.UnmanagedObject, name, description));
 		public void Intersect(TopologyModel overlay, string name, string description, ObjectDataTable table, OverlayDataCollection sourceData, OverlayDataCollection overlayData) => Overlay("Intersect", overlay, name, description, table, sourceData, overlayData);
