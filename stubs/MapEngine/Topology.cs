@@ -189,7 +189,13 @@ internal static unsafe class Topo
 		}
 		return ObjectId.Null;
 	}
-	internal static int Refresh(void* t) => Readable(t) is int r && r != 0 ? r : Build(t);
+	/// <summary>Rebuilds from the source objects still in the drawing.</summary>
+	internal static int Refresh(void* t)
+	{
+		if (Readable(t) is int r && r != 0) return r;
+		foreach (var k in new[] { "Nodes", "Edges", "Centroids" }) Src(t, k).RemoveAll(i => EntityIds.Entity(i) == null);
+		return Build(t);
+	}
 	internal static bool IsComplete(void* t) => L(t, "P").All(p => E.Get<ObjectId>(P(p), "Centroid") != ObjectId.Null);
 	internal static List<IntPtr> NodeEdges(void* n)
 	{

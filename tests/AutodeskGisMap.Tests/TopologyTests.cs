@@ -87,6 +87,10 @@ public class TopologyTests
         Assert.False(t.NeedsRefresh);
         Assert.Equal(20, t.GetFullEdges()[1].Length);
         Assert.Equal(5, t.GetNodes().Count);
+        ms.Item(0).Delete();
+        Assert.True(t.NeedsRefresh);
+        t.Refresh();
+        Assert.Equal(3, t.GetEntityIds().Count);
         Assert.Equal((int)ErrorCode.ErrorTopologyInvalidColor, Code(() => t.ShowGeometry(300)));
     }
 
