@@ -1,4 +1,4 @@
-// Stand-in for the native GIS engine: topology.
+// Stand-in for the native GIS engine: topologies built from the host drawing's objects, their traces and edits, overlay and clean requests, marker styles.
 global using AcMapTopoElement = Autodesk.Gis.Map.Topology.AcMapTopoElement;
 global using AcMapTopoFullEdge = Autodesk.Gis.Map.Topology.AcMapTopoFullEdge;
 global using AcMapTopoHalfEdge = Autodesk.Gis.Map.Topology.AcMapTopoHalfEdge;
