@@ -2,6 +2,9 @@
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
+using System.Collections.Generic;
+using Autodesk.AutoCAD.Runtime;
+using Autodesk.Gis.Map.DisplayManagement;
 
 [StructLayout(LayoutKind.Sequential, Size = 24)] internal unsafe struct AcCmColor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbDatabase { }
@@ -42,18 +45,18 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMEntityStyle
 {
-	internal static int clearColor(AcMapDMEntityStyle* a0) => E.Remove(a0, "Color");
-	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => E.Remove(a0, "LineWeight");
-	internal static int clearLinetype(AcMapDMEntityStyle* a0) => E.Remove(a0, "Linetype");
-	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => E.Remove(a0, "LinetypeScale");
-	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => E.Remove(a0, "PlotstyleName");
+	internal static int clearColor(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Color"));
+	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "LineWeight"));
+	internal static int clearLinetype(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Linetype"));
+	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "LinetypeScale"));
+	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "PlotstyleName"));
 	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Color");
 	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LineWeight");
 	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Linetype");
 	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LinetypeScale");
 	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "PlotstyleName");
-	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
-	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => E.Set(a0, "LinetypeScale", a1);
+	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, E.Set(a0, "LineWeight", a1));
+	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => a1 <= 0 ? Dm.eInvalidInput : Dm.Modified(a0, E.Set(a0, "LinetypeScale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureDataSourceDescriptor
 {
@@ -105,7 +108,7 @@ using System.Runtime.InteropServices;
 	public int resumeFixingDrawOrder(bool a0) => default;
 	public int save(void* a0, int a1) => default;
 	public int scaleThresholdCount() => default;
-	public int setCurrentScale(double a0, bool a1) => default;
+	public int setCurrentScale(double a0, bool a1) { fixed (void* p = &this) return Dm.SetScale(p, a0); }
 	public int setCurrentScaleThresholdIndex(ulong a0) { fixed (void* p = &this) return E.Set(p, "CurrentScaleThresholdIndex", a0); }
 	public void setDrawOrderMode(int a0) { fixed (void* p = &this) E.Set(p, "DrawOrderMode", a0); }
 	public int setLinetypeScale(double a0, double a1) => default;
@@ -183,10 +186,10 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyle
 {
-	public long DecrementRef() => default;
+	public long DecrementRef() { fixed (void* p = &this) { long n = Math.Max(0, E.Get<long>(p, "Refs") - 1); E.Set(p, "Refs", n); return n; } }
 	public AcMapProject* GetProject() { fixed (void* p = &this) return (AcMapProject*)E.Ptr(p, "Project"); }
-	public long IncrementRef() => default;
-	public bool IsMultiplyReferenced() { fixed (void* p = &this) return E.Get<bool>(p, "MultiplyReferenced"); }
+	public long IncrementRef() { fixed (void* p = &this) { long n = E.Get<long>(p, "Refs") + 1; E.Set(p, "Refs", n); return n; } }
+	public bool IsMultiplyReferenced() { fixed (void* p = &this) return E.Get<long>(p, "Refs") > 1; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleCategory { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleLibrary { }
@@ -251,10 +254,10 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDisplayManager
 {
-	internal static uint getStatus() => default;
-	internal static bool hasDMData(AcMapProject* a0) => E.Get<bool>(a0, "DMData");
-	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) { }
-	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { }
+	internal static uint getStatus() => Dm.Writing > 0 ? 1u : 0u;
+	internal static bool hasDMData(AcMapProject* a0) => Dm.L(a0, "dm:maps").Count > 0 || E.Ptr(a0, "dm:lib") is var l && l != null && Module1.Items(l).Count > 0;
+	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) => Dm.Writing++;
+	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { if (Dm.Writing > 0) Dm.Writing--; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapHatchAlteration { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapProject { }
@@ -272,15 +275,15 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleCategory
 {
-	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => default;
-	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => default;
-	internal static ushort styleCount(AcMapDMStyleCategory* a0) => default;
+	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => Dm.Move(a0, a1, a2, 256, d => d.FireCategoryModified(new CategoryModifiedEventArgs((StyleCategory)Dm.W(a0))));
+	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => Dm.RemoveAt(a0, a1, 1024, (d, s) => d.FireStyleUnappended(new StyleUnappendedEventArgs((Style)s, true)));
+	internal static ushort styleCount(AcMapDMStyleCategory* a0) => (ushort)Module1.Items(a0).Count;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleLibrary
 {
-	internal static ushort categoryCount(AcMapDMStyleLibrary* a0) => default;
-	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => default;
-	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => default;
+	internal static ushort categoryCount(AcMapDMStyleLibrary* a0) => (ushort)Module1.Items(a0).Count;
+	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => Dm.Move(a0, a1, a2, 0, null);
+	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => Dm.RemoveAt(a0, a1, 128, (d, c) => d.FireCategoryUnappended(new CategoryUnappendedEventArgs((StyleLibrary)Dm.W(a0), (StyleCategory)c, true)));
 }
 namespace AcDb
 {
@@ -294,3 +297,87 @@ internal unsafe partial class Module1
 	internal static void lvh(AcMapDMThematicTableRow* a0) { }
 	internal static void nwd(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
 }
+
+/// <summary>Each project's display-management data (maps, current map, style library of categories of styles), the engine commands that change it, and the project reactor callbacks the changes fire.</summary>
+internal static unsafe class Dm
+{
+	internal const int eInvalidInput = 3, eInvalidIndex = 5;
+	internal static int Writing;
+	internal static List<object> L(void* p, string key) { var l = E.Get<List<object>>(p, key); if (l == null) E.Set(p, key, l = new List<object>()); return l; }
+	internal static void* Lib(void* p) { var l = E.Ptr(p, "dm:lib"); if (l == null) { l = New<AcMapDMStyleLibrary>(p, null); E.Set(p, "dm:lib", (IntPtr)l); } return l; }
+	static T* New<T>(void* p, string name) where T : unmanaged { var o = E.New<T>(); E.Set(o, "Project", (IntPtr)p); E.Set(o, "MapProject", (IntPtr)p); E.Set(o, "Name", name); return o; }
+	internal static object W(void* o) => Module1.Wrap((IntPtr)o);
+	static void* Proj(void* o) => E.Ptr(o, "Project");
+	internal static void Fire(void* proj, long flag, Action<DisplayManager> f) => Session.Fire(flag == 4096 ? "ScaleChangeReactor" : "ConcreteProjectReactor", flag, o => { if (o is DisplayManager d && d.Project?.UnmanagedObject == (IntPtr)proj) f(d); });
+	internal static int Modified(void* style, int r) { Fire(Proj(style), 2048, d => d.FireStyleModified(new StyleModifiedEventArgs((Style)W(style)))); return r; }
+	internal static int SetScale(void* map, double s)
+	{
+		if (s <= 0) return eInvalidInput;
+		E.Set(map, "CurrentScale", s);
+		Fire(Proj(map), 4096, d => d.FireScaleChanged(new ScaleChangedEventArgs()));
+		return 0;
+	}
+	internal static int Move(void* o, int a, int b, long flag, Action<DisplayManager> f)
+	{
+		var l = Module1.Items(o);
+		if (a >= l.Count || b >= l.Count) return eInvalidIndex;
+		var x = l[a]; l.RemoveAt(a); l.Insert(b, x);
+		if (f != null) Fire(Proj(o), flag, f);
+		return 0;
+	}
+	internal static int RemoveAt(void* o, int i, long flag, Action<DisplayManager, object> f)
+	{
+		var l = Module1.Items(o);
+		if (i >= l.Count) return eInvalidIndex;
+		var x = W((void*)(IntPtr)l[i]); l.RemoveAt(i);
+		Fire(Proj(o), flag, d => f(d, x));
+		return 0;
+	}
+	/// <summary>The engine's commands join the host's command line when the engine loads (the host's loader cannot read this assembly's function-pointer signatures).</summary>
+	[System.Runtime.CompilerServices.ModuleInitializer] internal static void Load()
+	{
+		var cmds = (Dictionary<string, System.Reflection.MethodInfo>)typeof(Autodesk.AutoCAD.Host).GetField("cmds", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static).GetValue(null);
+		foreach (var m in typeof(Dm).GetMethods(System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static)) foreach (CommandMethodAttribute c in m.GetCustomAttributes(typeof(CommandMethodAttribute), false)) cmds[c.GlobalName] = m;
+	}
+	static void* Active() { foreach (IntPtr p in SyncProjects()) if (E.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
+	static string Ask(string prompt) => Autodesk.AutoCAD.Host.Ask(prompt)?.Trim() is string s && s != "" ? s : throw new OperationCanceledException();
+	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
+	[CommandMethod("DMMAP")] static void AddMap()
+	{
+		var p = Active(); var n = Ask("New map name: "); var l = L(p, "dm:maps");
+		foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), n, StringComparison.OrdinalIgnoreCase)) throw new ArgumentException("Map exists: " + n);
+		var m = New<AcMapDMMap>(p, n); l.Add((IntPtr)m);
+		Fire(p, 1, d => d.FireMapAppended(new MapAppendedEventArgs((Map)W(m))));
+	}
+	[CommandMethod("DMCURRENT")] static void SetCurrent()
+	{
+		var p = Active(); var m = Find(L(p, "dm:maps"), Ask("Map name: "));
+		Fire(p, 4, d => d.FireMapSetCurrentBegin(new MapSetCurrentBeginEventArgs((Map)W(m))));
+		if (Writing > 0) { Fire(p, 16, d => d.FireMapSetCurrentFails(new MapSetCurrentFailsEventArgs((Map)W(m)))); return; }
+		E.Set(p, "dm:current", (IntPtr)m);
+		Fire(p, 8, d => d.FireMapSetCurrentEnd(new MapSetCurrentEndEventArgs((Map)W(m))));
+	}
+	[CommandMethod("DMERASE")] static void EraseMap()
+	{
+		var p = Active(); var l = L(p, "dm:maps"); var m = Find(l, Ask("Map name: "));
+		l.Remove((IntPtr)m);
+		if (E.Ptr(p, "dm:current") == m) E.Remove(p, "dm:current");
+		Fire(p, 2, d => d.FireMapUnappended(new MapUnappendedEventArgs((Map)W(m), true)));
+		Fire(p, 32, d => d.FireMapGoodBye(new MapGoodByeEventArgs((Map)W(m))));
+		E.Free(m);
+	}
+	[CommandMethod("DMCATEGORY")] static void AddCategory()
+	{
+		var p = Active(); var lib = Lib(p); var c = New<AcMapDMStyleCategory>(p, Ask("New category name: "));
+		Module1.Items(lib).Add((IntPtr)c);
+		Fire(p, 64, d => d.FireCategoryAppended(new CategoryAppendedEventArgs((StyleLibrary)W(lib), (StyleCategory)W(c))));
+	}
+	[CommandMethod("DMSTYLE")] static void AddStyle()
+	{
+		var p = Active(); var a = Ask("Category and new style name: ").Split(new[] { ' ' }, 2);
+		var c = Find(Module1.Items(Lib(p)), a[0]); var s = New<AcMapDMEntityStyle>(p, a.Length > 1 ? a[1].Trim() : throw new OperationCanceledException());
+		Module1.Items(c).Add((IntPtr)s);
+		Fire(p, 512, d => d.FireStyleAppendedToCategory(new StyleAppendedToCategoryEventArgs((StyleCategory)W(c), (Style)W(s))));
+	}
+}
+namespace System.Runtime.CompilerServices { [AttributeUsage(AttributeTargets.Method)] internal sealed class ModuleInitializerAttribute : Attribute { } }

@@ -219,3 +219,11 @@ namespace Autodesk.Gis.Map.DisplayManagement
         object sender,
         UpdateStylizationEndEventArgs e);
 }
+namespace Autodesk.Gis.Map.DisplayManagement
+{
+    public sealed partial class DisplayManager { internal Autodesk.Gis.Map.Project.ProjectModel Project => m_disposed == 0 ? m_pProject : null; }
+}
+namespace Autodesk.Gis.Map.DisplayManagement
+{
+    [WrapperAttribute("AcMapDMMap")] public sealed partial class Map { }
+}

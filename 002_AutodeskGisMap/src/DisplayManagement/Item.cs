@@ -54,7 +54,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
                 AcMapProject* pAcMapProj = this.GetImpObj()->GetMapProject();
 
                 pProj = new System.IntPtr(pAcMapProj);
-                ProjectModel project = new ProjectModel(pProj, false);
+                ProjectModel project = ProjectModel.Create(pProj);
                 System.GC.KeepAlive(this);
                 return project;
             }

@@ -1,0 +1,75 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using Autodesk.AutoCAD;
+using Autodesk.AutoCAD.ApplicationServices;
+using Autodesk.Gis.Map;
+using Autodesk.Gis.Map.DisplayManagement;
+using Autodesk.Gis.Map.Project;
+using Xunit;
+
+[Collection("Host")]
+public class DisplayTests
+{
+    static ProjectModel Drawing(params string[] files)
+    {
+        Host.Start(files);
+        return HostMapApplicationServices.Application.Projects.Cast<ProjectModel>().Single(p => p.Active);
+    }
+
+    [Fact]
+    public void DisplayManagerOfAProjectReportsItsDataAndWriteStatus()
+    {
+        var p = Drawing();
+        using (var dm = DisplayManager.Create(p))
+        {
+            Assert.False(dm.HasDMData(p));
+            Assert.Equal(Status.Idle, dm.CurrentStatus);
+            Host.Type("DMMAP Roads");
+            Assert.True(dm.HasDMData(p));
+            var db = Application.DocumentManager.MdiActiveDocument.Database;
+            dm.OnBeginWritingToDataStore(db);
+            Assert.Equal(Status.Processing, dm.CurrentStatus);
+            dm.OnEndWritingToDataStore(db);
+            Assert.Equal(Status.Idle, dm.CurrentStatus);
+        }
+    }
+
+    [Fact]
+    public void EngineChangesReachTheDisplayManagerEvents()
+    {
+        var p = Drawing();
+        var dm = DisplayManager.Create(p);
+        var seen = new List<string>();
+        Map map = null; StyleLibrary lib = null; StyleCategory cat = null; Style style = null;
+        dm.MapAppended += (s, e) => { Assert.Same(dm, s); map = e.Map; seen.Add("appended " + (e.Map.MapProject == p)); };
+        dm.MapSetCurrentBegin += (s, e) => seen.Add("begin");
+        dm.MapSetCurrentEnd += (s, e) => seen.Add("end");
+        dm.MapSetCurrentFails += (s, e) => seen.Add("fails");
+        dm.MapUnappended += (s, e) => seen.Add("unappended " + e.Erased);
+        dm.MapGoodBye += (s, e) => seen.Add("goodbye");
+        dm.ScaleChanged += (s, e) => seen.Add("scale");
+        dm.CategoryAppended += (s, e) => { lib = e.Library; cat = e.Category; };
+        dm.StyleAppendedToCategory += (s, e) => { Assert.Equal(cat.UnmanagedObject, e.Category.UnmanagedObject); style = e.Style; };
+        dm.StyleModified += (s, e) => seen.Add("style modified");
+        dm.CategoryModified += (s, e) => seen.Add("category modified");
+        dm.StyleUnappended += (s, e) => seen.Add("style unappended " + (e.Style.UnmanagedObject == style.UnmanagedObject));
+        dm.CategoryUnappended += (s, e) => seen.Add("category unappended " + e.Erased);
+        Host.Type("DMMAP Roads");
+        Host.Type("DMCURRENT Roads");
+        map.SetCurrentScale(500, false);
+        Assert.Equal(500, map.GetCurrentScale());
+        Host.Type("DMERASE Roads");
+        Host.Type("DMCATEGORY Lines");
+        Host.Type("DMSTYLE Lines Thin");
+        Host.Type("DMSTYLE Lines Thick");
+        Assert.IsType<EntityStyle>(style);
+        ((EntityStyle)style).LinetypeScale = 2;
+        Assert.Equal(2, cat.StyleCount);
+        cat.Move(1, 0);
+        cat.RemoveAt(0);
+        lib.RemoveAt(0);
+        Assert.Equal(0, lib.CategoryCount);
+        Assert.Equal(new[] { "appended True", "begin", "end", "scale", "unappended True", "goodbye", "style modified", "category modified", "style unappended True", "category unappended True" }, seen);
+    }
+}
