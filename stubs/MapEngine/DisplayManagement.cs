@@ -339,7 +339,7 @@ internal static unsafe class Dm
 		var cmds = (Dictionary<string, System.Reflection.MethodInfo>)typeof(Autodesk.AutoCAD.Host).GetField("cmds", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static).GetValue(null);
 		foreach (var m in typeof(Dm).GetMethods(System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static)) foreach (CommandMethodAttribute c in m.GetCustomAttributes(typeof(CommandMethodAttribute), false)) cmds[c.GlobalName] = m;
 	}
-	static void* Active() { foreach (IntPtr p in SyncProjects()) if (E.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
+	internal static void* Active() { foreach (IntPtr p in SyncProjects()) if (E.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
 	static string Ask(string prompt) => Autodesk.AutoCAD.Host.Ask(prompt)?.Trim() is string s && s != "" ? s : throw new OperationCanceledException();
 	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
 	[CommandMethod("DMMAP")] static void AddMap()

@@ -68,20 +68,8 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CQueryLibraryReactorImpl { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CSessionOptionsReactorImpl { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CSessionReactorImpl { }
-internal static unsafe class NativeMethods
+internal static unsafe partial class NativeMethods
 {
-	internal static resbuf* acutBuildList(int a0, double a1, int a2) => default;
-	internal static resbuf* acutBuildList(int a0, int a1) => default;
-	internal static void acutRelRb(resbuf* a0) { }
-	internal static resbuf* map_pltBlkList() => default;
-	internal static int map_pltCleanup() => default;
-	internal static int map_pltCurrSave() => default;
-	internal static int map_pltCurrSet(char* a0, resbuf* a1) => default;
-	internal static int map_pltDefRead() => default;
-	internal static int map_pltDefSave() => default;
-	internal static int map_pltInit() => default;
-	internal static int map_pltPlot() => default;
-	internal static int map_pltRestore() => default;
 	internal static void Delete(std.NativeCallbackAdapter* a0, int a1) { }
 	internal static void DestroyAdapter(std.NativeAdapterBase* a0) { }
 }

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using Autodesk.AutoCAD;
 using Autodesk.AutoCAD.ApplicationServices;
+using Autodesk.AutoCAD.Interop;
 using Autodesk.Gis.Map;
 using Autodesk.Gis.Map.DisplayManagement;
 using Autodesk.Gis.Map.Project;
@@ -71,5 +72,57 @@ public class DisplayTests
         lib.RemoveAt(0);
         Assert.Equal(0, lib.CategoryCount);
         Assert.Equal(new[] { "appended True", "begin", "end", "scale", "unappended True", "goodbye", "style modified", "category modified", "style unappended True", "category unappended True" }, seen);
+    }
+
+    static void Blocks(params string[] names)
+    {
+        foreach (var n in names) ((AcadDocument)Application.DocumentManager.MdiActiveDocument.AcadDocument).Blocks.Add(new double[3], n);
+    }
+
+    [Fact]
+    public void PlotSetsKeepTheDefinitionAndBlockListOfTheDrawing()
+    {
+        var ps = Drawing().PlotSetManagement;
+        Blocks("Sheet1", "Sheet2");
+        ps.Initialize();
+        Assert.Equal(new[] { "Sheet1", "Sheet2" }, ps.GetBlockList().Cast<string>());
+        ps.Save();
+        ps.ReadInDefinition();
+        ps.Current.Save();
+        ps.Plot();
+        ps.Restore();
+        ps.Cleanup();
+    }
+
+    static void PlotFails(Action a) => Assert.Equal(-5001, Assert.Throws<MapPlotSetException>(a).AdsErrorCode);
+
+    [Fact]
+    public void PlotSetStepsOutOfOrderThrowWithTheEngineCode()
+    {
+        var ps = Drawing().PlotSetManagement;
+        PlotFails(ps.Save);
+        PlotFails(ps.Cleanup);
+        ps.Initialize();
+        PlotFails(ps.ReadInDefinition);
+        PlotFails(ps.Plot);
+        Blocks("Sheet1");
+        PlotFails(ps.Restore);
+        ps.Plot();
+        ps.Restore();
+        ps.Cleanup();
+        PlotFails(ps.Current.Save);
+    }
+
+    [Fact]
+    public void EachDrawingHasItsOwnPlotSetsAndOnlyTheActiveProjectHandsThemOut()
+    {
+        var b = Drawing(null, null);
+        var a = HostMapApplicationServices.Application.Projects.Cast<ProjectModel>().First();
+        Assert.Null(a.PlotSetManagement);
+        Assert.Null(a.Annotations);
+        b.PlotSetManagement.Initialize();
+        Host.Type("SWITCH 1");
+        Assert.Null(b.PlotSetManagement);
+        PlotFails(a.PlotSetManagement.Save);
     }
 }
