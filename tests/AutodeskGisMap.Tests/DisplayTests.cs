@@ -3,7 +3,10 @@ using System.Collections.Generic;
 using System.Linq;
 using Autodesk.AutoCAD;
 using Autodesk.AutoCAD.ApplicationServices;
+using Autodesk.AutoCAD.DatabaseServices;
 using Autodesk.AutoCAD.Interop;
+using Autodesk.AutoCAD.Interop.Common;
+using Autodesk.Gis.Map.Annotation;
 using Autodesk.Gis.Map;
 using Autodesk.Gis.Map.DisplayManagement;
 using Autodesk.Gis.Map.Project;
@@ -124,5 +127,35 @@ public class DisplayTests
         Host.Type("SWITCH 1");
         Assert.Null(b.PlotSetManagement);
         PlotFails(a.PlotSetManagement.Save);
+    }
+
+    [Fact]
+    public void AnnotationTemplatesAreTheDrawingsBlocksNamedWithTheTemplatePrefix()
+    {
+        var an = Drawing().Annotations;
+        var blocks = ((AcadDocument)Application.DocumentManager.MdiActiveDocument.AcadDocument).Blocks;
+        ObjectId Id(AcadBlock b) => new ObjectId((IntPtr)Convert.ToInt64(b.Handle, 16));
+        var id = Id(blocks.Add(new double[3], an.TemplateNameBlockTableRecordPrefix + "Parcel"));
+        var t = an[id];
+        Assert.Equal("Parcel", t.Name);
+        Assert.Equal(id, t.BlockDefinitionId);
+        Assert.Throws<IndexOutOfRangeException>(() => an[Id(blocks.Add(new double[3], "Door"))]);
+        Assert.Equal(InsertPrecedenceMode.ExpressionPriority, an.SetAnnotationInsertPrecedenceMode(InsertPrecedenceMode.OverridePriority));
+        Assert.Equal(InsertPrecedenceMode.OverridePriority, an.SetAnnotationInsertPrecedenceMode(InsertPrecedenceMode.ExpressionPriority));
+    }
+
+    [Fact]
+    public void AnnotationOverridesCompareByTheirValues()
+    {
+        var a = new AnnotationOverrides { LayerOverride = "Roads", LineweightOverride = 25, ColorExpressionOverride = ":c@t" };
+        var b = new AnnotationOverrides { LayerOverride = "Roads", LineweightOverride = 25, ColorExpressionOverride = ":c@t" };
+        Assert.True(a == b);
+        Assert.True(a.Equals((object)b));
+        Assert.Equal(a.GetHashCode(), b.GetHashCode());
+        b.LinetypeOverride = "Dashed";
+        Assert.True(a != b);
+        b.Clear();
+        Assert.True(b == default(AnnotationOverrides));
+        Assert.False(a.Equals("Roads"));
     }
 }
