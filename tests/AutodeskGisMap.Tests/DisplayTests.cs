@@ -158,4 +158,50 @@ public class DisplayTests
         Assert.True(b == default(AnnotationOverrides));
         Assert.False(a.Equals("Roads"));
     }
+
+    [Fact]
+    public void HandlersGetEventsOfTheirOwnProjectUntilTheLastIsRemovedOrTheManagerDisposed()
+    {
+        var b = Drawing(null, null);
+        var other = DisplayManager.Create(HostMapApplicationServices.Application.Projects.Cast<ProjectModel>().First());
+        var dm = DisplayManager.Create(b);
+        int n = 0, m = 0;
+        MapAppendedEventHandler h = (s, e) => n++;
+        other.MapAppended += (s, e) => m++;
+        dm.MapAppended += h; dm.MapAppended += h; dm.MapAppended -= h;
+        Host.Type("DMMAP A");
+        dm.MapAppended -= h; dm.MapAppended -= h;
+        Host.Type("DMMAP B");
+        Assert.Equal(1, n);
+        dm.MapAppended += h;
+        Host.Type("DMMAP C");
+        dm.Dispose();
+        Host.Type("DMMAP D");
+        Assert.Equal(2, n);
+        Assert.Equal(0, m);
+    }
+
+    [Fact]
+    public void FailingEngineStatusesThrowAndWritingMakesSetCurrentFail()
+    {
+        var p = Drawing();
+        var dm = DisplayManager.Create(p);
+        Map map = null; StyleLibrary lib = null; Style style = null; var seen = new List<string>();
+        dm.MapAppended += (s, e) => map = e.Map;
+        dm.CategoryAppended += (s, e) => lib = e.Library;
+        dm.StyleAppendedToCategory += (s, e) => style = e.Style;
+        dm.MapSetCurrentEnd += (s, e) => seen.Add("end");
+        dm.MapSetCurrentFails += (s, e) => seen.Add("fails");
+        Host.Type("DMMAP Roads"); Host.Type("DMCATEGORY Lines"); Host.Type("DMSTYLE Lines Thin");
+        Assert.Throws<InvalidOperationException>(() => map.SetCurrentScale(0, true));
+        Assert.Throws<InvalidOperationException>(() => lib.RemoveAt(1));
+        Assert.Throws<InvalidOperationException>(() => lib.Move(0, 1));
+        Assert.Throws<InvalidOperationException>(() => ((EntityStyle)style).LinetypeScale = -1);
+        var db = Application.DocumentManager.MdiActiveDocument.Database;
+        dm.OnBeginWritingToDataStore(db);
+        Host.Type("DMCURRENT Roads");
+        dm.OnEndWritingToDataStore(db);
+        Host.Type("DMCURRENT Roads");
+        Assert.Equal(new[] { "fails", "end" }, seen);
+    }
 }
