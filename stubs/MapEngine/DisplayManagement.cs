@@ -84,44 +84,74 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLegend { }
+/// <summary>A display map: its scale thresholds (ascending), current scale, per-scale link and linetype settings, draw-order state; changes fire its reactors.</summary>
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMap
 {
-	public void ActivateDrawOrder() { }
+	void* P { get { fixed (void* p = &this) return p; } }
+	List<object> T => Dm.L(P, "Scales");
+	public void ActivateDrawOrder() => E.Set(P, "DrawOrderDefined", true);
 	public int GetReverseEnumerator(bool a0, bool a1) => default;
-	public int addScaleThreshold(double a0, double a1) => default;
-	public int copyScaleThreshold(double a0, double a1) => default;
-	public double currentScaleThreshold() => default;
-	public bool drawOrderFixingSuspended() => default;
-	public double getCurrentScale() { fixed (void* p = &this) return E.Get<double>(p, "CurrentScale"); }
-	public int getDrawOrderMode() { fixed (void* p = &this) return E.Get<int>(p, "DrawOrderMode"); }
-	public double getLinetypeScale(double a0) => default;
-	public char* getTableStyle() { fixed (void* p = &this) return E.Str(p, "TableStyle"); }
-	public double getThresholdFor(double a0) => default;
-	public bool getThumbnailFraming() { fixed (void* p = &this) return E.Get<bool>(p, "ThumbnailFraming"); }
-	public bool isDrawOrderDefined() { fixed (void* p = &this) return E.Get<bool>(p, "DrawOrderDefined"); }
-	public bool isLinkToFileEnabled(double a0) => default;
-	public bool isStylized() { fixed (void* p = &this) return E.Get<bool>(p, "Stylized"); }
-	public int modifyScaleThreshold(double a0, double a1) => default;
-	public int removeScaleThreshold(double a0) => default;
-	public int removeScaleThreshold(ulong a0) => default;
-	public int requery() => default;
-	public int resumeFixingDrawOrder(bool a0) => default;
+	public int addScaleThreshold(double a0, double a1) => Add(a0, false);
+	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : Dm.eInvalidInput;
+	int Add(double s, bool copy)
+	{
+		if (s <= 0 || T.Contains(s)) return Dm.eInvalidInput;
+		T.Add(s); T.Sort();
+		var p = P; Dm.MapFire(p, 1 << 4, m => m.FireScaleAdded(new ScaleAddedEventArgs(s, copy)));
+		return 0;
+	}
+	public double currentScaleThreshold() => getThresholdFor(getCurrentScale());
+	public bool drawOrderFixingSuspended() => E.Get<int>(P, "Suspended") > 0;
+	public double getCurrentScale() => E.Get<double>(P, "CurrentScale");
+	public int getDrawOrderMode() => E.Get<int>(P, "DrawOrderMode");
+	public double getLinetypeScale(double a0) => E.Get<double>(P, "Ltscale@" + getThresholdFor(a0));
+	public char* getTableStyle() => E.Str(P, "TableStyle");
+	public double getThresholdFor(double a0) { double r = 0; foreach (double t in T) if (t <= a0) r = t; return r; }
+	public bool getThumbnailFraming() => E.Get<bool>(P, "ThumbnailFraming");
+	public bool isDrawOrderDefined() => E.Get<bool>(P, "DrawOrderDefined");
+	public bool isLinkToFileEnabled(double a0) => E.Get<bool>(P, "Link@" + getThresholdFor(a0));
+	public bool isStylized() => E.Get<bool>(P, "Stylized");
+	public int modifyScaleThreshold(double a0, double a1)
+	{
+		int i = T.IndexOf(a0);
+		if (i < 0 || a1 <= 0 || T.Contains(a1)) return Dm.eInvalidInput;
+		T[i] = a1; T.Sort();
+		var p = P; Dm.MapFire(p, 1 << 6, m => m.FireScaleModified(new ScaleModifiedEventArgs(a1, a0)));
+		return 0;
+	}
+	public int removeScaleThreshold(double a0) => T.IndexOf(a0) is int i && i >= 0 ? removeScaleThreshold((ulong)i) : Dm.eInvalidInput;
+	public int removeScaleThreshold(ulong a0)
+	{
+		if (a0 >= (ulong)T.Count) return Dm.eInvalidIndex;
+		var s = (double)T[(int)a0]; T.RemoveAt((int)a0);
+		var p = P; Dm.MapFire(p, 1 << 5, m => m.FireScaleErased(new ScaleErasedEventArgs(s)));
+		return 0;
+	}
+	public int requery()
+	{
+		var p = P; var w = (Map)Dm.W(p);
+		Dm.MapFire(p, 1 << 16, m => m.FireUpdateStylizationBegin(new UpdateStylizationBeginEventArgs(w)));
+		E.Set(p, "Stylized", true);
+		Dm.MapFire(p, 1 << 18, m => m.FireUpdateStylizationEnd(new UpdateStylizationEndEventArgs(w)));
+		return 0;
+	}
+	public int resumeFixingDrawOrder(bool a0) { int n = Math.Max(0, E.Get<int>(P, "Suspended") - 1); E.Set(P, "Suspended", n); return n; }
 	public int save(void* a0, int a1) => default;
-	public int scaleThresholdCount() => default;
-	public int setCurrentScale(double a0, bool a1) { fixed (void* p = &this) return Dm.SetScale(p, a0); }
-	public int setCurrentScaleThresholdIndex(ulong a0) { fixed (void* p = &this) return E.Set(p, "CurrentScaleThresholdIndex", a0); }
-	public void setDrawOrderMode(int a0) { fixed (void* p = &this) E.Set(p, "DrawOrderMode", a0); }
-	public int setLinetypeScale(double a0, double a1) => default;
-	public int setLinkToFileEnabled(bool a0, double a1) => default;
-	public int setThumbnailDimensions(double a0, double a1) => default;
-	public void setThumbnailFraming(bool a0) { fixed (void* p = &this) E.Set(p, "ThumbnailFraming", a0); }
-	public int suspendFixingDrawOrder() => default;
+	public int scaleThresholdCount() => T.Count;
+	public int setCurrentScale(double a0, bool a1) => Dm.SetScale(P, a0);
+	public int setCurrentScaleThresholdIndex(ulong a0) => a0 < (ulong)T.Count ? Dm.SetScale(P, (double)T[(int)a0]) : Dm.eInvalidIndex;
+	public void setDrawOrderMode(int a0) => E.Set(P, "DrawOrderMode", a0);
+	public int setLinetypeScale(double a0, double a1) => a0 > 0 ? E.Set(P, "Ltscale@" + getThresholdFor(a1), a0) : Dm.eInvalidInput;
+	public int setLinkToFileEnabled(bool a0, double a1) => E.Set(P, "Link@" + getThresholdFor(a1), a0);
+	public int setThumbnailDimensions(double a0, double a1) => a0 > 0 && a1 > 0 ? E.Set(P, "Thumbnail", new[] { a0, a1 }) : Dm.eInvalidInput;
+	public void setThumbnailFraming(bool a0) => E.Set(P, "ThumbnailFraming", a0);
+	public int suspendFixingDrawOrder() { int n = E.Get<int>(P, "Suspended") + 1; E.Set(P, "Suspended", n); return n; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapIterator { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapManager { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapReactor
 {
-	internal enum AcAcMapDMMapReactor0 { DMMAP_REACTOR_CURRENTSCALE_MODIFIED_CB_MASK, DMMAP_REACTOR_ITEM_APPENDED_CB_MASK, DMMAP_REACTOR_ITEM_ERASED_CB_MASK, DMMAP_REACTOR_ITEM_MODIFIED_CB_MASK, DMMAP_REACTOR_SCALE_ADDED_CB_MASK, DMMAP_REACTOR_SCALE_ERASED_CB_MASK, DMMAP_REACTOR_SCALE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLE_APPENDED_CB_MASK, DMMAP_REACTOR_STYLE_ERASED_CB_MASK, DMMAP_REACTOR_STYLE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_APPENDED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_ERASED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_BEGIN_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_CANCEL_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_END_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_BEGIN_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_CANCEL_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_END_CB_MASK }
+	internal enum AcAcMapDMMapReactor0 { DMMAP_REACTOR_ITEM_APPENDED_CB_MASK = 1 << 0, DMMAP_REACTOR_ITEM_ERASED_CB_MASK = 1 << 1, DMMAP_REACTOR_ITEM_MODIFIED_CB_MASK = 1 << 2, DMMAP_REACTOR_CURRENTSCALE_MODIFIED_CB_MASK = 1 << 3, DMMAP_REACTOR_SCALE_ADDED_CB_MASK = 1 << 4, DMMAP_REACTOR_SCALE_ERASED_CB_MASK = 1 << 5, DMMAP_REACTOR_SCALE_MODIFIED_CB_MASK = 1 << 6, DMMAP_REACTOR_STYLE_APPENDED_CB_MASK = 1 << 7, DMMAP_REACTOR_STYLE_ERASED_CB_MASK = 1 << 8, DMMAP_REACTOR_STYLE_MODIFIED_CB_MASK = 1 << 9, DMMAP_REACTOR_STYLE_REFERENCE_APPENDED_CB_MASK = 1 << 10, DMMAP_REACTOR_STYLE_REFERENCE_ERASED_CB_MASK = 1 << 11, DMMAP_REACTOR_STYLE_REFERENCE_MODIFIED_CB_MASK = 1 << 12, DMMAP_REACTOR_STYLIZATION_DISMISS_BEGIN_CB_MASK = 1 << 13, DMMAP_REACTOR_STYLIZATION_DISMISS_CANCEL_CB_MASK = 1 << 14, DMMAP_REACTOR_STYLIZATION_DISMISS_END_CB_MASK = 1 << 15, DMMAP_REACTOR_STYLIZATION_UPDATE_BEGIN_CB_MASK = 1 << 16, DMMAP_REACTOR_STYLIZATION_UPDATE_CANCEL_CB_MASK = 1 << 17, DMMAP_REACTOR_STYLIZATION_UPDATE_END_CB_MASK = 1 << 18 }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterDataSourceDescriptor
@@ -313,10 +343,13 @@ internal static unsafe class Dm
 	internal static int SetScale(void* map, double s)
 	{
 		if (s <= 0) return eInvalidInput;
+		double old = E.Get<double>(map, "CurrentScale");
 		E.Set(map, "CurrentScale", s);
 		Fire(Proj(map), 4096, d => d.FireScaleChanged(new ScaleChangedEventArgs()));
+		MapFire(map, 1 << 3, m => m.FireCurrentScaleModified(new CurrentScaleModifiedEventArgs((Map)W(map), old, s)));
 		return 0;
 	}
+	internal static void MapFire(void* map, long flag, Action<CMgdDMMapEventImpl> f) => Session.Fire("CDMMapReactorImpl", flag, o => { if (o is CMgdDMMapEventImpl m && m.Native == map) f(m); });
 	internal static int Move(void* o, int a, int b, long flag, Action<DisplayManager> f)
 	{
 		var l = Module1.Items(o);

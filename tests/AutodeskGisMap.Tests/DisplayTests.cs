@@ -204,4 +204,33 @@ public class DisplayTests
         Host.Type("DMCURRENT Roads");
         Assert.Equal(new[] { "fails", "end" }, seen);
     }
+
+    [Fact]
+    public void MapScaleThresholdsAndCurrentScaleFireTheMapEvents()
+    {
+        var dm = DisplayManager.Create(Drawing());
+        Map map = null;
+        dm.MapAppended += (s, e) => map = e.Map;
+        Host.Type("DMMAP Roads");
+        var seen = new List<string>();
+        map.ScaleAdded += (s, e) => seen.Add("added " + e.Scale + " " + e.Copy);
+        map.ScaleModified += (s, e) => seen.Add("modified " + e.OldScale + ">" + e.NewScale);
+        map.ScaleErased += (s, e) => seen.Add("erased " + e.Scale);
+        map.CurrentScaleModified += (s, e) => seen.Add("current " + e.OldScale + ">" + e.NewScale);
+        map.UpdateStylizationEnd += (s, e) => seen.Add("stylized");
+        map.AddScaleThreshold(1000, 0);
+        map.CopyScaleThreshold(5000, 1000);
+        map.ModifyScaleThreshold(5000, 2000);
+        map.SetCurrentScaleThresholdIndex(1);
+        map.SetCurrentScale(1500, false);
+        Assert.Equal(1000, map.CurrentScaleThreshold);
+        map.SetLineTypeScale(3, 1200);
+        Assert.Equal(3, map.GetLineTypeScale(1999));
+        map.RemoveScaleThreshold(0);
+        Assert.Equal(1, map.ScaleThresholdCount);
+        Assert.Throws<InvalidOperationException>(() => map.CopyScaleThreshold(7000, 1000));
+        map.Requery();
+        Assert.True(map.Stylized);
+        Assert.Equal(new[] { "added 1000 False", "added 5000 True", "modified 5000>2000", "current 0>2000", "current 2000>1500", "erased 1000", "stylized" }, seen);
+    }
 }

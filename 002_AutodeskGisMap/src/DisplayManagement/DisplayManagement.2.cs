@@ -227,3 +227,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
 {
     [WrapperAttribute("AcMapDMMap")] public sealed partial class Map { }
 }
+namespace Autodesk.Gis.Map.DisplayManagement
+{
+    internal sealed unsafe partial class CMgdDMMapEventImpl { internal AcMapDMMap* Native => m_unmanaged; }
+}
