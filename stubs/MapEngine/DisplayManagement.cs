@@ -8,10 +8,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 
 [StructLayout(LayoutKind.Sequential, Size = 24)] internal unsafe struct AcCmColor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbDatabase { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping
-{
-	public int DeepCloneObjects(NativeObjectIdArray* a0) => default;
-}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAnnotAlteration { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllDrawOrderItemsIterator { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllItemsIterator { }
@@ -69,7 +66,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGroup
 {
 	public bool HasChildrenInSpecifiedVisibleState(bool a0, double a1) => default;
-	public int NewIterator(bool a0, bool a1) => default;
+	public long NewIterator(bool a0, bool a1) { fixed (void* p = &this) return Dm.Iterator<AcMapDMAllItemsIterator>(p, a0); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMItem
 {
@@ -90,7 +87,13 @@ using Autodesk.Gis.Map.DisplayManagement;
 	void* P { get { fixed (void* p = &this) return p; } }
 	List<object> T => Dm.L(P, "Scales");
 	public void ActivateDrawOrder() => E.Set(P, "DrawOrderDefined", true);
-	public int GetReverseEnumerator(bool a0, bool a1) => default;
+	public long GetReverseEnumerator(bool a0, bool a1) => Dm.Iterator<AcMapDMAllDrawOrderItemsIterator>(P, false);
+	internal static int DeepCloneObjects(AcDbIdMapping* a0, NativeObjectIdArray* a1)
+	{
+		if (a0 == null || a1 == null) return Dm.eNullPtr;
+		foreach (var o in Module1.Items(a1)) Module1.Items(a0).Add(new System.Collections.DictionaryEntry(o, (IntPtr)E.Clone((void*)(IntPtr)Convert.ToInt64(o))));
+		return 0;
+	}
 	public int addScaleThreshold(double a0, double a1) => Add(a0, false);
 	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : Dm.eInvalidInput;
 	int Add(double s, bool copy)
@@ -177,14 +180,14 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEAnnotationStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
-	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => default;
+	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
 	internal static bool isSymbolStyle(AcMapDMSEAnnotationStyle* a0) => E.Get<bool>(a0, "SymbolStyle");
 	internal static bool layerIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool lineWeightIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool linetypeIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
-	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => E.Set(a0, "Color", (IntPtr)a1);
+	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
 	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
 	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
 	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Scale", a1);
@@ -192,18 +195,18 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEHatchStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEHatchStyle* a0) => default;
-	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => default;
+	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
 	internal static bool layerIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEHatchStyle* a0) => default;
-	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => E.Set(a0, "Color", (IntPtr)a1);
+	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
 	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
 	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Scale", a1);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSETextStyle
 {
 	internal static bool colorIsExpression(AcMapDMSETextStyle* a0) => default;
-	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => default;
+	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
 	internal static bool heightIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool justificationIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool layerIsExpression(AcMapDMSETextStyle* a0) => default;
@@ -331,11 +334,16 @@ internal unsafe partial class Module1
 /// <summary>Each project's display-management data (maps, current map, style library of categories of styles), the engine commands that change it, and the project reactor callbacks the changes fire.</summary>
 internal static unsafe class Dm
 {
-	internal const int eInvalidInput = 3, eInvalidIndex = 5;
+	internal const int eNullPtr = 2, eInvalidInput = 3, eInvalidIndex = 5;
+	internal static long Iterator<T>(void* owner, bool forward) where T : unmanaged { var it = Module1.NewIterator<T>(owner); var l = new List<object>(Module1.Items(owner)); if (!forward) l.Reverse(); E.State(it)["items"] = l; return (long)it; }
+	internal static int GetColor(void* style, void* c) { if (c == null) return eNullPtr; if (E.Ptr(style, "Color") is var s && s != null) foreach (var k in E.State(s)) E.State(c)[k.Key] = k.Value; return 0; }
+	internal static int SetColor(void* style, void* c) { if (c == null) return eNullPtr; E.Free(E.Ptr(style, "Color")); E.Set(style, "Color", (IntPtr)E.Clone(c)); return Modified(style, 0); }
+	internal static Autodesk.AutoCAD.Colors.Color NewColor() => (Autodesk.AutoCAD.Colors.Color)DisposableWrapper.Create(typeof(Autodesk.AutoCAD.Colors.Color), (IntPtr)E.New<AcCmColor>(), true);
 	internal static int Writing;
 	internal static List<object> L(void* p, string key) { var l = E.Get<List<object>>(p, key); if (l == null) E.Set(p, key, l = new List<object>()); return l; }
 	internal static void* Lib(void* p) { var l = E.Ptr(p, "dm:lib"); if (l == null) { l = New<AcMapDMStyleLibrary>(p, null); E.Set(p, "dm:lib", (IntPtr)l); } return l; }
-	static T* New<T>(void* p, string name) where T : unmanaged { var o = E.New<T>(); E.Set(o, "Project", (IntPtr)p); E.Set(o, "MapProject", (IntPtr)p); E.Set(o, "Name", name); return o; }
+	static T* New<T>(void* p, string name) where T : unmanaged => (T*)New(p, name, typeof(T).Name);
+	static void* New(void* p, string name, string cls) { var o = E.New(8, cls); E.Set(o, "Project", (IntPtr)p); E.Set(o, "MapProject", (IntPtr)p); E.Set(o, "Name", name); return o; }
 	internal static object W(void* o) => Module1.Wrap((IntPtr)o);
 	static void* Proj(void* o) => E.Ptr(o, "Project");
 	internal static void Fire(void* proj, long flag, Action<DisplayManager> f) => Session.Fire(flag == 4096 ? "ScaleChangeReactor" : "ConcreteProjectReactor", flag, o => { if (o is DisplayManager d && d.Project?.UnmanagedObject == (IntPtr)proj) f(d); });
@@ -407,8 +415,12 @@ internal static unsafe class Dm
 	}
 	[CommandMethod("DMSTYLE")] static void AddStyle()
 	{
-		var p = Active(); var a = Ask("Category and new style name: ").Split(new[] { ' ' }, 2);
-		var c = Find(Module1.Items(Lib(p)), a[0]); var s = New<AcMapDMEntityStyle>(p, a.Length > 1 ? a[1].Trim() : throw new OperationCanceledException());
+		var p = Active(); var a = Ask("Category, new style name [and kind: Entity, Raster, Default, Annotation, Hatch, Text]: ").Split((char[])null, StringSplitOptions.RemoveEmptyEntries);
+		var c = Find(Module1.Items(Lib(p)), a[0]);
+		var k = a.Length > 2 ? char.ToUpper(a[2][0]) + a[2].Substring(1).ToLower() : "Entity";
+		var cls = (k == "Annotation" || k == "Hatch" || k == "Text" ? "AcMapDMSE" : "AcMapDM") + k + "Style";
+		if (a.Length < 2 || RXObject.WrapperType(cls) == null) throw new ArgumentException("Style name or kind");
+		var s = New(p, a[1], cls);
 		Module1.Items(c).Add((IntPtr)s);
 		Fire(p, 512, d => d.FireStyleAppendedToCategory(new StyleAppendedToCategoryEventArgs((StyleCategory)W(c), (Style)W(s))));
 	}

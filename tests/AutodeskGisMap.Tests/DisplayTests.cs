@@ -233,4 +233,29 @@ public class DisplayTests
         Assert.True(map.Stylized);
         Assert.Equal(new[] { "added 1000 False", "added 5000 True", "modified 5000>2000", "current 0>2000", "current 2000>1500", "erased 1000", "stylized" }, seen);
     }
+
+    [Fact]
+    public void StylesComeAsTheirKindAndKeepTheirProjectColourAndReferences()
+    {
+        var p = Drawing();
+        var dm = DisplayManager.Create(p);
+        var styles = new List<Style>(); int modified = 0;
+        dm.StyleAppendedToCategory += (s, e) => styles.Add(e.Style);
+        dm.StyleModified += (s, e) => modified++;
+        Host.Type("DMCATEGORY Areas");
+        Host.Type("DMSTYLE Areas Fill hatch");
+        Host.Type("DMSTYLE Areas Label Text");
+        Host.Type("DMSTYLE Areas Odd Shape");
+        var hatch = Assert.IsType<StylizationEntityHatchStyle>(styles[0]);
+        Assert.IsType<StylizationEntityTextStyle>(styles[1]);
+        Assert.Equal(2, styles.Count);
+        hatch.Color = hatch.Color;
+        Assert.Throws<InvalidOperationException>(() => hatch.Color = new Autodesk.AutoCAD.Colors.Color());
+        Assert.Same(p, hatch.Project);
+        Assert.Equal(1, hatch.IncrementRef());
+        Assert.False(hatch.IsMultiplyReferenced());
+        hatch.IncrementRef();
+        Assert.True(hatch.IsMultiplyReferenced());
+        Assert.Equal(1, modified);
+    }
 }

@@ -61,7 +61,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
     {
       get
       {
-        Autodesk.AutoCAD.Colors.Color retValue = new Autodesk.AutoCAD.Colors.Color();
+        Autodesk.AutoCAD.Colors.Color retValue = Dm.NewColor();
         if (null == retValue)
           throw new OutOfMemoryException();
         unsafe
