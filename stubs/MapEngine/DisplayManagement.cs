@@ -1,4 +1,4 @@
-// Stand-in for the native GIS engine: display management (maps, styles, elements).
+// Stand-in for the native GIS engine: display management (maps, styles, elements), and its commands at the host command line (DMMAP, DMCURRENT, DMERASE, DMCATEGORY, DMSTYLE).
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
@@ -57,7 +57,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureDataSourceDescriptor
 {
-	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => default;
+	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => Dm.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGisDataSourceDescriptor { }
@@ -77,7 +77,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerDataSourceDescriptor
 {
-	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => default;
+	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => Dm.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLegend { }
@@ -159,7 +159,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterDataSourceDescriptor
 {
-	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => default;
+	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => E.New<AcMapDMRasterDataSourceDescriptor>();
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
@@ -281,7 +281,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElementDataSourceDescriptor
 {
-	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => default;
+	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => Dm.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryElement { }
@@ -324,9 +324,9 @@ namespace AcDb
 }
 internal unsafe partial class Module1
 {
-	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => default;
-	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => default;
-	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => default;
+	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => Dm.Made(a0);
+	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => Dm.Made(a0);
+	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => Dm.Made(a0);
 	internal static void lvh(AcMapDMThematicTableRow* a0) { }
 	internal static void nwd(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
 }
@@ -335,6 +335,8 @@ internal unsafe partial class Module1
 internal static unsafe class Dm
 {
 	internal const int eNullPtr = 2, eInvalidInput = 3, eInvalidIndex = 5;
+	/// <summary>A constructor run in place: the block becomes an engine object of its class.</summary>
+	internal static T* Made<T>(T* p) where T : unmanaged { RXObject.NativeClass[(IntPtr)p] = typeof(T).Name; return p; }
 	internal static long Iterator<T>(void* owner, bool forward) where T : unmanaged { var it = Module1.NewIterator<T>(owner); var l = new List<object>(Module1.Items(owner)); if (!forward) l.Reverse(); E.State(it)["items"] = l; return (long)it; }
 	internal static int GetColor(void* style, void* c) { if (c == null) return eNullPtr; if (E.Ptr(style, "Color") is var s && s != null) foreach (var k in E.State(s)) E.State(c)[k.Key] = k.Value; return 0; }
 	internal static int SetColor(void* style, void* c) { if (c == null) return eNullPtr; E.Free(E.Ptr(style, "Color")); E.Set(style, "Color", (IntPtr)E.Clone(c)); return Modified(style, 0); }
