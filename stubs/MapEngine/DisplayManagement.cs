@@ -376,12 +376,6 @@ internal static unsafe class Dm
 		Fire(Proj(o), flag, d => f(d, x));
 		return 0;
 	}
-	/// <summary>The engine's commands join the host's command line when the engine loads (the host's loader cannot read this assembly's function-pointer signatures).</summary>
-	[System.Runtime.CompilerServices.ModuleInitializer] internal static void Load()
-	{
-		var cmds = (Dictionary<string, System.Reflection.MethodInfo>)typeof(Autodesk.AutoCAD.Host).GetField("cmds", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static).GetValue(null);
-		foreach (var m in typeof(Dm).GetMethods(System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static)) foreach (CommandMethodAttribute c in m.GetCustomAttributes(typeof(CommandMethodAttribute), false)) cmds[c.GlobalName] = m;
-	}
 	internal static void* Active() { foreach (IntPtr p in SyncProjects()) if (E.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
 	static string Ask(string prompt) => Autodesk.AutoCAD.Host.Ask(prompt)?.Trim() is string s && s != "" ? s : throw new OperationCanceledException();
 	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
@@ -427,4 +421,3 @@ internal static unsafe class Dm
 		Fire(p, 512, d => d.FireStyleAppendedToCategory(new StyleAppendedToCategoryEventArgs((StyleCategory)W(c), (Style)W(s))));
 	}
 }
-namespace System.Runtime.CompilerServices { [AttributeUsage(AttributeTargets.Method)] internal sealed class ModuleInitializerAttribute : Attribute { } }

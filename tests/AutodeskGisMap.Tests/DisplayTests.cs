@@ -15,6 +15,7 @@ using Xunit;
 [Collection("Host")]
 public class DisplayTests
 {
+    static DisplayTests() => Host.Load(typeof(MapApplication).Assembly);
     static ProjectModel Drawing(params string[] files)
     {
         Host.Start(files);
