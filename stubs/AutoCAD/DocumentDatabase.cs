@@ -14,7 +14,7 @@ namespace Autodesk.AutoCAD.ApplicationServices
             get
             {
                 if (m_db != null) return m_db;
-                IntPtr p = Marshal.AllocHGlobal(8);
+                IntPtr p = Marshal.AllocHGlobal(8); Marshal.WriteInt64(p, 0);
                 RXObject.NativeClass[p] = "AcDbDatabase";
                 Application.DocumentManager.DocumentDestroyed += Gone;
                 return m_db = new Database(p, false);

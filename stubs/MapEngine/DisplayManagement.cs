@@ -1,14 +1,14 @@
-// Stand-in for the native GIS engine: display management (maps, styles, elements).
+// Stand-in for the native GIS engine: display management (maps, styles, elements), and its commands at the host command line (DMMAP, DMCURRENT, DMERASE, DMCATEGORY, DMSTYLE).
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
+using System.Collections.Generic;
+using Autodesk.AutoCAD.Runtime;
+using Autodesk.Gis.Map.DisplayManagement;
 
 [StructLayout(LayoutKind.Sequential, Size = 24)] internal unsafe struct AcCmColor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbDatabase { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping
-{
-	public int DeepCloneObjects(NativeObjectIdArray* a0) => default;
-}
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAnnotAlteration { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllDrawOrderItemsIterator { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllItemsIterator { }
@@ -42,22 +42,22 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMEntityStyle
 {
-	internal static int clearColor(AcMapDMEntityStyle* a0) => E.Remove(a0, "Color");
-	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => E.Remove(a0, "LineWeight");
-	internal static int clearLinetype(AcMapDMEntityStyle* a0) => E.Remove(a0, "Linetype");
-	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => E.Remove(a0, "LinetypeScale");
-	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => E.Remove(a0, "PlotstyleName");
+	internal static int clearColor(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Color"));
+	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "LineWeight"));
+	internal static int clearLinetype(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Linetype"));
+	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "LinetypeScale"));
+	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "PlotstyleName"));
 	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Color");
 	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LineWeight");
 	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Linetype");
 	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LinetypeScale");
 	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "PlotstyleName");
-	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
-	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => E.Set(a0, "LinetypeScale", a1);
+	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, E.Set(a0, "LineWeight", a1));
+	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => a1 <= 0 ? Dm.eInvalidInput : Dm.Modified(a0, E.Set(a0, "LinetypeScale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureDataSourceDescriptor
 {
-	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => default;
+	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => Dm.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGisDataSourceDescriptor { }
@@ -66,7 +66,7 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGroup
 {
 	public bool HasChildrenInSpecifiedVisibleState(bool a0, double a1) => default;
-	public int NewIterator(bool a0, bool a1) => default;
+	public long NewIterator(bool a0, bool a1) { fixed (void* p = &this) return Dm.Iterator<AcMapDMAllItemsIterator>(p, a0); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMItem
 {
@@ -77,53 +77,89 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerDataSourceDescriptor
 {
-	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => default;
+	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => Dm.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLegend { }
+/// <summary>A display map: its scale thresholds (ascending), current scale, per-scale link and linetype settings, draw-order state; changes fire its reactors.</summary>
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMap
 {
-	public void ActivateDrawOrder() { }
-	public int GetReverseEnumerator(bool a0, bool a1) => default;
-	public int addScaleThreshold(double a0, double a1) => default;
-	public int copyScaleThreshold(double a0, double a1) => default;
-	public double currentScaleThreshold() => default;
-	public bool drawOrderFixingSuspended() => default;
-	public double getCurrentScale() { fixed (void* p = &this) return E.Get<double>(p, "CurrentScale"); }
-	public int getDrawOrderMode() { fixed (void* p = &this) return E.Get<int>(p, "DrawOrderMode"); }
-	public double getLinetypeScale(double a0) => default;
-	public char* getTableStyle() { fixed (void* p = &this) return E.Str(p, "TableStyle"); }
-	public double getThresholdFor(double a0) => default;
-	public bool getThumbnailFraming() { fixed (void* p = &this) return E.Get<bool>(p, "ThumbnailFraming"); }
-	public bool isDrawOrderDefined() { fixed (void* p = &this) return E.Get<bool>(p, "DrawOrderDefined"); }
-	public bool isLinkToFileEnabled(double a0) => default;
-	public bool isStylized() { fixed (void* p = &this) return E.Get<bool>(p, "Stylized"); }
-	public int modifyScaleThreshold(double a0, double a1) => default;
-	public int removeScaleThreshold(double a0) => default;
-	public int removeScaleThreshold(ulong a0) => default;
-	public int requery() => default;
-	public int resumeFixingDrawOrder(bool a0) => default;
+	void* P { get { fixed (void* p = &this) return p; } }
+	List<object> T => Dm.L(P, "Scales");
+	public void ActivateDrawOrder() => E.Set(P, "DrawOrderDefined", true);
+	public long GetReverseEnumerator(bool a0, bool a1) => Dm.Iterator<AcMapDMAllDrawOrderItemsIterator>(P, false);
+	internal static int DeepCloneObjects(AcDbIdMapping* a0, NativeObjectIdArray* a1)
+	{
+		if (a0 == null || a1 == null) return Dm.eNullPtr;
+		foreach (var o in Module1.Items(a1)) Module1.Items(a0).Add(new System.Collections.DictionaryEntry(o, (IntPtr)E.Clone((void*)(IntPtr)Convert.ToInt64(o))));
+		return 0;
+	}
+	public int addScaleThreshold(double a0, double a1) => Add(a0, false);
+	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : Dm.eInvalidInput;
+	int Add(double s, bool copy)
+	{
+		if (s <= 0 || T.Contains(s)) return Dm.eInvalidInput;
+		T.Add(s); T.Sort();
+		var p = P; Dm.MapFire(p, 1 << 4, m => m.FireScaleAdded(new ScaleAddedEventArgs(s, copy)));
+		return 0;
+	}
+	public double currentScaleThreshold() => getThresholdFor(getCurrentScale());
+	public bool drawOrderFixingSuspended() => E.Get<int>(P, "Suspended") > 0;
+	public double getCurrentScale() => E.Get<double>(P, "CurrentScale");
+	public int getDrawOrderMode() => E.Get<int>(P, "DrawOrderMode");
+	public double getLinetypeScale(double a0) => E.Get<double>(P, "Ltscale@" + getThresholdFor(a0));
+	public char* getTableStyle() => E.Str(P, "TableStyle");
+	public double getThresholdFor(double a0) { double r = 0; foreach (double t in T) if (t <= a0) r = t; return r; }
+	public bool getThumbnailFraming() => E.Get<bool>(P, "ThumbnailFraming");
+	public bool isDrawOrderDefined() => E.Get<bool>(P, "DrawOrderDefined");
+	public bool isLinkToFileEnabled(double a0) => E.Get<bool>(P, "Link@" + getThresholdFor(a0));
+	public bool isStylized() => E.Get<bool>(P, "Stylized");
+	public int modifyScaleThreshold(double a0, double a1)
+	{
+		int i = T.IndexOf(a0);
+		if (i < 0 || a1 <= 0 || T.Contains(a1)) return Dm.eInvalidInput;
+		T[i] = a1; T.Sort();
+		var p = P; Dm.MapFire(p, 1 << 6, m => m.FireScaleModified(new ScaleModifiedEventArgs(a1, a0)));
+		return 0;
+	}
+	public int removeScaleThreshold(double a0) => T.IndexOf(a0) is int i && i >= 0 ? removeScaleThreshold((ulong)i) : Dm.eInvalidInput;
+	public int removeScaleThreshold(ulong a0)
+	{
+		if (a0 >= (ulong)T.Count) return Dm.eInvalidIndex;
+		var s = (double)T[(int)a0]; T.RemoveAt((int)a0);
+		var p = P; Dm.MapFire(p, 1 << 5, m => m.FireScaleErased(new ScaleErasedEventArgs(s)));
+		return 0;
+	}
+	public int requery()
+	{
+		var p = P; var w = (Map)Dm.W(p);
+		Dm.MapFire(p, 1 << 16, m => m.FireUpdateStylizationBegin(new UpdateStylizationBeginEventArgs(w)));
+		E.Set(p, "Stylized", true);
+		Dm.MapFire(p, 1 << 18, m => m.FireUpdateStylizationEnd(new UpdateStylizationEndEventArgs(w)));
+		return 0;
+	}
+	public int resumeFixingDrawOrder(bool a0) { int n = Math.Max(0, E.Get<int>(P, "Suspended") - 1); E.Set(P, "Suspended", n); return n; }
 	public int save(void* a0, int a1) => default;
-	public int scaleThresholdCount() => default;
-	public int setCurrentScale(double a0, bool a1) => default;
-	public int setCurrentScaleThresholdIndex(ulong a0) { fixed (void* p = &this) return E.Set(p, "CurrentScaleThresholdIndex", a0); }
-	public void setDrawOrderMode(int a0) { fixed (void* p = &this) E.Set(p, "DrawOrderMode", a0); }
-	public int setLinetypeScale(double a0, double a1) => default;
-	public int setLinkToFileEnabled(bool a0, double a1) => default;
-	public int setThumbnailDimensions(double a0, double a1) => default;
-	public void setThumbnailFraming(bool a0) { fixed (void* p = &this) E.Set(p, "ThumbnailFraming", a0); }
-	public int suspendFixingDrawOrder() => default;
+	public int scaleThresholdCount() => T.Count;
+	public int setCurrentScale(double a0, bool a1) => Dm.SetScale(P, a0);
+	public int setCurrentScaleThresholdIndex(ulong a0) => a0 < (ulong)T.Count ? Dm.SetScale(P, (double)T[(int)a0]) : Dm.eInvalidIndex;
+	public void setDrawOrderMode(int a0) => E.Set(P, "DrawOrderMode", a0);
+	public int setLinetypeScale(double a0, double a1) => a0 > 0 ? E.Set(P, "Ltscale@" + getThresholdFor(a1), a0) : Dm.eInvalidInput;
+	public int setLinkToFileEnabled(bool a0, double a1) => E.Set(P, "Link@" + getThresholdFor(a1), a0);
+	public int setThumbnailDimensions(double a0, double a1) => a0 > 0 && a1 > 0 ? E.Set(P, "Thumbnail", new[] { a0, a1 }) : Dm.eInvalidInput;
+	public void setThumbnailFraming(bool a0) => E.Set(P, "ThumbnailFraming", a0);
+	public int suspendFixingDrawOrder() { int n = E.Get<int>(P, "Suspended") + 1; E.Set(P, "Suspended", n); return n; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapIterator { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapManager { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapReactor
 {
-	internal enum AcAcMapDMMapReactor0 { DMMAP_REACTOR_CURRENTSCALE_MODIFIED_CB_MASK, DMMAP_REACTOR_ITEM_APPENDED_CB_MASK, DMMAP_REACTOR_ITEM_ERASED_CB_MASK, DMMAP_REACTOR_ITEM_MODIFIED_CB_MASK, DMMAP_REACTOR_SCALE_ADDED_CB_MASK, DMMAP_REACTOR_SCALE_ERASED_CB_MASK, DMMAP_REACTOR_SCALE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLE_APPENDED_CB_MASK, DMMAP_REACTOR_STYLE_ERASED_CB_MASK, DMMAP_REACTOR_STYLE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_APPENDED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_ERASED_CB_MASK, DMMAP_REACTOR_STYLE_REFERENCE_MODIFIED_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_BEGIN_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_CANCEL_CB_MASK, DMMAP_REACTOR_STYLIZATION_DISMISS_END_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_BEGIN_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_CANCEL_CB_MASK, DMMAP_REACTOR_STYLIZATION_UPDATE_END_CB_MASK }
+	internal enum AcAcMapDMMapReactor0 { DMMAP_REACTOR_ITEM_APPENDED_CB_MASK = 1 << 0, DMMAP_REACTOR_ITEM_ERASED_CB_MASK = 1 << 1, DMMAP_REACTOR_ITEM_MODIFIED_CB_MASK = 1 << 2, DMMAP_REACTOR_CURRENTSCALE_MODIFIED_CB_MASK = 1 << 3, DMMAP_REACTOR_SCALE_ADDED_CB_MASK = 1 << 4, DMMAP_REACTOR_SCALE_ERASED_CB_MASK = 1 << 5, DMMAP_REACTOR_SCALE_MODIFIED_CB_MASK = 1 << 6, DMMAP_REACTOR_STYLE_APPENDED_CB_MASK = 1 << 7, DMMAP_REACTOR_STYLE_ERASED_CB_MASK = 1 << 8, DMMAP_REACTOR_STYLE_MODIFIED_CB_MASK = 1 << 9, DMMAP_REACTOR_STYLE_REFERENCE_APPENDED_CB_MASK = 1 << 10, DMMAP_REACTOR_STYLE_REFERENCE_ERASED_CB_MASK = 1 << 11, DMMAP_REACTOR_STYLE_REFERENCE_MODIFIED_CB_MASK = 1 << 12, DMMAP_REACTOR_STYLIZATION_DISMISS_BEGIN_CB_MASK = 1 << 13, DMMAP_REACTOR_STYLIZATION_DISMISS_CANCEL_CB_MASK = 1 << 14, DMMAP_REACTOR_STYLIZATION_DISMISS_END_CB_MASK = 1 << 15, DMMAP_REACTOR_STYLIZATION_UPDATE_BEGIN_CB_MASK = 1 << 16, DMMAP_REACTOR_STYLIZATION_UPDATE_CANCEL_CB_MASK = 1 << 17, DMMAP_REACTOR_STYLIZATION_UPDATE_END_CB_MASK = 1 << 18 }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterDataSourceDescriptor
 {
-	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => default;
+	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => E.New<AcMapDMRasterDataSourceDescriptor>();
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
@@ -144,14 +180,14 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEAnnotationStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
-	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => default;
+	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
 	internal static bool isSymbolStyle(AcMapDMSEAnnotationStyle* a0) => E.Get<bool>(a0, "SymbolStyle");
 	internal static bool layerIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool lineWeightIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool linetypeIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
-	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => E.Set(a0, "Color", (IntPtr)a1);
+	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
 	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
 	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
 	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Scale", a1);
@@ -159,18 +195,18 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEHatchStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEHatchStyle* a0) => default;
-	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => default;
+	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
 	internal static bool layerIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEHatchStyle* a0) => default;
-	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => E.Set(a0, "Color", (IntPtr)a1);
+	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
 	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
 	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Scale", a1);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSETextStyle
 {
 	internal static bool colorIsExpression(AcMapDMSETextStyle* a0) => default;
-	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => default;
+	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
 	internal static bool heightIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool justificationIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool layerIsExpression(AcMapDMSETextStyle* a0) => default;
@@ -183,10 +219,10 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyle
 {
-	public long DecrementRef() => default;
+	public long DecrementRef() { fixed (void* p = &this) { long n = Math.Max(0, E.Get<long>(p, "Refs") - 1); E.Set(p, "Refs", n); return n; } }
 	public AcMapProject* GetProject() { fixed (void* p = &this) return (AcMapProject*)E.Ptr(p, "Project"); }
-	public long IncrementRef() => default;
-	public bool IsMultiplyReferenced() { fixed (void* p = &this) return E.Get<bool>(p, "MultiplyReferenced"); }
+	public long IncrementRef() { fixed (void* p = &this) { long n = E.Get<long>(p, "Refs") + 1; E.Set(p, "Refs", n); return n; } }
+	public bool IsMultiplyReferenced() { fixed (void* p = &this) return E.Get<long>(p, "Refs") > 1; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleCategory { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleLibrary { }
@@ -245,16 +281,16 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElementDataSourceDescriptor
 {
-	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => default;
+	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => Dm.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDisplayManager
 {
-	internal static uint getStatus() => default;
-	internal static bool hasDMData(AcMapProject* a0) => E.Get<bool>(a0, "DMData");
-	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) { }
-	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { }
+	internal static uint getStatus() => Dm.Writing > 0 ? 1u : 0u;
+	internal static bool hasDMData(AcMapProject* a0) => Dm.L(a0, "dm:maps").Count > 0 || E.Ptr(a0, "dm:lib") is var l && l != null && Module1.Items(l).Count > 0;
+	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) => Dm.Writing++;
+	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { if (Dm.Writing > 0) Dm.Writing--; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapHatchAlteration { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapProject { }
@@ -272,15 +308,15 @@ using System.Runtime.InteropServices;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleCategory
 {
-	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => default;
-	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => default;
-	internal static ushort styleCount(AcMapDMStyleCategory* a0) => default;
+	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => Dm.Move(a0, a1, a2, 256, d => d.FireCategoryModified(new CategoryModifiedEventArgs((StyleCategory)Dm.W(a0))));
+	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => Dm.RemoveAt(a0, a1, 1024, (d, s) => d.FireStyleUnappended(new StyleUnappendedEventArgs((Style)s, true)));
+	internal static ushort styleCount(AcMapDMStyleCategory* a0) => (ushort)Module1.Items(a0).Count;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleLibrary
 {
-	internal static ushort categoryCount(AcMapDMStyleLibrary* a0) => default;
-	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => default;
-	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => default;
+	internal static ushort categoryCount(AcMapDMStyleLibrary* a0) => (ushort)Module1.Items(a0).Count;
+	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => Dm.Move(a0, a1, a2, 0, null);
+	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => Dm.RemoveAt(a0, a1, 128, (d, c) => d.FireCategoryUnappended(new CategoryUnappendedEventArgs((StyleLibrary)Dm.W(a0), (StyleCategory)c, true)));
 }
 namespace AcDb
 {
@@ -288,9 +324,100 @@ namespace AcDb
 }
 internal unsafe partial class Module1
 {
-	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => default;
-	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => default;
-	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => default;
+	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => Dm.Made(a0);
+	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => Dm.Made(a0);
+	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => Dm.Made(a0);
 	internal static void lvh(AcMapDMThematicTableRow* a0) { }
 	internal static void nwd(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
+}
+
+/// <summary>Each project's display-management data (maps, current map, style library of categories of styles), the engine commands that change it, and the project reactor callbacks the changes fire.</summary>
+internal static unsafe class Dm
+{
+	internal const int eNullPtr = 2, eInvalidInput = 3, eInvalidIndex = 5;
+	/// <summary>A constructor run in place: the block becomes an engine object of its class.</summary>
+	internal static T* Made<T>(T* p) where T : unmanaged { RXObject.NativeClass[(IntPtr)p] = typeof(T).Name; return p; }
+	internal static long Iterator<T>(void* owner, bool forward) where T : unmanaged { var it = Module1.NewIterator<T>(owner); var l = new List<object>(Module1.Items(owner)); if (!forward) l.Reverse(); E.State(it)["items"] = l; return (long)it; }
+	internal static int GetColor(void* style, void* c) { if (c == null) return eNullPtr; if (E.Ptr(style, "Color") is var s && s != null) foreach (var k in E.State(s)) E.State(c)[k.Key] = k.Value; return 0; }
+	internal static int SetColor(void* style, void* c) { if (c == null) return eNullPtr; E.Free(E.Ptr(style, "Color")); E.Set(style, "Color", (IntPtr)E.Clone(c)); return Modified(style, 0); }
+	internal static Autodesk.AutoCAD.Colors.Color NewColor() => (Autodesk.AutoCAD.Colors.Color)DisposableWrapper.Create(typeof(Autodesk.AutoCAD.Colors.Color), (IntPtr)E.New<AcCmColor>(), true);
+	internal static int Writing;
+	internal static List<object> L(void* p, string key) { var l = E.Get<List<object>>(p, key); if (l == null) E.Set(p, key, l = new List<object>()); return l; }
+	internal static void* Lib(void* p) { var l = E.Ptr(p, "dm:lib"); if (l == null) { l = New<AcMapDMStyleLibrary>(p, null); E.Set(p, "dm:lib", (IntPtr)l); } return l; }
+	static T* New<T>(void* p, string name) where T : unmanaged => (T*)New(p, name, typeof(T).Name);
+	static void* New(void* p, string name, string cls) { var o = E.New(8, cls); E.Set(o, "Project", (IntPtr)p); E.Set(o, "MapProject", (IntPtr)p); E.Set(o, "Name", name); return o; }
+	internal static object W(void* o) => Module1.Wrap((IntPtr)o);
+	static void* Proj(void* o) => E.Ptr(o, "Project");
+	internal static void Fire(void* proj, long flag, Action<DisplayManager> f) => Session.Fire(flag == 4096 ? "ScaleChangeReactor" : "ConcreteProjectReactor", flag, o => { if (o is DisplayManager d && d.Project?.UnmanagedObject == (IntPtr)proj) f(d); });
+	internal static int Modified(void* style, int r) { Fire(Proj(style), 2048, d => d.FireStyleModified(new StyleModifiedEventArgs((Style)W(style)))); return r; }
+	internal static int SetScale(void* map, double s)
+	{
+		if (s <= 0) return eInvalidInput;
+		double old = E.Get<double>(map, "CurrentScale");
+		E.Set(map, "CurrentScale", s);
+		Fire(Proj(map), 4096, d => d.FireScaleChanged(new ScaleChangedEventArgs()));
+		MapFire(map, 1 << 3, m => m.FireCurrentScaleModified(new CurrentScaleModifiedEventArgs((Map)W(map), old, s)));
+		return 0;
+	}
+	internal static void MapFire(void* map, long flag, Action<CMgdDMMapEventImpl> f) => Session.Fire("CDMMapReactorImpl", flag, o => { if (o is CMgdDMMapEventImpl m && m.Native == map) f(m); });
+	internal static int Move(void* o, int a, int b, long flag, Action<DisplayManager> f)
+	{
+		var l = Module1.Items(o);
+		if (a >= l.Count || b >= l.Count) return eInvalidIndex;
+		var x = l[a]; l.RemoveAt(a); l.Insert(b, x);
+		if (f != null) Fire(Proj(o), flag, f);
+		return 0;
+	}
+	internal static int RemoveAt(void* o, int i, long flag, Action<DisplayManager, object> f)
+	{
+		var l = Module1.Items(o);
+		if (i >= l.Count) return eInvalidIndex;
+		var x = W((void*)(IntPtr)l[i]); l.RemoveAt(i);
+		Fire(Proj(o), flag, d => f(d, x));
+		return 0;
+	}
+	internal static void* Active() { foreach (IntPtr p in SyncProjects()) if (E.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
+	static string Ask(string prompt) => Autodesk.AutoCAD.Host.Ask(prompt)?.Trim() is string s && s != "" ? s : throw new OperationCanceledException();
+	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
+	[CommandMethod("DMMAP")] static void AddMap()
+	{
+		var p = Active(); var n = Ask("New map name: "); var l = L(p, "dm:maps");
+		foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), n, StringComparison.OrdinalIgnoreCase)) throw new ArgumentException("Map exists: " + n);
+		var m = New<AcMapDMMap>(p, n); l.Add((IntPtr)m);
+		Fire(p, 1, d => d.FireMapAppended(new MapAppendedEventArgs((Map)W(m))));
+	}
+	[CommandMethod("DMCURRENT")] static void SetCurrent()
+	{
+		var p = Active(); var m = Find(L(p, "dm:maps"), Ask("Map name: "));
+		Fire(p, 4, d => d.FireMapSetCurrentBegin(new MapSetCurrentBeginEventArgs((Map)W(m))));
+		if (Writing > 0) { Fire(p, 16, d => d.FireMapSetCurrentFails(new MapSetCurrentFailsEventArgs((Map)W(m)))); return; }
+		E.Set(p, "dm:current", (IntPtr)m);
+		Fire(p, 8, d => d.FireMapSetCurrentEnd(new MapSetCurrentEndEventArgs((Map)W(m))));
+	}
+	[CommandMethod("DMERASE")] static void EraseMap()
+	{
+		var p = Active(); var l = L(p, "dm:maps"); var m = Find(l, Ask("Map name: "));
+		l.Remove((IntPtr)m);
+		if (E.Ptr(p, "dm:current") == m) E.Remove(p, "dm:current");
+		Fire(p, 2, d => d.FireMapUnappended(new MapUnappendedEventArgs((Map)W(m), true)));
+		Fire(p, 32, d => d.FireMapGoodBye(new MapGoodByeEventArgs((Map)W(m))));
+		E.Free(m);
+	}
+	[CommandMethod("DMCATEGORY")] static void AddCategory()
+	{
+		var p = Active(); var lib = Lib(p); var c = New<AcMapDMStyleCategory>(p, Ask("New category name: "));
+		Module1.Items(lib).Add((IntPtr)c);
+		Fire(p, 64, d => d.FireCategoryAppended(new CategoryAppendedEventArgs((StyleLibrary)W(lib), (StyleCategory)W(c))));
+	}
+	[CommandMethod("DMSTYLE")] static void AddStyle()
+	{
+		var p = Active(); var a = Ask("Category, new style name [and kind: Entity, Raster, Default, Annotation, Hatch, Text]: ").Split((char[])null, StringSplitOptions.RemoveEmptyEntries);
+		var c = Find(Module1.Items(Lib(p)), a[0]);
+		var k = a.Length > 2 ? char.ToUpper(a[2][0]) + a[2].Substring(1).ToLower() : "Entity";
+		var cls = (k == "Annotation" || k == "Hatch" || k == "Text" ? "AcMapDMSE" : "AcMapDM") + k + "Style";
+		if (a.Length < 2 || RXObject.WrapperType(cls) == null) throw new ArgumentException("Style name or kind");
+		var s = New(p, a[1], cls);
+		Module1.Items(c).Add((IntPtr)s);
+		Fire(p, 512, d => d.FireStyleAppendedToCategory(new StyleAppendedToCategoryEventArgs((StyleCategory)W(c), (Style)W(s))));
+	}
 }

@@ -2,6 +2,9 @@ using System;
 using Autodesk.Gis.Map;
 using Xunit;
 
+// The engine stand-in's state table is shared by every test: none run in parallel.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 public class InteropTests
 {
     static void Throws<T>(Action<int> check, Func<T, int> code, params int[] codes) where T : Exception
