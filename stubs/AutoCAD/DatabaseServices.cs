@@ -2,6 +2,7 @@
 using System;
 using System.Collections;
 using System.Collections.Generic;
+using System.Runtime.InteropServices;
 using Autodesk.AutoCAD.Runtime;
 
 namespace Autodesk.AutoCAD.DatabaseServices
@@ -104,7 +105,13 @@ namespace Autodesk.AutoCAD.DatabaseServices
     }
 
     [Wrapper("AcDbIdMapping")]
-    public sealed class IdMapping : DisposableWrapper { public IdMapping() { } internal IdMapping(IntPtr p, bool a) : base(p, a) { } }
+    public sealed class IdMapping : DisposableWrapper
+    {
+        /// <summary>Owns a new native mapping block, which the engine fills with the pairs of the objects it clones.</summary>
+        public IdMapping() : base(Block(), true) { }
+        internal IdMapping(IntPtr p, bool a) : base(p, a) { }
+        static IntPtr Block() { IntPtr p = Marshal.AllocHGlobal(8); Marshal.WriteInt64(p, 0); RXObject.NativeClass[p] = "AcDbIdMapping"; return p; }
+    }
 
     public sealed class ResultBuffer : DisposableWrapper { internal ResultBuffer(IntPtr p, bool a) : base(p, a) { } }
 

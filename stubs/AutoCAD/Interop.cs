@@ -166,7 +166,7 @@ namespace Autodesk.AutoCAD.Interop.Common
     {
         internal readonly AcadDocument Doc; internal AcadAcCmColor C = new AcadAcCmColor();
         internal AcadObject(AcadDocument d, string objectName) { Doc = d; ObjectName = objectName; Handle = (d.NextHandle++).ToString("X"); }
-        public string Handle { get; }
+        public string Handle { get; private protected set; }
         public string ObjectName { get; }
         public ACAD_COLOR color { get => (ACAD_COLOR)C.ColorIndex; set => C.ColorIndex = (AcColor)value; }
         public AcadAcCmColor TrueColor { get => C.Copy(); set => C = value.Copy(); }
@@ -203,6 +203,8 @@ namespace Autodesk.AutoCAD.Interop.Common
         internal AcadEntity(AcadDocument d, string objectName) : base(d, objectName) { C.ColorIndex = AcColor.acByLayer; }
         public string Layer { get => layer; set => layer = (Doc.Layers.Find(value) ?? throw new COMException("Key not found")).Name; }
         public void Delete() => Doc.ModelSpace.L.Remove(this);
+        /// <summary>A copy of the entity in the same place of its drawing's model space, with a handle of its own.</summary>
+        public AcadEntity Copy() { var e = (AcadEntity)MemberwiseClone(); e.Handle = (Doc.NextHandle++).ToString("X"); e.C = C.Copy(); return Doc.ModelSpace.Add(e); }
         public void Update() { }
         internal virtual double[] Pts => new double[0];
         internal virtual string Info => "";

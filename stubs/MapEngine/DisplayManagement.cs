@@ -3,12 +3,29 @@ using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Collections.Generic;
+using System.Linq;
+using Autodesk.AutoCAD.DatabaseServices;
 using Autodesk.AutoCAD.Runtime;
 using Autodesk.Gis.Map.DisplayManagement;
 
 [StructLayout(LayoutKind.Sequential, Size = 24)] internal unsafe struct AcCmColor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbDatabase { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping { }
+/// <summary>An id mapping: the pairs (source id, id of the clone) of the objects cloned through it.</summary>
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbIdMapping
+{
+	/// <summary>Copies each drawing object of the array into its drawing; an id that stands for none is the engine's invalid input.</summary>
+	public int DeepCloneObjects(NativeObjectIdArray* a0)
+	{
+		fixed (void* p = &this)
+		{
+			if (p == null || a0 == null) return Dm.eNullPtr;
+			var ids = EntityIds.Ids((IntPtr)a0);
+			if (ids.Any(i => EntityIds.Entity(i) == null)) return Dm.eInvalidInput;
+			foreach (var i in ids) Module1.Items(p).Add(new System.Collections.DictionaryEntry(i, EntityIds.IdOf(EntityIds.Entity(i).Copy())));
+			return 0;
+		}
+	}
+}
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAnnotAlteration { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllDrawOrderItemsIterator { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMAllItemsIterator { }
@@ -20,10 +37,10 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDefaultStyle
 {
-	public int ClearFade() { fixed (void* p = &this) return E.Remove(p, "Fade"); }
+	public int ClearFade() { fixed (void* p = &this) return Dm.Modified(p, E.Remove(p, "Fade")); }
 	public AcMapDMDefaultStyle.DefaultStyleType GetStyleType() { fixed (void* p = &this) return E.Get<AcMapDMDefaultStyle.DefaultStyleType>(p, "StyleType"); }
 	public bool IsFadeCleared() { fixed (void* p = &this) return !E.Has(p, "Fade"); }
-	public int SetFade(byte a0) { fixed (void* p = &this) return E.Set(p, "Fade", a0); }
+	public int SetFade(byte a0) { fixed (void* p = &this) return Dm.Modified(p, E.Set(p, "Fade", a0)); }
 	public int SetStyleType(AcMapDMDefaultStyle.DefaultStyleType a0) { fixed (void* p = &this) return E.Set(p, "StyleType", a0); }
 	internal enum DefaultStyleType {  }
 }
@@ -88,12 +105,6 @@ using Autodesk.Gis.Map.DisplayManagement;
 	List<object> T => Dm.L(P, "Scales");
 	public void ActivateDrawOrder() => E.Set(P, "DrawOrderDefined", true);
 	public long GetReverseEnumerator(bool a0, bool a1) => Dm.Iterator<AcMapDMAllDrawOrderItemsIterator>(P, false);
-	internal static int DeepCloneObjects(AcDbIdMapping* a0, NativeObjectIdArray* a1)
-	{
-		if (a0 == null || a1 == null) return Dm.eNullPtr;
-		foreach (var o in Module1.Items(a1)) Module1.Items(a0).Add(new System.Collections.DictionaryEntry(o, (IntPtr)E.Clone((void*)(IntPtr)Convert.ToInt64(o))));
-		return 0;
-	}
 	public int addScaleThreshold(double a0, double a1) => Add(a0, false);
 	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : Dm.eInvalidInput;
 	int Add(double s, bool copy)
@@ -164,18 +175,18 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
 {
-	internal static int clearBrightness(AcMapDMRasterStyle* a0) => E.Remove(a0, "Brightness");
-	internal static int clearContrast(AcMapDMRasterStyle* a0) => E.Remove(a0, "Contrast");
-	internal static int clearFade(AcMapDMRasterStyle* a0) => E.Remove(a0, "Fade");
-	internal static int clearTransparency(AcMapDMRasterStyle* a0) => E.Remove(a0, "Transparency");
+	internal static int clearBrightness(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Brightness"));
+	internal static int clearContrast(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Contrast"));
+	internal static int clearFade(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Fade"));
+	internal static int clearTransparency(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Transparency"));
 	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Brightness");
 	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Contrast");
 	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Fade");
 	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Transparency");
-	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Brightness", a1);
-	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Contrast", a1);
-	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => E.Set(a0, "Fade", a1);
-	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => E.Set(a0, "Transparency", a1);
+	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, E.Set(a0, "Brightness", a1));
+	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, E.Set(a0, "Contrast", a1));
+	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, E.Set(a0, "Fade", a1));
+	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => Dm.Modified(a0, E.Set(a0, "Transparency", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEAnnotationStyle
 {
@@ -188,9 +199,9 @@ using Autodesk.Gis.Map.DisplayManagement;
 	internal static bool rotationIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
-	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => E.Set(a0, "LineWeight", a1);
-	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
-	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => E.Set(a0, "Scale", a1);
+	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, E.Set(a0, "LineWeight", a1));
+	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Rotation", a1));
+	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Scale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEHatchStyle
 {
@@ -200,8 +211,8 @@ using Autodesk.Gis.Map.DisplayManagement;
 	internal static bool rotationIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
-	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
-	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => E.Set(a0, "Scale", a1);
+	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Rotation", a1));
+	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Scale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSETextStyle
 {
@@ -211,9 +222,9 @@ using Autodesk.Gis.Map.DisplayManagement;
 	internal static bool justificationIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool layerIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSETextStyle* a0) => default;
-	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => E.Set(a0, "Height", a1);
-	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => E.Set(a0, "Justification", a1);
-	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => E.Set(a0, "Rotation", a1);
+	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Height", a1));
+	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => Dm.Modified(a0, E.Set(a0, "Justification", a1));
+	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Rotation", a1));
 	internal static bool styleIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal enum Justification {  }
 }

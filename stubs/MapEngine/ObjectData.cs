@@ -20,8 +20,8 @@ internal unsafe partial class Module1
 		l.Insert(position < 0 || position > l.Count ? l.Count : position, (IntPtr)c);
 		return 0;
 	}
-	internal static void nch(AcMapODTableRecord* a0) { }
+	internal static void nch(AcMapODTableRecord* a0) => E.State(a0).Clear();
 	internal static int nci(AcMapODTableRecord* a0) => default;
-	internal static AcMapProject* ncj(AcMapODTableRecord* a0) => default;
-	internal static void nck(AcMapODTableRecord* a0, AcMapProject* a1) { }
+	internal static AcMapProject* ncj(AcMapODTableRecord* a0) => (AcMapProject*)E.Ptr(a0, "Project");
+	internal static void nck(AcMapODTableRecord* a0, AcMapProject* a1) => E.Set(a0, "Project", (IntPtr)a1);
 }

@@ -236,20 +236,23 @@ public class DisplayTests
     }
 
     [Fact]
-    public void StylesComeAsTheirKindAndKeepTheirProjectColourAndReferences()
+    public void StylesComeAsTheirKindKeepTheirProjectColourAndReferencesAndReportEachChange()
     {
         var p = Drawing();
         var dm = DisplayManager.Create(p);
-        var styles = new List<Style>(); int modified = 0;
+        var styles = new List<Style>(); var modified = new List<IntPtr>();
         dm.StyleAppendedToCategory += (s, e) => styles.Add(e.Style);
-        dm.StyleModified += (s, e) => modified++;
+        dm.StyleModified += (s, e) => modified.Add(e.Style.UnmanagedObject);
         Host.Type("DMCATEGORY Areas");
         Host.Type("DMSTYLE Areas Fill hatch");
         Host.Type("DMSTYLE Areas Label Text");
         Host.Type("DMSTYLE Areas Odd Shape");
+        Host.Type("DMSTYLE Areas Plain Default");
+        Host.Type("DMSTYLE Areas Photo Raster");
+        Host.Type("DMSTYLE Areas Tag Annotation");
         var hatch = Assert.IsType<StylizationEntityHatchStyle>(styles[0]);
         Assert.IsType<StylizationEntityTextStyle>(styles[1]);
-        Assert.Equal(2, styles.Count);
+        Assert.Equal(5, styles.Count);
         hatch.Color = hatch.Color;
         Assert.Throws<InvalidOperationException>(() => hatch.Color = new Autodesk.AutoCAD.Colors.Color());
         Assert.Same(p, hatch.Project);
@@ -257,6 +260,28 @@ public class DisplayTests
         Assert.False(hatch.IsMultiplyReferenced());
         hatch.IncrementRef();
         Assert.True(hatch.IsMultiplyReferenced());
-        Assert.Equal(1, modified);
+        hatch.Scale = 2;
+        ((StylizationEntityTextStyle)styles[1]).Height = 2.5;
+        ((DefaultStyle)styles[2]).ClearFade();
+        ((RasterStyle)styles[3]).Brightness = 40;
+        ((StylizationEntityAnnotationStyle)styles[4]).Rotation = 90;
+        Assert.Equal(new[] { 0, 0, 1, 2, 3, 4 }.Select(i => styles[i].UnmanagedObject), modified);
+    }
+
+    [Fact]
+    public void DeepCloneObjectsCopiesTheDrawingsEntitiesAndFailsOnANullArray()
+    {
+        Drawing();
+        var ms = Host.ActiveDocument.ModelSpace;
+        var ids = new ObjectIdCollection(new[] { EntityIds.IdOf(ms.AddPoint(new double[3])), EntityIds.IdOf(ms.AddLightWeightPolyline(new double[] { 0, 0, 5, 5 })) });
+        int n = ms.Count;
+        var mapping = new IdMapping();
+        Map.DeepCloneObjects(ref mapping, ids);
+        Assert.Equal(n + 2, ms.Count);
+        Assert.IsType<AcadLWPolyline>(ms.Item(n + 1));
+        ids.Add(new ObjectId((IntPtr)(-1)));
+        Assert.Equal("ErrorStatus 3", Assert.Throws<InvalidOperationException>(() => Map.DeepCloneObjects(ref mapping, ids)).Message);
+        ids.Dispose();
+        Assert.Equal("ErrorStatus 2", Assert.Throws<InvalidOperationException>(() => Map.DeepCloneObjects(ref mapping, ids)).Message);
     }
 }

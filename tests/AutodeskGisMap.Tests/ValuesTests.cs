@@ -32,6 +32,18 @@ public class ValuesTests
     }
 
     [Fact]
+    public void AnObjectDataRecordKeepsItsProjectUntilInit()
+    {
+        var p = QueryTests.Project();
+        var r = Autodesk.Gis.Map.ObjectData.Record.Create();
+        r.Project = p;
+        Assert.Same(p, r.Project);
+        Assert.Same(p, r.Clone().Project);
+        r.Init();
+        Assert.Null(r.Project);
+    }
+
+    [Fact]
     public void ValuesReadBackByKind()
     {
         var i = new MapValue(100000);

@@ -900,7 +900,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
 			AcDbIdMapping* impObj2 = (AcDbIdMapping*)mapping.UnmanagedObject.ToPointer();
 			// The clone runs through the id mapping's native object, which receives the cloned id
 			// pairs.
-			Interop.Check(AcMapDMMap.DeepCloneObjects(impObj2, impObj));
+			Interop.Check(impObj2->DeepCloneObjects(impObj));
 		}
 		internal sealed partial class DrawOrderEnumerator : DisposableWrapper, IEnumerator
 		{

@@ -38,8 +38,8 @@ namespace Autodesk.Gis.Map.ObjectData
 	}
 	public sealed unsafe partial class Record
 	{
-		public Record() : base((IntPtr)Module1.NewObject<AcMapODTableRecord>(), true) { }
-		public Record(Record other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
+		Record() : base((IntPtr)Module1.NewObject<AcMapODTableRecord>(), true) { }
+		Record(Record other) : base((IntPtr)Module1.CopyObject(other.GetImpObj()), true) { }
 	}
 	public sealed unsafe partial class Records
 	{
