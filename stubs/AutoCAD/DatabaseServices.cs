@@ -2,7 +2,6 @@
 using System;
 using System.Collections;
 using System.Collections.Generic;
-using System.Runtime.InteropServices;
 using Autodesk.AutoCAD.Runtime;
 
 namespace Autodesk.AutoCAD.DatabaseServices
@@ -108,9 +107,8 @@ namespace Autodesk.AutoCAD.DatabaseServices
     public sealed class IdMapping : DisposableWrapper
     {
         /// <summary>Owns a new native mapping block, which the engine fills with the pairs of the objects it clones.</summary>
-        public IdMapping() : base(Block(), true) { }
+        public IdMapping() : base(RXObject.NewBlock("AcDbIdMapping"), true) { }
         internal IdMapping(IntPtr p, bool a) : base(p, a) { }
-        static IntPtr Block() { IntPtr p = Marshal.AllocHGlobal(8); Marshal.WriteInt64(p, 0); RXObject.NativeClass[p] = "AcDbIdMapping"; return p; }
     }
 
     public sealed class ResultBuffer : DisposableWrapper { internal ResultBuffer(IntPtr p, bool a) : base(p, a) { } }

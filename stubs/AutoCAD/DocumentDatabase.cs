@@ -1,6 +1,5 @@
 // Stand-in for the CAD host's Document.Database: one drawing database per open document, disposed when the document closes.
 using System;
-using System.Runtime.InteropServices;
 using Autodesk.AutoCAD.DatabaseServices;
 using Autodesk.AutoCAD.Runtime;
 
@@ -14,10 +13,8 @@ namespace Autodesk.AutoCAD.ApplicationServices
             get
             {
                 if (m_db != null) return m_db;
-                IntPtr p = Marshal.AllocHGlobal(8); Marshal.WriteInt64(p, 0);
-                RXObject.NativeClass[p] = "AcDbDatabase";
                 Application.DocumentManager.DocumentDestroyed += Gone;
-                return m_db = new Database(p, false);
+                return m_db = new Database(RXObject.NewBlock("AcDbDatabase"), false);
             }
         }
         void Gone(object sender, DocumentDestroyedEventArgs e)

@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Reflection;
+using System.Runtime.InteropServices;
 
 namespace Autodesk.AutoCAD.Runtime
 {
@@ -35,6 +36,8 @@ namespace Autodesk.AutoCAD.Runtime
         public static readonly Dictionary<IntPtr, string> NativeClass = new Dictionary<IntPtr, string>();
         static Dictionary<string, Type> s_types;
         protected internal RXObject(IntPtr unmanagedPointer, bool autoDelete) : base(unmanagedPointer, autoDelete) { }
+        /// <summary>A new zeroed native block of the class, as the host hands one out; never freed, so its address is not reused.</summary>
+        internal static IntPtr NewBlock(string nativeClass) { IntPtr p = Marshal.AllocHGlobal(8); Marshal.WriteInt64(p, 0); NativeClass[p] = nativeClass; return p; }
         public static RXObject Create(IntPtr unmanagedPointer, bool autoDelete) =>
             (RXObject)Create(NativeClass.TryGetValue(unmanagedPointer, out var n) && WrapperType(n) is Type t ? t : typeof(RXObject), unmanagedPointer, autoDelete);
         /// <summary>The managed class whose [Wrapper] names the native class.</summary>
