@@ -39,6 +39,7 @@ namespace Autodesk.Gis.Map
         {
             // Detaches every data source attached to the session.
             DataSourcesDetachAllDataSources(GetImpObj());
+            System.GC.KeepAlive(this);
         }
 
         // Method Wrap::DisconnectAllDataSources 
