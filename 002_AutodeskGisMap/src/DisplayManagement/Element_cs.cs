@@ -89,9 +89,16 @@ namespace Autodesk.Gis.Map.DisplayManagement
             // always walks forward and does not skip proxies.
             pIter = new System.IntPtr(obj_ptr->GetStyleReferenceIterator(scale, true, false)); StyleReferenceEnumerator srEnum = new StyleReferenceEnumerator(pIter, true);
             System.GC.KeepAlive(this);
-            // The container returns the same enumerator on every call, so it can be enumerated
-            // only once.
-            return new StyleReferencesContainer(srEnum);
+            // The container hands out this enumerator first and a new one on each later call.
+            return new StyleReferencesContainer(srEnum, () => CreateStyleReferenceEnumerator(scale));
+        }
+
+        private unsafe IEnumerator CreateStyleReferenceEnumerator(double scale)
+        {
+            IntPtr pIter = new System.IntPtr(this.GetImpObj()->GetStyleReferenceIterator(scale, true, false));
+            StyleReferenceEnumerator srEnum = new StyleReferenceEnumerator(pIter, true);
+            System.GC.KeepAlive(this);
+            return srEnum;
         }
 
         [return: MarshalAs(UnmanagedType.U1)]
@@ -175,18 +182,28 @@ namespace Autodesk.Gis.Map.DisplayManagement
         }
 
         /// <summary>
-        /// Holds one enumerator and hands out that same instance every time.
+        /// Holds one enumerator and hands it out first; with a factory, later calls get new ones.
         /// </summary>
         private sealed class StyleReferencesContainer : IEnumerable
         {
             private IEnumerator styleRefEnumerator;
+            private Func<IEnumerator> enumeratorFactory;
             internal StyleReferencesContainer(IEnumerator srEnum)
             {
                 styleRefEnumerator = srEnum;
             }
+            internal StyleReferencesContainer(IEnumerator srEnum, Func<IEnumerator> factory)
+                : this(srEnum)
+            {
+                enumeratorFactory = factory;
+            }
             public IEnumerator GetEnumerator()
             {
-                return styleRefEnumerator;
+                if (enumeratorFactory == null)
+                    return styleRefEnumerator;
+                IEnumerator result = styleRefEnumerator ?? enumeratorFactory();
+                styleRefEnumerator = null;
+                return result;
             }
         }
 
