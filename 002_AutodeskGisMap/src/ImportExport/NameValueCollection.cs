@@ -243,6 +243,10 @@ namespace Autodesk.Gis.Map.ImportExport {
             public bool MoveNext()
             {if (this.m_bBeforeFirst)
                 {this.m_bBeforeFirst = false;
+                  if (this.m_pHost.Done)
+                    {this.m_bOutOfRange = true;
+                      return false;
+                    };
                   return true;
                 };
               if (this.m_bOutOfRange)
