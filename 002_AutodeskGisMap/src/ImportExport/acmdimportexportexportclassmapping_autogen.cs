@@ -279,7 +279,8 @@ namespace Autodesk.Gis.Map.ImportExport {
             public bool MoveNext()
             {if (this.m_bBeforeFirst)
                 {this.m_bBeforeFirst = false;
-                  return true;
+                  this.m_bOutOfRange = this.m_pHost.Done;
+                  return !this.m_bOutOfRange;
                 };
               if (this.m_bOutOfRange)
                 {return false;
