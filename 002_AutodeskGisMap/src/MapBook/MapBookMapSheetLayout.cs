@@ -547,8 +547,9 @@ public class TileGeneratorSettings:Autodesk.AutoCAD.DatabaseServices.DBObject
     IntPtr __unmanagedResult=selectionSet.UnmanagedObject;
     temp=(NativeObjectIdArray*)__unmanagedResult.ToPointer();
     Autodesk.AutoCAD.Runtime.Interop.Check(AcMapMbTileGeneratorSettings_setIntersectEntitySet(GetImpObj(), temp));
-    // KeepAlive covers only this wrapper; selectionSet is not kept alive past the point where its
-    // pointer is read.
+    // KeepAlive covers this wrapper and selectionSet, so neither is finalized before the native
+    // call has returned.
+    GC.KeepAlive(selectionSet);
     GC.KeepAlive(this);
     return;
   }
@@ -1040,6 +1041,7 @@ public sealed class TileGeneratorSettingsManual:TileGeneratorSettings
     IntPtr __unmanagedResult=selectionSet.UnmanagedObject;
     temp=(NativeObjectIdArray*)__unmanagedResult.ToPointer();
     Autodesk.AutoCAD.Runtime.Interop.Check(AcMapMbTileGeneratorSettingsManual_setSelectedTileBoundaries(GetImpObj(), temp));
+    GC.KeepAlive(selectionSet);
     GC.KeepAlive(this);
     return;
   }
