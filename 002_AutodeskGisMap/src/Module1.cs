@@ -668,7 +668,12 @@ internal partial class Module1
 	{
 		IntPtr intPtr = new IntPtr(*(long*)r);
 		GCHandle gCHandle = (GCHandle)intPtr;
+		long num = *(long*)self;
 		*(long*)self = (long)(IntPtr)GCHandle.Alloc(gCHandle.Target);
+		if (num != 0L)
+		{
+			((GCHandle)new IntPtr(num)).Free();
+		}
 		return self;
 	}
 
