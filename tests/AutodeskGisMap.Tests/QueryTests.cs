@@ -123,6 +123,7 @@ public class QueryTests
         vs.Add(a);
         vs.Insert(0, b);
         Assert.True(a == new PolylineVertex(new Point3d(1, 2, 0), 0) && a != b);
+        Assert.True((PolylineVertex)null == null && null != a && !(a == null));
         Assert.Equal(1, vs.IndexOf(new PolylineVertex(new Point3d(1, 2, 0), 0)));
         var arr = new PolylineVertex[3];
         vs.CopyTo(arr, 1);

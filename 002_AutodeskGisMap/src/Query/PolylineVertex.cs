@@ -17,17 +17,16 @@ namespace Autodesk.Gis.Map.Query
         private NativePolylineVertex unmgdData;
 
         /// <summary>
-        /// Both operators call Equals on the left operand, so a null left side throws
-        /// NullReferenceException instead of comparing.
+        /// Both operators compare through Equals; null operands compare equal only to null.
         /// </summary>
         public static bool operator !=(PolylineVertex left, PolylineVertex right)
         { 
-            return !left.Equals(right); 
+            return !object.Equals(left, right); 
         }
         
         public static bool operator ==(PolylineVertex left, PolylineVertex right)
         { 
-            return left.Equals(right); 
+            return object.Equals(left, right); 
         }
 
         internal static unsafe PolylineVertex FromNative(AcMapPolylineVertex* value)
