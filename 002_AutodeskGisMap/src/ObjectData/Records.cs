@@ -116,7 +116,7 @@ namespace Autodesk.Gis.Map.ObjectData
 				if (m_bBeforeFirstElem)
 				{
 					m_bBeforeFirstElem = false;
-					return true;
+					return !m_bOutOfRange;
 				}
 				if (m_bOutOfRange)
 				{
@@ -138,9 +138,7 @@ namespace Autodesk.Gis.Map.ObjectData
 			public void Reset()
 			{
 				m_bBeforeFirstElem = true;
-				m_bOutOfRange = false;
-
-				m_pRecords.Rewind();
+				m_bOutOfRange = !m_pRecords.Rewind();
 
 				GC.KeepAlive(this);
 			}
