@@ -894,13 +894,13 @@ namespace Autodesk.Gis.Map.DisplayManagement
 		}
 		public static void DeepCloneObjects(ref IdMapping mapping, ObjectIdCollection existingIdArray)
 		{
-			// Neither argument is checked for null before its native pointer is taken, and no
-			// KeepAlive follows, so the caller must keep both objects alive for the call.
+			// Neither argument is checked for null before its native pointer is taken.
 			NativeObjectIdArray* impObj = (NativeObjectIdArray*)existingIdArray.UnmanagedObject.ToPointer();
 			AcDbIdMapping* impObj2 = (AcDbIdMapping*)mapping.UnmanagedObject.ToPointer();
 			// The clone runs through the id mapping's native object, which receives the cloned id
 			// pairs.
 			Interop.Check(impObj2->DeepCloneObjects(impObj));
+			GC.KeepAlive(existingIdArray);
 		}
 		internal sealed partial class DrawOrderEnumerator : DisposableWrapper, IEnumerator
 		{

@@ -39,6 +39,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
             ptrAcq = (NativeObjectIdArray*)ptrAcqIP.ToPointer();
             // A failing status becomes an exception through Interop.Check.
             Autodesk.AutoCAD.Runtime.Interop.Check((int)this.GetImpObj()->SetAcquiredEntities(ptrAcq));
+            System.GC.KeepAlive(ids);
             System.GC.KeepAlive(this);
         }
         public unsafe void FilterOutStylizationEntities(ObjectIdCollection collection, ObjectIdCollection selectedIds)
@@ -53,6 +54,8 @@ namespace Autodesk.Gis.Map.DisplayManagement
             // This call's return value is ignored, so a native failure raises no exception here.
             this.GetImpObj()->FilterOutStylizationEntities(ptrFilteredCol, ptrFilteredIds);
 
+            System.GC.KeepAlive(collection);
+            System.GC.KeepAlive(selectedIds);
             System.GC.KeepAlive(this);
         }
         public unsafe bool Stylized
@@ -149,6 +152,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
             IntPtr ptrIdsIP = entityIds.UnmanagedObject;
             ptrIds = (NativeObjectIdArray*)ptrIdsIP.ToPointer();
             Autodesk.AutoCAD.Runtime.Interop.Check((int)this.GetImpObj()->ExcludeEntitiesFromStylization(ptrIds));
+            System.GC.KeepAlive(entityIds);
             System.GC.KeepAlive(this);
         }
         public unsafe void RemoveEntitiesFromStylizationExclusion(ObjectIdCollection entityIds)
@@ -157,6 +161,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
             IntPtr ptrIdsIP = entityIds.UnmanagedObject;
             ptrIds = (NativeObjectIdArray*)ptrIdsIP.ToPointer();
             Autodesk.AutoCAD.Runtime.Interop.Check((int)this.GetImpObj()->RemoveEntitiesFromStylizationExclusion(ptrIds));
+            System.GC.KeepAlive(entityIds);
             System.GC.KeepAlive(this);
         }
 

@@ -62,6 +62,9 @@ namespace Autodesk.Gis.Map.Topology
             double temp5 = (double) tolerance;
         
             Interop.CheckMapError((int) Module1.TopologyCreate((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*) temp2.ToPointer(), (NativeObjectIdArray*) temp1.ToPointer(), (NativeObjectIdArray*) temp0.ToPointer(), temp3, temp4, temp5));
+            GC.KeepAlive(edges);
+            GC.KeepAlive(node);
+            GC.KeepAlive(pCentroids);
             GC.KeepAlive(this);
         }
         
@@ -76,6 +79,9 @@ namespace Autodesk.Gis.Map.Topology
             double temp5 = (double) 0.01;
         
             Interop.CheckMapError((int) Module1.TopologyCreate((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*) temp2.ToPointer(), (NativeObjectIdArray*) temp1.ToPointer(), (NativeObjectIdArray*) temp0.ToPointer(), temp3, temp4, temp5));
+            GC.KeepAlive(edges);
+            GC.KeepAlive(node);
+            GC.KeepAlive(pCentroids);
             GC.KeepAlive(this);
         }
         
@@ -90,6 +96,9 @@ namespace Autodesk.Gis.Map.Topology
             double temp5 = (double) 0.01;
         
             Interop.CheckMapError((int) Module1.TopologyCreate((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*) temp2.ToPointer(), (NativeObjectIdArray*) temp1.ToPointer(), (NativeObjectIdArray*) temp0.ToPointer(), temp3, temp4, temp5));
+            GC.KeepAlive(edges);
+            GC.KeepAlive(node);
+            GC.KeepAlive(pCentroids);
             GC.KeepAlive(this);
         }
         /// <summary>
@@ -105,6 +114,7 @@ namespace Autodesk.Gis.Map.Topology
 
         
             Interop.CheckMapError((int) Module1.TopologyCreate((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*)  temp0.ToPointer(), temp1, temp2, temp3));
+            GC.KeepAlive(geometryCollection);
             GC.KeepAlive(this);
         }
         internal unsafe void Create(ObjectIdCollection geometryCollection, TopologyTypes nType, CreateOptions nCreateOptions)
@@ -116,6 +126,7 @@ namespace Autodesk.Gis.Map.Topology
 
         
             Interop.CheckMapError((int) Module1.TopologyCreate((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*)  temp0.ToPointer(), temp1, temp2, temp3));
+            GC.KeepAlive(geometryCollection);
             GC.KeepAlive(this);
         }
         internal unsafe void Create(ObjectIdCollection geometryCollection, TopologyTypes nType)
@@ -127,6 +138,7 @@ namespace Autodesk.Gis.Map.Topology
 
         
             Interop.CheckMapError((int) Module1.TopologyCreate((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*)  temp0.ToPointer(), temp1, temp2, temp3));
+            GC.KeepAlive(geometryCollection);
             GC.KeepAlive(this);
         }
         
@@ -605,6 +617,7 @@ namespace Autodesk.Gis.Map.Topology
             
         
             Interop.CheckMapError((int) Module1.TopologyAddPolygons((AcMapTopology*) GetImpObj(), (NativeObjectIdArray*)  temp0.ToPointer()));
+            GC.KeepAlive(edgeIds);
             GC.KeepAlive(this);
         }
         
