@@ -1,5 +1,5 @@
 // Opaque native types of the C++ runtime, STL, ATL and start-up code the glue layer uses (sizes from their names, else one pointer).
-// Module1.3.cs and TopologyModel.cs name these std.* storage types without their namespace: one type, two names.
+// Module1.TopologyStores.cs and TopologyModel.cs name these std.* storage types without their namespace: one type, two names.
 global using NativeBlock48N058 = std.NativeBlock48N058;
 global using NativeBlock48N059 = std.NativeBlock48N059;
 global using NativeBlock48N060 = std.NativeBlock48N060;

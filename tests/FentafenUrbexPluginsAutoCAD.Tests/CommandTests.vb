@@ -1,4 +1,4 @@
-' Issue 2: the commands the CAD program runs (the start-up itself is in Session).
+' The commands the CAD program runs (the start-up itself is in Session).
 Public Class CommandTests
     Inherits HostTest
     ReadOnly s As Session

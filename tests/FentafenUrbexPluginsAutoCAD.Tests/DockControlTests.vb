@@ -1,4 +1,4 @@
-' Issue 3: each job of DockControl, driven through the viewer's own buttons and fields and the host's command line.
+' Each job of DockControl, driven through the viewer's own buttons and fields and the host's command line.
 Public Class DockControlTests
     Inherits HostTest
 
