@@ -6,39 +6,39 @@ internal unsafe partial class Module1
 {
 	internal static List<object> Items(void* a)
 	{
-		var d = E.State(a);
+		var d = EngineStore.State(a);
 		if (!d.TryGetValue("items", out var l)) d["items"] = l = new List<object>();
 		return (List<object>)l;
 	}
-	internal static T* NewArray<T>() where T : unmanaged => E.New<T>();
+	internal static T* NewArray<T>() where T : unmanaged => EngineStore.New<T>();
 }
 
 internal unsafe partial class Module1
 {
 	/// <summary>Iterator blocks walk their items with a 1-based cursor: 0 is before the first.</summary>
-	internal static bool IterNext(void* it) { int c = E.Get<int>(it, "cur") + 1; E.Set(it, "cur", c); return c <= Items(it).Count; }
-	internal static void IterReset(void* it) => E.Set(it, "cur", 0);
-	internal static object IterCurrent(void* it) { int c = E.Get<int>(it, "cur"); if (c < 1 || c > Items(it).Count) throw new InvalidOperationException(); return Wrap(Items(it)[c - 1]); }
+	internal static bool IterNext(void* it) { int c = EngineStore.Get<int>(it, "cur") + 1; EngineStore.Set(it, "cur", c); return c <= Items(it).Count; }
+	internal static void IterReset(void* it) => EngineStore.Set(it, "cur", 0);
+	internal static object IterCurrent(void* it) { int c = EngineStore.Get<int>(it, "cur"); if (c < 1 || c > Items(it).Count) throw new InvalidOperationException(); return Wrap(Items(it)[c - 1]); }
 	/// <summary>An engine object pointer comes back as its managed wrapper (by native class); a value as itself.</summary>
 	internal static object Wrap(object v) => v is IntPtr p && Autodesk.AutoCAD.Runtime.RXObject.NativeClass.TryGetValue(p, out var n) && Autodesk.AutoCAD.Runtime.RXObject.WrapperType(n) is Type t ? Autodesk.AutoCAD.Runtime.DisposableWrapper.Create(t, p, false) : v;
 	internal static void CopyItems(System.Collections.IEnumerable c, Array a, int i) { foreach (var x in c) a.SetValue(x, i++); }
 }
 internal unsafe partial class Module1
 {
-	internal static System.Collections.DictionaryEntry IterEntry(void* it) { int c = E.Get<int>(it, "cur"); if (c < 1 || c > Items(it).Count) throw new InvalidOperationException(); return (System.Collections.DictionaryEntry)Items(it)[c - 1]; }
+	internal static System.Collections.DictionaryEntry IterEntry(void* it) { int c = EngineStore.Get<int>(it, "cur"); if (c < 1 || c > Items(it).Count) throw new InvalidOperationException(); return (System.Collections.DictionaryEntry)Items(it)[c - 1]; }
 }
 internal unsafe partial class Module1
 {
 	/// <summary>A new iterator block over the owner's items.</summary>
-	internal static T* NewIterator<T>(void* owner) where T : unmanaged { T* it = E.New<T>(); E.State(it)["items"] = Items(owner); return it; }
+	internal static T* NewIterator<T>(void* owner) where T : unmanaged { T* it = EngineStore.New<T>(); EngineStore.State(it)["items"] = Items(owner); return it; }
 }
 internal unsafe partial class Module1
 {
 	/// <summary>Name/value iterator blocks: a list of name/value entries and a 0-based cursor.</summary>
-	internal static void PairRewind(void* it) => E.Set(it, "pos", 0);
-	internal static void PairStep(void* it) => E.Set(it, "pos", E.Get<int>(it, "pos") + 1);
-	internal static bool PairDone(void* it) => E.Get<int>(it, "pos") >= Items(it).Count;
-	internal static bool PairGet(void* it, ref string name, ref string value) { if (PairDone(it)) return false; var e = (System.Collections.DictionaryEntry)Items(it)[E.Get<int>(it, "pos")]; name = (string)e.Key; value = (string)e.Value; return true; }
+	internal static void PairRewind(void* it) => EngineStore.Set(it, "pos", 0);
+	internal static void PairStep(void* it) => EngineStore.Set(it, "pos", EngineStore.Get<int>(it, "pos") + 1);
+	internal static bool PairDone(void* it) => EngineStore.Get<int>(it, "pos") >= Items(it).Count;
+	internal static bool PairGet(void* it, ref string name, ref string value) { if (PairDone(it)) return false; var e = (System.Collections.DictionaryEntry)Items(it)[EngineStore.Get<int>(it, "pos")]; name = (string)e.Key; value = (string)e.Value; return true; }
 	static int PairIndex(void* it, string name) => Items(it).FindIndex(o => string.Equals((string)((System.Collections.DictionaryEntry)o).Key, name, StringComparison.OrdinalIgnoreCase));
 	internal static bool PairFind(void* it, ref string value, string name) { int i = PairIndex(it, name); if (i < 0) return false; value = (string)((System.Collections.DictionaryEntry)Items(it)[i]).Value; return true; }
 	internal static void PairSet(void* it, string name, string value) { int i = PairIndex(it, name); if (i < 0) throw new ArgumentException(name); Items(it)[i] = new System.Collections.DictionaryEntry(name, value); }

@@ -4,7 +4,7 @@ using System.Collections.Generic;
 using System.Runtime.InteropServices;
 using Autodesk.AutoCAD.Runtime;
 
-internal static unsafe class E
+internal static unsafe class EngineStore
 {
 	static readonly Dictionary<IntPtr, Dictionary<string, object>> s_state = new Dictionary<IntPtr, Dictionary<string, object>>();
 	internal static T* New<T>() where T : unmanaged => (T*)New(sizeof(T), typeof(T).Name);

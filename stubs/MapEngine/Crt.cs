@@ -10,7 +10,7 @@ internal unsafe partial class Module1
 	internal static void* gsf(uint size) => @new((ulong)size);
 	internal static void* ifi(ulong size) => @new(size);
 	internal static void* AllocateLargeBlock(ulong size) => @new(size);
-	internal static void delete(void* p) { if (p != null && !E.Free(p)) Marshal.FreeHGlobal((IntPtr)p); }
+	internal static void delete(void* p) { if (p != null && !EngineStore.Free(p)) Marshal.FreeHGlobal((IntPtr)p); }
 	internal static void delete(void* p, ulong size) => delete(p);
 	internal static void delete(ulong p, ulong size) => delete((void*)p);
 	internal static void FreeStringBuffer(ulong p) => delete((void*)p);
@@ -138,10 +138,10 @@ internal unsafe partial class Module1
 	internal static void mwq() { }
 	internal static void __ehvec_ctor(void* a0, ulong a1, ulong a2, delegate*<void*, void> a3, delegate*<void*, void> a4) { }
 	internal static void __ehvec_dtor(void* a0, ulong a1, ulong a2, delegate*<void*, void> a3) { }
-	internal static void ClearFullEdgeStorage(NativeFullEdgeStorage* a0) => E.Set(a0, "FullEdgeStorage", null);
-	internal static void ClearHalfEdgeStorage(NativeHalfEdgeStorage* a0) => E.Set(a0, "HalfEdgeStorage", null);
-	internal static void ClearNodeStorage(NativeNodeStorage* a0) => E.Set(a0, "NodeStorage", null);
-	internal static void ClearPolygonStorage(NativePolygonStorage* a0) => E.Set(a0, "PolygonStorage", null);
+	internal static void ClearFullEdgeStorage(NativeFullEdgeStorage* a0) => EngineStore.Set(a0, "FullEdgeStorage", null);
+	internal static void ClearHalfEdgeStorage(NativeHalfEdgeStorage* a0) => EngineStore.Set(a0, "HalfEdgeStorage", null);
+	internal static void ClearNodeStorage(NativeNodeStorage* a0) => EngineStore.Set(a0, "NodeStorage", null);
+	internal static void ClearPolygonStorage(NativePolygonStorage* a0) => EngineStore.Set(a0, "PolygonStorage", null);
 }
 [StructLayout(LayoutKind.Sequential, Size = 24)] internal struct tagVARIANT { }
 internal static unsafe class Allocator

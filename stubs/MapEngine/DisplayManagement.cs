@@ -37,11 +37,11 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDefaultStyle
 {
-	public int ClearFade() { fixed (void* p = &this) return Dm.Modified(p, E.Remove(p, "Fade")); }
-	public AcMapDMDefaultStyle.DefaultStyleType GetStyleType() { fixed (void* p = &this) return E.Get<AcMapDMDefaultStyle.DefaultStyleType>(p, "StyleType"); }
-	public bool IsFadeCleared() { fixed (void* p = &this) return !E.Has(p, "Fade"); }
-	public int SetFade(byte a0) { fixed (void* p = &this) return Dm.Modified(p, E.Set(p, "Fade", a0)); }
-	public int SetStyleType(AcMapDMDefaultStyle.DefaultStyleType a0) { fixed (void* p = &this) return E.Set(p, "StyleType", a0); }
+	public int ClearFade() { fixed (void* p = &this) return Dm.Modified(p, EngineStore.Remove(p, "Fade")); }
+	public AcMapDMDefaultStyle.DefaultStyleType GetStyleType() { fixed (void* p = &this) return EngineStore.Get<AcMapDMDefaultStyle.DefaultStyleType>(p, "StyleType"); }
+	public bool IsFadeCleared() { fixed (void* p = &this) return !EngineStore.Has(p, "Fade"); }
+	public int SetFade(byte a0) { fixed (void* p = &this) return Dm.Modified(p, EngineStore.Set(p, "Fade", a0)); }
+	public int SetStyleType(AcMapDMDefaultStyle.DefaultStyleType a0) { fixed (void* p = &this) return EngineStore.Set(p, "StyleType", a0); }
 	internal enum DefaultStyleType {  }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMElement
@@ -49,28 +49,28 @@ using Autodesk.Gis.Map.DisplayManagement;
 	public int ExcludeEntitiesFromStylization(NativeObjectIdArray* a0) => default;
 	public void FilterOutStylizationEntities(NativeObjectIdArray* a0, NativeObjectIdArray* a1) { }
 	public AcMapDMAllStyleReferencesIterator* GetStyleReferenceIterator(double a0, bool a1, bool a2) => default;
-	public bool IsStylized() { fixed (void* p = &this) return E.Get<bool>(p, "Stylized"); }
+	public bool IsStylized() { fixed (void* p = &this) return EngineStore.Get<bool>(p, "Stylized"); }
 	public bool IsUniqueStyleSet(double a0) => default;
 	public int MakeStyleSetUnique(bool a0, double a1) => default;
 	public int QueueObjectsForRegenerate() => default;
 	public int RemoveEntitiesFromStylizationExclusion(NativeObjectIdArray* a0) => default;
 	public int RemoveStyle(AcMapDMAllStyleReferencesIterator* a0) => default;
-	public int SetAcquiredEntities(NativeObjectIdArray* a0) { fixed (void* p = &this) return E.Set(p, "AcquiredEntities", (IntPtr)a0); }
+	public int SetAcquiredEntities(NativeObjectIdArray* a0) { fixed (void* p = &this) return EngineStore.Set(p, "AcquiredEntities", (IntPtr)a0); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMEntityStyle
 {
-	internal static int clearColor(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Color"));
-	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "LineWeight"));
-	internal static int clearLinetype(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Linetype"));
-	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "LinetypeScale"));
-	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => Dm.Modified(a0, E.Remove(a0, "PlotstyleName"));
-	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Color");
-	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LineWeight");
-	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "Linetype");
-	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "LinetypeScale");
-	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => !E.Has(a0, "PlotstyleName");
-	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, E.Set(a0, "LineWeight", a1));
-	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => a1 <= 0 ? Dm.eInvalidInput : Dm.Modified(a0, E.Set(a0, "LinetypeScale", a1));
+	internal static int clearColor(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Color"));
+	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "LineWeight"));
+	internal static int clearLinetype(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Linetype"));
+	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "LinetypeScale"));
+	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "PlotstyleName"));
+	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "Color");
+	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "LineWeight");
+	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "Linetype");
+	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "LinetypeScale");
+	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "PlotstyleName");
+	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, EngineStore.Set(a0, "LineWeight", a1));
+	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => a1 <= 0 ? Dm.eInvalidInput : Dm.Modified(a0, EngineStore.Set(a0, "LinetypeScale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureDataSourceDescriptor
 {
@@ -87,9 +87,9 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMItem
 {
-	public AcMapDMItem.ELegendDetailLevel GetLegendDetailLevel() { fixed (void* p = &this) return E.Get<AcMapDMItem.ELegendDetailLevel>(p, "LegendDetailLevel"); }
-	public AcMapProject* GetMapProject() { fixed (void* p = &this) return (AcMapProject*)E.Ptr(p, "MapProject"); }
-	public void SetLegendDetailLevel(AcMapDMItem.ELegendDetailLevel a0) { fixed (void* p = &this) E.Set(p, "LegendDetailLevel", a0); }
+	public AcMapDMItem.ELegendDetailLevel GetLegendDetailLevel() { fixed (void* p = &this) return EngineStore.Get<AcMapDMItem.ELegendDetailLevel>(p, "LegendDetailLevel"); }
+	public AcMapProject* GetMapProject() { fixed (void* p = &this) return (AcMapProject*)EngineStore.Ptr(p, "MapProject"); }
+	public void SetLegendDetailLevel(AcMapDMItem.ELegendDetailLevel a0) { fixed (void* p = &this) EngineStore.Set(p, "LegendDetailLevel", a0); }
 	internal enum ELegendDetailLevel {  }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerDataSourceDescriptor
@@ -103,7 +103,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 {
 	void* P { get { fixed (void* p = &this) return p; } }
 	List<object> T => Dm.L(P, "Scales");
-	public void ActivateDrawOrder() => E.Set(P, "DrawOrderDefined", true);
+	public void ActivateDrawOrder() => EngineStore.Set(P, "DrawOrderDefined", true);
 	public long GetReverseEnumerator(bool a0, bool a1) => Dm.Iterator<AcMapDMAllDrawOrderItemsIterator>(P, false);
 	public int addScaleThreshold(double a0, double a1) => Add(a0, false);
 	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : Dm.eInvalidInput;
@@ -115,16 +115,16 @@ using Autodesk.Gis.Map.DisplayManagement;
 		return 0;
 	}
 	public double currentScaleThreshold() => getThresholdFor(getCurrentScale());
-	public bool drawOrderFixingSuspended() => E.Get<int>(P, "Suspended") > 0;
-	public double getCurrentScale() => E.Get<double>(P, "CurrentScale");
-	public int getDrawOrderMode() => E.Get<int>(P, "DrawOrderMode");
-	public double getLinetypeScale(double a0) => E.Get<double>(P, "Ltscale@" + getThresholdFor(a0));
-	public char* getTableStyle() => E.Str(P, "TableStyle");
+	public bool drawOrderFixingSuspended() => EngineStore.Get<int>(P, "Suspended") > 0;
+	public double getCurrentScale() => EngineStore.Get<double>(P, "CurrentScale");
+	public int getDrawOrderMode() => EngineStore.Get<int>(P, "DrawOrderMode");
+	public double getLinetypeScale(double a0) => EngineStore.Get<double>(P, "Ltscale@" + getThresholdFor(a0));
+	public char* getTableStyle() => EngineStore.Str(P, "TableStyle");
 	public double getThresholdFor(double a0) { double r = 0; foreach (double t in T) if (t <= a0) r = t; return r; }
-	public bool getThumbnailFraming() => E.Get<bool>(P, "ThumbnailFraming");
-	public bool isDrawOrderDefined() => E.Get<bool>(P, "DrawOrderDefined");
-	public bool isLinkToFileEnabled(double a0) => E.Get<bool>(P, "Link@" + getThresholdFor(a0));
-	public bool isStylized() => E.Get<bool>(P, "Stylized");
+	public bool getThumbnailFraming() => EngineStore.Get<bool>(P, "ThumbnailFraming");
+	public bool isDrawOrderDefined() => EngineStore.Get<bool>(P, "DrawOrderDefined");
+	public bool isLinkToFileEnabled(double a0) => EngineStore.Get<bool>(P, "Link@" + getThresholdFor(a0));
+	public bool isStylized() => EngineStore.Get<bool>(P, "Stylized");
 	public int modifyScaleThreshold(double a0, double a1)
 	{
 		int i = T.IndexOf(a0);
@@ -145,21 +145,21 @@ using Autodesk.Gis.Map.DisplayManagement;
 	{
 		var p = P; var w = (Map)Dm.W(p);
 		Dm.MapFire(p, 1 << 16, m => m.FireUpdateStylizationBegin(new UpdateStylizationBeginEventArgs(w)));
-		E.Set(p, "Stylized", true);
+		EngineStore.Set(p, "Stylized", true);
 		Dm.MapFire(p, 1 << 18, m => m.FireUpdateStylizationEnd(new UpdateStylizationEndEventArgs(w)));
 		return 0;
 	}
-	public int resumeFixingDrawOrder(bool a0) { int n = Math.Max(0, E.Get<int>(P, "Suspended") - 1); E.Set(P, "Suspended", n); return n; }
+	public int resumeFixingDrawOrder(bool a0) { int n = Math.Max(0, EngineStore.Get<int>(P, "Suspended") - 1); EngineStore.Set(P, "Suspended", n); return n; }
 	public int save(void* a0, int a1) => default;
 	public int scaleThresholdCount() => T.Count;
 	public int setCurrentScale(double a0, bool a1) => Dm.SetScale(P, a0);
 	public int setCurrentScaleThresholdIndex(ulong a0) => a0 < (ulong)T.Count ? Dm.SetScale(P, (double)T[(int)a0]) : Dm.eInvalidIndex;
-	public void setDrawOrderMode(int a0) => E.Set(P, "DrawOrderMode", a0);
-	public int setLinetypeScale(double a0, double a1) => a0 > 0 ? E.Set(P, "Ltscale@" + getThresholdFor(a1), a0) : Dm.eInvalidInput;
-	public int setLinkToFileEnabled(bool a0, double a1) => E.Set(P, "Link@" + getThresholdFor(a1), a0);
-	public int setThumbnailDimensions(double a0, double a1) => a0 > 0 && a1 > 0 ? E.Set(P, "Thumbnail", new[] { a0, a1 }) : Dm.eInvalidInput;
-	public void setThumbnailFraming(bool a0) => E.Set(P, "ThumbnailFraming", a0);
-	public int suspendFixingDrawOrder() { int n = E.Get<int>(P, "Suspended") + 1; E.Set(P, "Suspended", n); return n; }
+	public void setDrawOrderMode(int a0) => EngineStore.Set(P, "DrawOrderMode", a0);
+	public int setLinetypeScale(double a0, double a1) => a0 > 0 ? EngineStore.Set(P, "Ltscale@" + getThresholdFor(a1), a0) : Dm.eInvalidInput;
+	public int setLinkToFileEnabled(bool a0, double a1) => EngineStore.Set(P, "Link@" + getThresholdFor(a1), a0);
+	public int setThumbnailDimensions(double a0, double a1) => a0 > 0 && a1 > 0 ? EngineStore.Set(P, "Thumbnail", new[] { a0, a1 }) : Dm.eInvalidInput;
+	public void setThumbnailFraming(bool a0) => EngineStore.Set(P, "ThumbnailFraming", a0);
+	public int suspendFixingDrawOrder() { int n = EngineStore.Get<int>(P, "Suspended") + 1; EngineStore.Set(P, "Suspended", n); return n; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapIterator { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMapManager { }
@@ -170,38 +170,38 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterDataSourceDescriptor
 {
-	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => E.New<AcMapDMRasterDataSourceDescriptor>();
+	internal static AcMapDMRasterDataSourceDescriptor* createInstance() => EngineStore.New<AcMapDMRasterDataSourceDescriptor>();
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
 {
-	internal static int clearBrightness(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Brightness"));
-	internal static int clearContrast(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Contrast"));
-	internal static int clearFade(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Fade"));
-	internal static int clearTransparency(AcMapDMRasterStyle* a0) => Dm.Modified(a0, E.Remove(a0, "Transparency"));
-	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Brightness");
-	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Contrast");
-	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Fade");
-	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => !E.Has(a0, "Transparency");
-	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, E.Set(a0, "Brightness", a1));
-	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, E.Set(a0, "Contrast", a1));
-	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, E.Set(a0, "Fade", a1));
-	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => Dm.Modified(a0, E.Set(a0, "Transparency", a1));
+	internal static int clearBrightness(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Brightness"));
+	internal static int clearContrast(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Contrast"));
+	internal static int clearFade(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Fade"));
+	internal static int clearTransparency(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Transparency"));
+	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Brightness");
+	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Contrast");
+	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Fade");
+	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Transparency");
+	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, EngineStore.Set(a0, "Brightness", a1));
+	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, EngineStore.Set(a0, "Contrast", a1));
+	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, EngineStore.Set(a0, "Fade", a1));
+	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => Dm.Modified(a0, EngineStore.Set(a0, "Transparency", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEAnnotationStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
-	internal static bool isSymbolStyle(AcMapDMSEAnnotationStyle* a0) => E.Get<bool>(a0, "SymbolStyle");
+	internal static bool isSymbolStyle(AcMapDMSEAnnotationStyle* a0) => EngineStore.Get<bool>(a0, "SymbolStyle");
 	internal static bool layerIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool lineWeightIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool linetypeIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
-	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, E.Set(a0, "LineWeight", a1));
-	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Rotation", a1));
-	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Scale", a1));
+	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, EngineStore.Set(a0, "LineWeight", a1));
+	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
+	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Scale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEHatchStyle
 {
@@ -211,8 +211,8 @@ using Autodesk.Gis.Map.DisplayManagement;
 	internal static bool rotationIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
-	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Rotation", a1));
-	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Scale", a1));
+	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
+	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Scale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSETextStyle
 {
@@ -222,27 +222,27 @@ using Autodesk.Gis.Map.DisplayManagement;
 	internal static bool justificationIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool layerIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSETextStyle* a0) => default;
-	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Height", a1));
-	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => Dm.Modified(a0, E.Set(a0, "Justification", a1));
-	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, E.Set(a0, "Rotation", a1));
+	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Height", a1));
+	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => Dm.Modified(a0, EngineStore.Set(a0, "Justification", a1));
+	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
 	internal static bool styleIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal enum Justification {  }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyle
 {
-	public long DecrementRef() { fixed (void* p = &this) { long n = Math.Max(0, E.Get<long>(p, "Refs") - 1); E.Set(p, "Refs", n); return n; } }
-	public AcMapProject* GetProject() { fixed (void* p = &this) return (AcMapProject*)E.Ptr(p, "Project"); }
-	public long IncrementRef() { fixed (void* p = &this) { long n = E.Get<long>(p, "Refs") + 1; E.Set(p, "Refs", n); return n; } }
-	public bool IsMultiplyReferenced() { fixed (void* p = &this) return E.Get<long>(p, "Refs") > 1; }
+	public long DecrementRef() { fixed (void* p = &this) { long n = Math.Max(0, EngineStore.Get<long>(p, "Refs") - 1); EngineStore.Set(p, "Refs", n); return n; } }
+	public AcMapProject* GetProject() { fixed (void* p = &this) return (AcMapProject*)EngineStore.Ptr(p, "Project"); }
+	public long IncrementRef() { fixed (void* p = &this) { long n = EngineStore.Get<long>(p, "Refs") + 1; EngineStore.Set(p, "Refs", n); return n; } }
+	public bool IsMultiplyReferenced() { fixed (void* p = &this) return EngineStore.Get<long>(p, "Refs") > 1; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleCategory { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleLibrary { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStyleReference
 {
-	public bool GetEnabled() { fixed (void* p = &this) return E.Get<bool>(p, "Enabled"); }
-	public bool IsUnique() { fixed (void* p = &this) return E.Get<bool>(p, "Unique"); }
+	public bool GetEnabled() { fixed (void* p = &this) return EngineStore.Get<bool>(p, "Enabled"); }
+	public bool IsUnique() { fixed (void* p = &this) return EngineStore.Get<bool>(p, "Unique"); }
 	public void MakeUnique() { }
-	public int SetEnabled(bool a0) { fixed (void* p = &this) return E.Set(p, "Enabled", a0); }
+	public int SetEnabled(bool a0) { fixed (void* p = &this) return EngineStore.Set(p, "Enabled", a0); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMStylizationEntityStyle { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMThematicStyle { }
@@ -299,7 +299,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDisplayManager
 {
 	internal static uint getStatus() => Dm.Writing > 0 ? 1u : 0u;
-	internal static bool hasDMData(AcMapProject* a0) => Dm.L(a0, "dm:maps").Count > 0 || E.Ptr(a0, "dm:lib") is var l && l != null && Module1.Items(l).Count > 0;
+	internal static bool hasDMData(AcMapProject* a0) => Dm.L(a0, "dm:maps").Count > 0 || EngineStore.Ptr(a0, "dm:lib") is var l && l != null && Module1.Items(l).Count > 0;
 	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) => Dm.Writing++;
 	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { if (Dm.Writing > 0) Dm.Writing--; }
 }
@@ -348,24 +348,24 @@ internal static unsafe class Dm
 	internal const int eNullPtr = 2, eInvalidInput = 3, eInvalidIndex = 5;
 	/// <summary>A constructor run in place: the block becomes an engine object of its class.</summary>
 	internal static T* Made<T>(T* p) where T : unmanaged { RXObject.NativeClass[(IntPtr)p] = typeof(T).Name; return p; }
-	internal static long Iterator<T>(void* owner, bool forward) where T : unmanaged { var it = Module1.NewIterator<T>(owner); var l = new List<object>(Module1.Items(owner)); if (!forward) l.Reverse(); E.State(it)["items"] = l; return (long)it; }
-	internal static int GetColor(void* style, void* c) { if (c == null) return eNullPtr; if (E.Ptr(style, "Color") is var s && s != null) foreach (var k in E.State(s)) E.State(c)[k.Key] = k.Value; return 0; }
-	internal static int SetColor(void* style, void* c) { if (c == null) return eNullPtr; E.Free(E.Ptr(style, "Color")); E.Set(style, "Color", (IntPtr)E.Clone(c)); return Modified(style, 0); }
-	internal static Autodesk.AutoCAD.Colors.Color NewColor() => (Autodesk.AutoCAD.Colors.Color)DisposableWrapper.Create(typeof(Autodesk.AutoCAD.Colors.Color), (IntPtr)E.New<AcCmColor>(), true);
+	internal static long Iterator<T>(void* owner, bool forward) where T : unmanaged { var it = Module1.NewIterator<T>(owner); var l = new List<object>(Module1.Items(owner)); if (!forward) l.Reverse(); EngineStore.State(it)["items"] = l; return (long)it; }
+	internal static int GetColor(void* style, void* c) { if (c == null) return eNullPtr; if (EngineStore.Ptr(style, "Color") is var s && s != null) foreach (var k in EngineStore.State(s)) EngineStore.State(c)[k.Key] = k.Value; return 0; }
+	internal static int SetColor(void* style, void* c) { if (c == null) return eNullPtr; EngineStore.Free(EngineStore.Ptr(style, "Color")); EngineStore.Set(style, "Color", (IntPtr)EngineStore.Clone(c)); return Modified(style, 0); }
+	internal static Autodesk.AutoCAD.Colors.Color NewColor() => (Autodesk.AutoCAD.Colors.Color)DisposableWrapper.Create(typeof(Autodesk.AutoCAD.Colors.Color), (IntPtr)EngineStore.New<AcCmColor>(), true);
 	internal static int Writing;
-	internal static List<object> L(void* p, string key) { var l = E.Get<List<object>>(p, key); if (l == null) E.Set(p, key, l = new List<object>()); return l; }
-	internal static void* Lib(void* p) { var l = E.Ptr(p, "dm:lib"); if (l == null) { l = New<AcMapDMStyleLibrary>(p, null); E.Set(p, "dm:lib", (IntPtr)l); } return l; }
+	internal static List<object> L(void* p, string key) { var l = EngineStore.Get<List<object>>(p, key); if (l == null) EngineStore.Set(p, key, l = new List<object>()); return l; }
+	internal static void* Lib(void* p) { var l = EngineStore.Ptr(p, "dm:lib"); if (l == null) { l = New<AcMapDMStyleLibrary>(p, null); EngineStore.Set(p, "dm:lib", (IntPtr)l); } return l; }
 	static T* New<T>(void* p, string name) where T : unmanaged => (T*)New(p, name, typeof(T).Name);
-	static void* New(void* p, string name, string cls) { var o = E.New(8, cls); E.Set(o, "Project", (IntPtr)p); E.Set(o, "MapProject", (IntPtr)p); E.Set(o, "Name", name); return o; }
+	static void* New(void* p, string name, string cls) { var o = EngineStore.New(8, cls); EngineStore.Set(o, "Project", (IntPtr)p); EngineStore.Set(o, "MapProject", (IntPtr)p); EngineStore.Set(o, "Name", name); return o; }
 	internal static object W(void* o) => Module1.Wrap((IntPtr)o);
-	static void* Proj(void* o) => E.Ptr(o, "Project");
+	static void* Proj(void* o) => EngineStore.Ptr(o, "Project");
 	internal static void Fire(void* proj, long flag, Action<DisplayManager> f) => Session.Fire(flag == 4096 ? "ScaleChangeReactor" : "ConcreteProjectReactor", flag, o => { if (o is DisplayManager d && d.Project?.UnmanagedObject == (IntPtr)proj) f(d); });
 	internal static int Modified(void* style, int r) { Fire(Proj(style), 2048, d => d.FireStyleModified(new StyleModifiedEventArgs((Style)W(style)))); return r; }
 	internal static int SetScale(void* map, double s)
 	{
 		if (s <= 0) return eInvalidInput;
-		double old = E.Get<double>(map, "CurrentScale");
-		E.Set(map, "CurrentScale", s);
+		double old = EngineStore.Get<double>(map, "CurrentScale");
+		EngineStore.Set(map, "CurrentScale", s);
 		Fire(Proj(map), 4096, d => d.FireScaleChanged(new ScaleChangedEventArgs()));
 		MapFire(map, 1 << 3, m => m.FireCurrentScaleModified(new CurrentScaleModifiedEventArgs((Map)W(map), old, s)));
 		return 0;
@@ -387,13 +387,13 @@ internal static unsafe class Dm
 		Fire(Proj(o), flag, d => f(d, x));
 		return 0;
 	}
-	internal static void* Active() { foreach (IntPtr p in SyncProjects()) if (E.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
+	internal static void* Active() { foreach (IntPtr p in SyncProjects()) if (EngineStore.Get<bool>((void*)p, "Active")) return (void*)p; throw new InvalidOperationException("No drawing"); }
 	static string Ask(string prompt) => Autodesk.AutoCAD.Host.Ask(prompt)?.Trim() is string s && s != "" ? s : throw new OperationCanceledException();
-	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
+	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(EngineStore.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
 	[CommandMethod("DMMAP")] static void AddMap()
 	{
 		var p = Active(); var n = Ask("New map name: "); var l = L(p, "dm:maps");
-		foreach (IntPtr o in l) if (string.Equals(E.Get<string>((void*)o, "Name"), n, StringComparison.OrdinalIgnoreCase)) throw new ArgumentException("Map exists: " + n);
+		foreach (IntPtr o in l) if (string.Equals(EngineStore.Get<string>((void*)o, "Name"), n, StringComparison.OrdinalIgnoreCase)) throw new ArgumentException("Map exists: " + n);
 		var m = New<AcMapDMMap>(p, n); l.Add((IntPtr)m);
 		Fire(p, 1, d => d.FireMapAppended(new MapAppendedEventArgs((Map)W(m))));
 	}
@@ -402,17 +402,17 @@ internal static unsafe class Dm
 		var p = Active(); var m = Find(L(p, "dm:maps"), Ask("Map name: "));
 		Fire(p, 4, d => d.FireMapSetCurrentBegin(new MapSetCurrentBeginEventArgs((Map)W(m))));
 		if (Writing > 0) { Fire(p, 16, d => d.FireMapSetCurrentFails(new MapSetCurrentFailsEventArgs((Map)W(m)))); return; }
-		E.Set(p, "dm:current", (IntPtr)m);
+		EngineStore.Set(p, "dm:current", (IntPtr)m);
 		Fire(p, 8, d => d.FireMapSetCurrentEnd(new MapSetCurrentEndEventArgs((Map)W(m))));
 	}
 	[CommandMethod("DMERASE")] static void EraseMap()
 	{
 		var p = Active(); var l = L(p, "dm:maps"); var m = Find(l, Ask("Map name: "));
 		l.Remove((IntPtr)m);
-		if (E.Ptr(p, "dm:current") == m) E.Remove(p, "dm:current");
+		if (EngineStore.Ptr(p, "dm:current") == m) EngineStore.Remove(p, "dm:current");
 		Fire(p, 2, d => d.FireMapUnappended(new MapUnappendedEventArgs((Map)W(m), true)));
 		Fire(p, 32, d => d.FireMapGoodBye(new MapGoodByeEventArgs((Map)W(m))));
-		E.Free(m);
+		EngineStore.Free(m);
 	}
 	[CommandMethod("DMCATEGORY")] static void AddCategory()
 	{

@@ -28,7 +28,7 @@ internal unsafe partial class Module1
 	internal static T* Formats<T>(T* list, string[] names) where T : unmanaged
 	{
 		var l = Items(list);
-		if (l.Count == 0) foreach (var n in names) { var f = E.New<AcMapIEFormat>(); E.Set(f, "Name", n); l.Add((IntPtr)f); }
+		if (l.Count == 0) foreach (var n in names) { var f = EngineStore.New<AcMapIEFormat>(); EngineStore.Set(f, "Name", n); l.Add((IntPtr)f); }
 		return list;
 	}
 	static readonly Dictionary<AcadEntity, IntPtr> s_ieEntities = new Dictionary<AcadEntity, IntPtr>();
@@ -49,25 +49,25 @@ internal unsafe partial class Module1
 		layers.Clear();
 		foreach (AcadEntity a in doc.ModelSpace)
 		{
-			if (!s_ieEntities.TryGetValue(a, out var e)) s_ieEntities[a] = e = (IntPtr)E.New(8, "AcDbEntity");
+			if (!s_ieEntities.TryGetValue(a, out var e)) s_ieEntities[a] = e = (IntPtr)EngineStore.New(8, "AcDbEntity");
 			if (selectedOnly && !Items(p).Contains(e)) continue;
 			var ent = IEEntity(e);
 			var ready = new RecordReadyForExportEventArgs(ent);
 			IEFire<Exporter>("CExporterReactorImpl", p, 1, x => x.FireRecordReadyForExport(ready));
 			if (!ready.ContinueExport) continue;
 			if (!s_ieKinds.TryGetValue(a.ObjectName, out var kind)) { IEFire<Exporter>("CExporterReactorImpl", p, 4, x => x.FireExportRecordError(new ExportRecordErrorEventArgs(a.ObjectName + " cannot be exported", ent))); continue; }
-			var l = (IntPtr)(layers.Find(x => E.Get<string>((void*)(IntPtr)x, "Name") == a.Layer) ?? IntPtr.Zero);
+			var l = (IntPtr)(layers.Find(x => EngineStore.Get<string>((void*)(IntPtr)x, "Name") == a.Layer) ?? IntPtr.Zero);
 			if (l == IntPtr.Zero)
 			{
-				layers.Add(l = (IntPtr)E.New<AcMapIEInputLayer>());
-				E.Set((void*)l, "Name", a.Layer);
-				E.Set((void*)l, "records", new List<object>());
-				foreach (var c in new[] { "Handle", "Geometry" }) { var col = E.New<AcMapIEColumn>(); E.Set(col, "Name", c); Items((void*)l).Add((IntPtr)col); }
+				layers.Add(l = (IntPtr)EngineStore.New<AcMapIEInputLayer>());
+				EngineStore.Set((void*)l, "Name", a.Layer);
+				EngineStore.Set((void*)l, "records", new List<object>());
+				foreach (var c in new[] { "Handle", "Geometry" }) { var col = EngineStore.New<AcMapIEColumn>(); EngineStore.Set(col, "Name", c); Items((void*)l).Add((IntPtr)col); }
 			}
-			void* r = E.New(8, "AcDbEntity");
-			E.Set(r, "Handle", a.Handle);
-			E.Set(r, "Geometry", kind);
-			E.Get<List<object>>((void*)l, "records").Add((IntPtr)r);
+			void* r = EngineStore.New(8, "AcDbEntity");
+			EngineStore.Set(r, "Handle", a.Handle);
+			EngineStore.Set(r, "Geometry", kind);
+			EngineStore.Get<List<object>>((void*)l, "records").Add((IntPtr)r);
 			count++;
 			IEFire<Exporter>("CExporterReactorImpl", p, 2, x => x.FireRecordExported(new RecordExportedEventArgs(ent)));
 		}
@@ -80,14 +80,14 @@ internal unsafe partial class Module1
 		count = 0;
 		var doc = Autodesk.AutoCAD.Host.ActiveDocument;
 		foreach (IntPtr l in Items(p).ToArray())
-			foreach (IntPtr r in E.Get<List<object>>((void*)l, "records").ToArray())
+			foreach (IntPtr r in EngineStore.Get<List<object>>((void*)l, "records").ToArray())
 			{
 				var ready = new RecordReadyForImportEventArgs(IEEntity(r));
 				IEFire<Importer>("CImporterReactorImpl", p, 1, x => x.FireRecordReadyForImport(ready));
 				if (!ready.ContinueImport) continue;
 				if (doc == null) { IEFire<Importer>("CImporterReactorImpl", p, 4, x => x.FireImportRecordError(new ImportRecordErrorEventArgs("No drawing to import into"))); continue; }
-				void* o = E.Clone((void*)r);
-				E.Set(o, "Drawing", doc.FullName);
+				void* o = EngineStore.Clone((void*)r);
+				EngineStore.Set(o, "Drawing", doc.FullName);
 				count++;
 				IEFire<Importer>("CImporterReactorImpl", p, 2, x => x.FireRecordImported(new RecordImportedEventArgs(new ObjectId((IntPtr)o))));
 			}

@@ -15,13 +15,13 @@ internal unsafe partial class Module1
 	internal static int ODAddColumn(AcMapODTableDefinition* d, AcMapODColumnDefinition* c, int position)
 	{
 		var l = Items(d);
-		string name = E.Get<string>(c, "Name");
-		if (l.Exists(o => string.Equals(E.Get<string>((void*)(IntPtr)o, "Name"), name, StringComparison.OrdinalIgnoreCase))) return 20;
+		string name = EngineStore.Get<string>(c, "Name");
+		if (l.Exists(o => string.Equals(EngineStore.Get<string>((void*)(IntPtr)o, "Name"), name, StringComparison.OrdinalIgnoreCase))) return 20;
 		l.Insert(position < 0 || position > l.Count ? l.Count : position, (IntPtr)c);
 		return 0;
 	}
-	internal static void nch(AcMapODTableRecord* a0) => E.State(a0).Clear();
+	internal static void nch(AcMapODTableRecord* a0) => EngineStore.State(a0).Clear();
 	internal static int nci(AcMapODTableRecord* a0) => default;
-	internal static AcMapProject* ncj(AcMapODTableRecord* a0) => (AcMapProject*)E.Ptr(a0, "Project");
-	internal static void nck(AcMapODTableRecord* a0, AcMapProject* a1) => E.Set(a0, "Project", (IntPtr)a1);
+	internal static AcMapProject* ncj(AcMapODTableRecord* a0) => (AcMapProject*)EngineStore.Ptr(a0, "Project");
+	internal static void nck(AcMapODTableRecord* a0, AcMapProject* a1) => EngineStore.Set(a0, "Project", (IntPtr)a1);
 }

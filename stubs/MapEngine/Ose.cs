@@ -51,7 +51,7 @@ internal unsafe partial class Module1
 internal unsafe partial class Module1
 {
 	/// <summary>The connection reactors' constructors: the reactor keeps the connection whose events it raises.</summary>
-	internal static CConnectionReactorImpl* hgc(CConnectionReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { E.Set(p, "owner", c); return p; }
-	internal static CImportReactorImpl* hgm(CImportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { E.Set(p, "owner", c); return p; }
-	internal static CExportReactorImpl* hgt(CExportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { E.Set(p, "owner", c); return p; }
+	internal static CConnectionReactorImpl* hgc(CConnectionReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
+	internal static CImportReactorImpl* hgm(CImportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
+	internal static CExportReactorImpl* hgt(CExportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
 }

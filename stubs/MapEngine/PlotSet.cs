@@ -10,22 +10,22 @@ internal static unsafe partial class NativeMethods
 	static readonly string[] s_keys = { "Plot Layer", "PageSize", "Plot Output", "Plot Title", "Plot Device name", "Plot Style", "Show SBT", "Block Name", "Plot Rotation", "Plot RWD" };
 	static readonly string[] s_defaults = { "Off", "11.38, 8.05, 0.46, 0.22", "Paper", "", "", "", "Off", "", "0", "" };
 	static void* P => Dm.Active();
-	static Dictionary<string, string> Table => E.Get<Dictionary<string, string>>(P, "plt:table");
+	static Dictionary<string, string> Table => EngineStore.Get<Dictionary<string, string>>(P, "plt:table");
 	static int Step(Func<bool> ok) => Table != null && ok() ? RTNORM : RTERROR;
-	static int Copy(string from, string to) => Step(() => E.Get<Dictionary<string, string>>(P, from) is var d && d != null && E.Set(P, to, new Dictionary<string, string>(d)) == 0);
+	static int Copy(string from, string to) => Step(() => EngineStore.Get<Dictionary<string, string>>(P, from) is var d && d != null && EngineStore.Set(P, to, new Dictionary<string, string>(d)) == 0);
 	internal static int map_pltInit()
 	{
 		var t = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
 		for (int i = 0; i < s_keys.Length; i++) t[s_keys[i]] = s_defaults[i];
-		E.Set(P, "plt:table", t);
+		EngineStore.Set(P, "plt:table", t);
 		return RTNORM;
 	}
-	internal static int map_pltCleanup() => Step(() => E.Remove(P, "plt:table") == 0 && E.Remove(P, "plt:plotting") == 0);
+	internal static int map_pltCleanup() => Step(() => EngineStore.Remove(P, "plt:table") == 0 && EngineStore.Remove(P, "plt:plotting") == 0);
 	internal static int map_pltDefRead() => Copy("plt:saved", "plt:table");
 	internal static int map_pltDefSave() => Copy("plt:table", "plt:saved");
 	internal static int map_pltCurrSave() => Copy("plt:table", "plt:current");
-	internal static int map_pltPlot() => Step(() => Blocks().Count > 0 && E.Set(P, "plt:plotting", true) == 0);
-	internal static int map_pltRestore() => Step(() => E.Get<bool>(P, "plt:plotting") && E.Remove(P, "plt:plotting") == 0);
+	internal static int map_pltPlot() => Step(() => Blocks().Count > 0 && EngineStore.Set(P, "plt:plotting", true) == 0);
+	internal static int map_pltRestore() => Step(() => EngineStore.Get<bool>(P, "plt:plotting") && EngineStore.Remove(P, "plt:plotting") == 0);
 	internal static int map_pltCurrSet(char* a0, resbuf* a1) => Step(() =>
 	{
 		string k = new string(a0);
@@ -37,7 +37,7 @@ internal static unsafe partial class NativeMethods
 	static List<string> Blocks()
 	{
 		var l = new List<string>();
-		foreach (Autodesk.AutoCAD.Interop.Common.AcadBlock b in ((Autodesk.AutoCAD.Interop.AcadDocument)E.Get<Autodesk.AutoCAD.ApplicationServices.Document>(P, "Document").AcadDocument).Blocks) l.Add(b.Name);
+		foreach (Autodesk.AutoCAD.Interop.Common.AcadBlock b in ((Autodesk.AutoCAD.Interop.AcadDocument)EngineStore.Get<Autodesk.AutoCAD.ApplicationServices.Document>(P, "Document").AcadDocument).Blocks) l.Add(b.Name);
 		return l;
 	}
 	internal static resbuf* map_pltBlkList()

@@ -31,10 +31,10 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapTopologySource { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapValue
 {
-	public double getDouble() { fixed (void* p = &this) return E.Get<double>(p, "Double"); }
-	public short getInt16() { fixed (void* p = &this) return E.Get<short>(p, "Int16"); }
-	public int getInt32() { fixed (void* p = &this) return E.Get<int>(p, "Int32"); }
-	public char* getString() { fixed (void* p = &this) return E.Str(p, "String"); }
+	public double getDouble() { fixed (void* p = &this) return EngineStore.Get<double>(p, "Double"); }
+	public short getInt16() { fixed (void* p = &this) return EngineStore.Get<short>(p, "Int16"); }
+	public int getInt32() { fixed (void* p = &this) return EngineStore.Get<int>(p, "Int32"); }
+	public char* getString() { fixed (void* p = &this) return EngineStore.Str(p, "String"); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMgObjectFactoryBase { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcRxClass { }

@@ -16,15 +16,15 @@ using Autodesk.AutoCAD.Runtime;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapLocationCondition { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapNative
 {
-	internal static void AcMapLocationCondition_SetBoundary(AcMapLocationCondition* a0, AcMapLocationBoundary* a1) => E.Set(a0, "Boundary", (IntPtr)a1);
-	internal static int AcMapLocationCondition_SetLocationType(AcMapLocationCondition* a0, AcMap.ELocationType a1) => E.Set(a0, "LocationType", a1);
+	internal static void AcMapLocationCondition_SetBoundary(AcMapLocationCondition* a0, AcMapLocationBoundary* a1) => EngineStore.Set(a0, "Boundary", (IntPtr)a1);
+	internal static int AcMapLocationCondition_SetLocationType(AcMapLocationCondition* a0, AcMap.ELocationType a1) => EngineStore.Set(a0, "LocationType", a1);
 	internal static int AcMapQueryBranch_AppendOperand(AcMapQueryBranch* a0, AcMapQueryUnit* a1) => Insert(a0, Module1.Items(a0).Count, a1);
 	internal static int AcMapQueryBranch_GetOperandCount(AcMapQueryBranch* a0) => Module1.Items(a0).Count;
 	internal static int AcMapQueryBranch_Group(AcMapQueryBranch* a0, int a1, int a2)
 	{
 		var l = Module1.Items(a0);
 		if (a1 < 0 || a2 < 1 || a1 + a2 > l.Count) return BadArgument;
-		var g = E.New<AcMapQueryBranch>();
+		var g = EngineStore.New<AcMapQueryBranch>();
 		Module1.Items(g).AddRange(l.GetRange(a1, a2));
 		l.RemoveRange(a1, a2);
 		l.Insert(a1, (IntPtr)g);
@@ -86,7 +86,7 @@ using Autodesk.AutoCAD.Runtime;
 internal unsafe partial class Module1
 {
 	/// <summary>A query of the project; the current one reads and writes the project's current query.</summary>
-	internal static AcMapQuery* NewQuery(AcMapProject* p, bool current) { var q = E.New<AcMapQuery>(); if (current) E.Set(q, "Project", (IntPtr)p); return q; }
+	internal static AcMapQuery* NewQuery(AcMapProject* p, bool current) { var q = EngineStore.New<AcMapQuery>(); if (current) EngineStore.Set(q, "Project", (IntPtr)p); return q; }
 	/// <summary>Loads the query file; a path that is no file is the engine's ErrorInvalidPathOrFileName.</summary>
 	internal static int QueryLoad(AcMapQuery* q, string path)
 	{
@@ -94,18 +94,18 @@ internal unsafe partial class Module1
 		KeepQuery(q, Path.GetFullPath(path), File.ReadAllText(path));
 		return 0;
 	}
-	internal static void QueryLoadFromCurrent(AcMapQuery* q) { var p = E.Ptr(q, "Project"); if (p != null) KeepQuery(q, E.Get<string>(p, "QuerySource"), E.Get<string>(p, "QueryDefinition")); }
+	internal static void QueryLoadFromCurrent(AcMapQuery* q) { var p = EngineStore.Ptr(q, "Project"); if (p != null) KeepQuery(q, EngineStore.Get<string>(p, "QuerySource"), EngineStore.Get<string>(p, "QueryDefinition")); }
 	static void KeepQuery(void* q, string source, string definition)
 	{
-		E.Set(q, "Source", source);
-		E.Set(q, "Definition", definition);
-		var p = E.Ptr(q, "Project");
-		if (p != null) { E.Set(p, "QuerySource", source); E.Set(p, "QueryDefinition", definition); }
+		EngineStore.Set(q, "Source", source);
+		EngineStore.Set(q, "Definition", definition);
+		var p = EngineStore.Ptr(q, "Project");
+		if (p != null) { EngineStore.Set(p, "QuerySource", source); EngineStore.Set(p, "QueryDefinition", definition); }
 	}
 	/// <summary>A copy of an object and, at any depth, of the objects it holds as items.</summary>
 	internal static void* DeepCopy(void* p)
 	{
-		void* q = E.Clone(p);
+		void* q = EngineStore.Clone(p);
 		var l = Items(q);
 		for (int i = 0; i < l.Count; i++) if (l[i] is IntPtr x && RXObject.NativeClass.ContainsKey(x)) l[i] = (IntPtr)DeepCopy((void*)x);
 		return q;

@@ -21,8 +21,8 @@ using TT = Autodesk.Gis.Map.Topology.TopologyTypes;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapTopoNode
 {
 	public int GetEdges(HalfEdgeCollectionImp* a0) { fixed (void* p = &this) { Module1.Items(a0).AddRange(Topo.NodeEdges(p).Cast<object>()); return 0; } }
-	public bool GetMoveable() { fixed (void* p = &this) return E.Get<bool>(p, "Moveable"); }
-	public double GetResistance() { fixed (void* p = &this) return E.Get<double>(p, "Resistance"); }
+	public bool GetMoveable() { fixed (void* p = &this) return EngineStore.Get<bool>(p, "Moveable"); }
+	public double GetResistance() { fixed (void* p = &this) return EngineStore.Get<double>(p, "Resistance"); }
 	public int put_Moveable(bool a0) { fixed (void* p = &this) return Topo.SetAttr(p, "Moveable", a0); }
 	public int put_Resistance(double a0) { fixed (void* p = &this) return a0 < 0 ? (int)EC.ErrorBadInput : Topo.SetAttr(p, "Resistance", a0); }
 }
@@ -47,8 +47,8 @@ namespace LISP
 {
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct DLL_Topo
 	{
-		internal static int SetMarkerSize(AcMapMarkerStyles* a0, int a1) => a1 <= 0 ? (int)EC.ErrorTopologyInvalidHeight : E.Set(a0, "MarkerSize", a1);
-		static int Mark(void* p, string k, ETopologyMarkType t, int c) => (int)t < 1 || (int)t > 4 ? (int)EC.ErrorTopologyInvalidMarkerType : c < 0 || c > 256 ? (int)EC.ErrorTopologyInvalidColor : E.Set(p, k, ((int)t, c));
+		internal static int SetMarkerSize(AcMapMarkerStyles* a0, int a1) => a1 <= 0 ? (int)EC.ErrorTopologyInvalidHeight : EngineStore.Set(a0, "MarkerSize", a1);
+		static int Mark(void* p, string k, ETopologyMarkType t, int c) => (int)t < 1 || (int)t > 4 ? (int)EC.ErrorTopologyInvalidMarkerType : c < 0 || c > 256 ? (int)EC.ErrorTopologyInvalidColor : EngineStore.Set(p, k, ((int)t, c));
 		internal static int SetTopologyDuplicateCentroidMarker(AcMapMarkerStyles* a0, ETopologyMarkType a1, int a2) => Mark(a0, "DuplicateCentroid", a1, a2);
 		internal static int SetTopologyIncompleteAreaMarker(AcMapMarkerStyles* a0, ETopologyMarkType a1, int a2) => Mark(a0, "IncompleteArea", a1, a2);
 		internal static int SetTopologyIntersectionMarker(AcMapMarkerStyles* a0, ETopologyMarkType a1, int a2) => Mark(a0, "Intersection", a1, a2);
@@ -59,48 +59,48 @@ namespace LISP_Behind
 {
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct DLL_xDataServ
 	{
-		internal static void TopoOverlayDataAssign(AcMapTopoOverlayData* a0, AcMapTopoOverlayData* a1) { foreach (var k in E.State(a1).ToList()) if (k.Key[0] != '\0') E.Set(a0, k.Key, k.Value); }
-		internal static char* TopoOverlayDataColumnName(AcMapTopoOverlayData* a0) => E.Str(a0, "ColumnName");
-		internal static EDataType TopoOverlayDataColumnType(AcMapTopoOverlayData* a0) => E.Get<EDataType>(a0, "ColumnType");
-		internal static char* TopoOverlayDataExpression(AcMapTopoOverlayData* a0) => E.Str(a0, "Expression");
-		internal static int TopoOverlayDataSetColumnType(AcMapTopoOverlayData* a0, EDataType a1) => E.Set(a0, "ColumnType", a1);
+		internal static void TopoOverlayDataAssign(AcMapTopoOverlayData* a0, AcMapTopoOverlayData* a1) { foreach (var k in EngineStore.State(a1).ToList()) if (k.Key[0] != '\0') EngineStore.Set(a0, k.Key, k.Value); }
+		internal static char* TopoOverlayDataColumnName(AcMapTopoOverlayData* a0) => EngineStore.Str(a0, "ColumnName");
+		internal static EDataType TopoOverlayDataColumnType(AcMapTopoOverlayData* a0) => EngineStore.Get<EDataType>(a0, "ColumnType");
+		internal static char* TopoOverlayDataExpression(AcMapTopoOverlayData* a0) => EngineStore.Str(a0, "Expression");
+		internal static int TopoOverlayDataSetColumnType(AcMapTopoOverlayData* a0, EDataType a1) => EngineStore.Set(a0, "ColumnType", a1);
 	}
 }
 /// <summary>The topology model: nodes, full edges (two half edges each), polygons (rings of half edges) built from drawing objects, kept per project by name.</summary>
 internal static unsafe class Topo
 {
-	internal static List<IntPtr> L(void* p, string k) { var l = E.Get<List<IntPtr>>(p, k); if (l == null) E.Set(p, k, l = new List<IntPtr>()); return l; }
-	internal static List<ObjectId> Src(void* t, string k) { var l = E.Get<List<ObjectId>>(t, k); if (l == null) E.Set(t, k, l = new List<ObjectId>()); return l; }
+	internal static List<IntPtr> L(void* p, string k) { var l = EngineStore.Get<List<IntPtr>>(p, k); if (l == null) EngineStore.Set(p, k, l = new List<IntPtr>()); return l; }
+	internal static List<ObjectId> Src(void* t, string k) { var l = EngineStore.Get<List<ObjectId>>(t, k); if (l == null) EngineStore.Set(t, k, l = new List<ObjectId>()); return l; }
 	static void* P(IntPtr p) => (void*)p;
 	static Dictionary<string, IntPtr> Table()
 	{
 		void* scope = AcMapGetSession();
-		foreach (IntPtr p in SyncProjects()) if (E.Get<bool>(P(p), "Active")) scope = P(p);
-		var d = E.Get<Dictionary<string, IntPtr>>(scope, "Topologies");
-		if (d == null) E.Set(scope, "Topologies", d = new Dictionary<string, IntPtr>(StringComparer.OrdinalIgnoreCase));
+		foreach (IntPtr p in SyncProjects()) if (EngineStore.Get<bool>(P(p), "Active")) scope = P(p);
+		var d = EngineStore.Get<Dictionary<string, IntPtr>>(scope, "Topologies");
+		if (d == null) EngineStore.Set(scope, "Topologies", d = new Dictionary<string, IntPtr>(StringComparer.OrdinalIgnoreCase));
 		return d;
 	}
 	internal static AcMapTopology* ByName(string name) => Table().TryGetValue(name ?? "", out var p) ? (AcMapTopology*)p : New(name);
-	static AcMapTopology* New(string name) { var t = E.New<AcMapTopology>(); E.Set(t, "Name", name); return t; }
+	static AcMapTopology* New(string name) { var t = EngineStore.New<AcMapTopology>(); EngineStore.Set(t, "Name", name); return t; }
 	internal static bool Exists(string name) => name != null && Table().ContainsKey(name);
-	static bool Registered(void* t) => Table().TryGetValue(E.Get<string>(t, "Name") ?? "", out var p) && P(p) == t;
-	internal static int Status(void* t) => E.Get<int>(t, "Status");
+	static bool Registered(void* t) => Table().TryGetValue(EngineStore.Get<string>(t, "Name") ?? "", out var p) && P(p) == t;
+	internal static int Status(void* t) => EngineStore.Get<int>(t, "Status");
 	internal static int Readable(void* t) => !Registered(t) ? (int)EC.ErrorTopologyNotExist : Status(t) == 0 ? (int)EC.ErrorTopologyNotLoaded : 0;
 	internal static int Writable(void* t) => Readable(t) is int r && r != 0 ? r : Status(t) != 2 ? (int)EC.ErrorTopologyNotOpenForWrite : 0;
-	internal static int SetAttr(void* p, string k, object v) => Writable(P(E.Get<IntPtr>(p, "Topo"))) is int r && r != 0 ? r : E.Set(p, k, v);
+	internal static int SetAttr(void* p, string k, object v) => Writable(P(EngineStore.Get<IntPtr>(p, "Topo"))) is int r && r != 0 ? r : EngineStore.Set(p, k, v);
 
 	internal static int Create(AcMapTopology* t, ObjectId[] edges, ObjectId[] nodes, ObjectId[] cents, int type, int opts, double tol)
 	{
-		string name = E.Get<string>(t, "Name");
+		string name = EngineStore.Get<string>(t, "Name");
 		if (string.IsNullOrWhiteSpace(name)) return (int)EC.ErrorTopologyInvalidName;
 		if (Exists(name)) return (int)EC.ErrorTopologyExist;
 		if (tol < 0) return (int)EC.ErrorTopologyInvalidTolerance;
-		E.Set(t, "Edges", edges.ToList()); E.Set(t, "Nodes", nodes.ToList()); E.Set(t, "Centroids", cents.ToList());
-		E.Set(t, "Type", type); E.Set(t, "Opts", opts); E.Set(t, "Tol", tol);
+		EngineStore.Set(t, "Edges", edges.ToList()); EngineStore.Set(t, "Nodes", nodes.ToList()); EngineStore.Set(t, "Centroids", cents.ToList());
+		EngineStore.Set(t, "Type", type); EngineStore.Set(t, "Opts", opts); EngineStore.Set(t, "Tol", tol);
 		int r = Build(t);
 		if (r != 0) return r;
 		Table()[name] = (IntPtr)t;
-		E.Set(t, "Status", 2);
+		EngineStore.Set(t, "Status", 2);
 		return 0;
 	}
 	internal static ObjectId[] Ids(void* a) => EntityIds.Ids((IntPtr)a)?.ToArray() ?? new ObjectId[0];
@@ -114,33 +114,33 @@ internal static unsafe class Topo
 	}
 	static double[] Linear(AcadEntity e) => e is AcadLine l ? new[] { l.StartPoint[0], l.StartPoint[1], l.EndPoint[0], l.EndPoint[1] } : e is AcadLWPolyline p ? p.Coordinates : null;
 	static string Sig(void* t) => string.Join(";", new[] { "Nodes", "Edges", "Centroids" }.SelectMany(k => Src(t, k)).Select(i => EntityIds.Entity(i) is AcadEntity e ? string.Join(",", Linear(e) ?? (e as AcadPoint)?.Coordinates ?? new double[0]) : "-"));
-	internal static bool NeedsRefresh(void* t) => E.Get<string>(t, "Sig") != Sig(t);
+	internal static bool NeedsRefresh(void* t) => EngineStore.Get<string>(t, "Sig") != Sig(t);
 
 	static int Build(void* t)
 	{
 		foreach (var k in new[] { "N", "F", "P" }) L(t, k).Clear();
-		foreach (var k in new[] { "NextN", "NextF", "NextP" }) E.Set(t, k, 0);
-		double tol = E.Get<double>(t, "Tol");
+		foreach (var k in new[] { "NextN", "NextF", "NextP" }) EngineStore.Set(t, k, 0);
+		double tol = EngineStore.Get<double>(t, "Tol");
 		foreach (var id in Src(t, "Nodes").Concat(Src(t, "Centroids")))
 			if (!(EntityIds.Entity(id) is AcadPoint)) return EntityIds.Entity(id) == null ? (int)EC.ErrorTopologySourceObjectId : (int)EC.ErrorTopologyInvalidEntityType;
-		foreach (var id in Src(t, "Nodes")) { var c = ((AcadPoint)EntityIds.Entity(id)).Coordinates; E.Set(NodeAt(t, c[0], c[1], tol), "Object", id); }
+		foreach (var id in Src(t, "Nodes")) { var c = ((AcadPoint)EntityIds.Entity(id)).Coordinates; EngineStore.Set(NodeAt(t, c[0], c[1], tol), "Object", id); }
 		foreach (var id in Src(t, "Edges"))
 		{
 			var e = EntityIds.Entity(id);
 			if (e == null) return (int)EC.ErrorTopologySourceObjectId;
 			if (Linear(e) == null || Linear(e).Length < 4) return (int)EC.ErrorTopologyInvalidEntityType;
 			var f = NewEdge(t, Linear(e), id, tol);
-			if ((E.Get<int>(t, "Type") & (int)TT.Polygon) != 0 && E.Get<IntPtr>(f, "S") == E.Get<IntPtr>(f, "T")) NewPolygon(t, f);
+			if ((EngineStore.Get<int>(t, "Type") & (int)TT.Polygon) != 0 && EngineStore.Get<IntPtr>(f, "S") == EngineStore.Get<IntPtr>(f, "T")) NewPolygon(t, f);
 		}
-		E.Set(t, "Sig", Sig(t));
+		EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
-	static int Next(void* t, string k) { int n = E.Get<int>(t, k) + 1; E.Set(t, k, n); return n; }
+	static int Next(void* t, string k) { int n = EngineStore.Get<int>(t, k) + 1; EngineStore.Set(t, k, n); return n; }
 	static void* NodeAt(void* t, double x, double y, double tol)
 	{
-		foreach (var n in L(t, "N")) if (Math.Abs(E.Get<double>(P(n), "X") - x) <= tol && Math.Abs(E.Get<double>(P(n), "Y") - y) <= tol) return P(n);
-		var p = E.New<AcMapTopoNode>();
-		E.Set(p, "Topo", (IntPtr)t); E.Set(p, "Id", Next(t, "NextN")); E.Set(p, "X", x); E.Set(p, "Y", y);
+		foreach (var n in L(t, "N")) if (Math.Abs(EngineStore.Get<double>(P(n), "X") - x) <= tol && Math.Abs(EngineStore.Get<double>(P(n), "Y") - y) <= tol) return P(n);
+		var p = EngineStore.New<AcMapTopoNode>();
+		EngineStore.Set(p, "Topo", (IntPtr)t); EngineStore.Set(p, "Id", Next(t, "NextN")); EngineStore.Set(p, "X", x); EngineStore.Set(p, "Y", y);
 		L(t, "N").Add((IntPtr)p);
 		return p;
 	}
@@ -155,30 +155,30 @@ internal static unsafe class Topo
 	}
 	static void* NewEdge(void* t, double[] c, ObjectId id, double tol)
 	{
-		var f = E.New<AcMapTopoFullEdge>();
-		E.Set(f, "Topo", (IntPtr)t); E.Set(f, "Id", Next(t, "NextF")); E.Set(f, "Object", id); E.Set(f, "Pts", c); E.Set(f, "Length", Length(c));
-		E.Set(f, "S", (IntPtr)NodeAt(t, c[0], c[1], tol)); E.Set(f, "T", (IntPtr)NodeAt(t, c[c.Length - 2], c[c.Length - 1], tol));
+		var f = EngineStore.New<AcMapTopoFullEdge>();
+		EngineStore.Set(f, "Topo", (IntPtr)t); EngineStore.Set(f, "Id", Next(t, "NextF")); EngineStore.Set(f, "Object", id); EngineStore.Set(f, "Pts", c); EngineStore.Set(f, "Length", Length(c));
+		EngineStore.Set(f, "S", (IntPtr)NodeAt(t, c[0], c[1], tol)); EngineStore.Set(f, "T", (IntPtr)NodeAt(t, c[c.Length - 2], c[c.Length - 1], tol));
 		foreach (var fw in new[] { true, false })
 		{
-			var h = E.New<AcMapTopoHalfEdge>();
-			E.Set(h, "Topo", (IntPtr)t); E.Set(h, "Edge", (IntPtr)f); E.Set(h, "Resistance", Length(c));
-			E.Set(f, fw ? "H+" : "H-", (IntPtr)h);
+			var h = EngineStore.New<AcMapTopoHalfEdge>();
+			EngineStore.Set(h, "Topo", (IntPtr)t); EngineStore.Set(h, "Edge", (IntPtr)f); EngineStore.Set(h, "Resistance", Length(c));
+			EngineStore.Set(f, fw ? "H+" : "H-", (IntPtr)h);
 		}
 		L(t, "F").Add((IntPtr)f);
 		return f;
 	}
 	static void NewPolygon(void* t, void* f)
 	{
-		var pts = E.Get<double[]>(f, "Pts");
-		var r = E.New<AcMapTopoRing>();
-		L(r, "H").Add(E.Get<IntPtr>(f, "H+")); E.Set(r, "Exterior", true); E.Set(r, "Area", Area(pts)); E.Set(r, "Length", Length(pts));
-		var p = E.New<AcMapTopoPolygon>();
-		E.Set(p, "Topo", (IntPtr)t); E.Set(p, "Id", Next(t, "NextP")); L(p, "R").Add((IntPtr)r); E.Set(p, "Pts", new List<double[]> { pts });
+		var pts = EngineStore.Get<double[]>(f, "Pts");
+		var r = EngineStore.New<AcMapTopoRing>();
+		L(r, "H").Add(EngineStore.Get<IntPtr>(f, "H+")); EngineStore.Set(r, "Exterior", true); EngineStore.Set(r, "Area", Area(pts)); EngineStore.Set(r, "Length", Length(pts));
+		var p = EngineStore.New<AcMapTopoPolygon>();
+		EngineStore.Set(p, "Topo", (IntPtr)t); EngineStore.Set(p, "Id", Next(t, "NextP")); L(p, "R").Add((IntPtr)r); EngineStore.Set(p, "Pts", new List<double[]> { pts });
 		L(t, "P").Add((IntPtr)p);
-		foreach (var q in L(t, "P")) E.Set(P(q), "Centroid", Centroid(t, P(q)));
+		foreach (var q in L(t, "P")) EngineStore.Set(P(q), "Centroid", Centroid(t, P(q)));
 	}
-	static bool Contains(void* p, double x, double y) => E.Get<List<double[]>>(p, "Pts").Any(g => Inside(g, x, y));
-	internal static double PolygonArea(void* p) => L(p, "R").Sum(r => E.Get<double>(P(r), "Area"));
+	static bool Contains(void* p, double x, double y) => EngineStore.Get<List<double[]>>(p, "Pts").Any(g => Inside(g, x, y));
+	internal static double PolygonArea(void* p) => L(p, "R").Sum(r => EngineStore.Get<double>(P(r), "Area"));
 	/// <summary>The centroid object inside the polygon and inside none of the smaller polygons within it.</summary>
 	static ObjectId Centroid(void* t, void* p)
 	{
@@ -196,30 +196,30 @@ internal static unsafe class Topo
 		foreach (var k in new[] { "Nodes", "Edges", "Centroids" }) Src(t, k).RemoveAll(i => EntityIds.Entity(i) == null);
 		return Build(t);
 	}
-	internal static bool IsComplete(void* t) => L(t, "P").All(p => E.Get<ObjectId>(P(p), "Centroid") != ObjectId.Null);
+	internal static bool IsComplete(void* t) => L(t, "P").All(p => EngineStore.Get<ObjectId>(P(p), "Centroid") != ObjectId.Null);
 	internal static List<IntPtr> NodeEdges(void* n)
 	{
 		var l = new List<IntPtr>();
-		foreach (var f in L(P(E.Get<IntPtr>(n, "Topo")), "F"))
+		foreach (var f in L(P(EngineStore.Get<IntPtr>(n, "Topo")), "F"))
 		{
-			if (E.Get<IntPtr>(P(f), "S") == (IntPtr)n) l.Add(E.Get<IntPtr>(P(f), "H+"));
-			if (E.Get<IntPtr>(P(f), "T") == (IntPtr)n) l.Add(E.Get<IntPtr>(P(f), "H-"));
+			if (EngineStore.Get<IntPtr>(P(f), "S") == (IntPtr)n) l.Add(EngineStore.Get<IntPtr>(P(f), "H+"));
+			if (EngineStore.Get<IntPtr>(P(f), "T") == (IntPtr)n) l.Add(EngineStore.Get<IntPtr>(P(f), "H-"));
 		}
 		return l;
 	}
 	internal static int Fill(void* t, string k, void* a) { int r = Readable(t); if (r == 0) Module1.Items(a).AddRange(L(t, k).Cast<object>()); return r; }
 	internal static int EntityIdsOf(void* t, void* a) { var l = EntityIds.Ids((IntPtr)a); if (Registered(t)) foreach (var i in new[] { "Nodes", "Edges", "Centroids" }.SelectMany(k => Src(t, k)).Distinct()) l?.Add(i); return Registered(t) ? 0 : (int)EC.ErrorTopologyNotExist; }
-	internal static int Open(void* t, int mode) => !Registered(t) ? (int)EC.ErrorTopologyNotExist : Status(t) != 0 ? (int)EC.ErrorTopologyLoaded : mode < 0 || mode > 1 ? (int)EC.ErrorWrongMode : E.Set(t, "Status", mode + 1);
-	internal static int Close(void* t) => Readable(t) is int r && r != 0 ? r : E.Set(t, "Status", 0);
-	static IntPtr Find(void* t, string k, int id) => L(t, k).FirstOrDefault(p => E.Get<int>(P(p), "Id") == id);
+	internal static int Open(void* t, int mode) => !Registered(t) ? (int)EC.ErrorTopologyNotExist : Status(t) != 0 ? (int)EC.ErrorTopologyLoaded : mode < 0 || mode > 1 ? (int)EC.ErrorWrongMode : EngineStore.Set(t, "Status", mode + 1);
+	internal static int Close(void* t) => Readable(t) is int r && r != 0 ? r : EngineStore.Set(t, "Status", 0);
+	static IntPtr Find(void* t, string k, int id) => L(t, k).FirstOrDefault(p => EngineStore.Get<int>(P(p), "Id") == id);
 
 	internal static int DeleteNode(void* t, IntPtr n)
 	{
 		if (Writable(t) is int r && r != 0) return r;
 		if (!L(t, "N").Contains(n)) return (int)EC.ErrorTopologyIdNotExist;
-		foreach (var f in L(t, "F").Where(f => E.Get<IntPtr>(P(f), "S") == n || E.Get<IntPtr>(P(f), "T") == n).ToList()) DropEdge(t, f);
-		L(t, "N").Remove(n); Src(t, "Nodes").Remove(E.Get<ObjectId>(P(n), "Object"));
-		E.Set(t, "Sig", Sig(t));
+		foreach (var f in L(t, "F").Where(f => EngineStore.Get<IntPtr>(P(f), "S") == n || EngineStore.Get<IntPtr>(P(f), "T") == n).ToList()) DropEdge(t, f);
+		L(t, "N").Remove(n); Src(t, "Nodes").Remove(EngineStore.Get<ObjectId>(P(n), "Object"));
+		EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
 	internal static int DeleteNode(void* t, int id) => DeleteNode(t, Find(t, "N", id));
@@ -228,21 +228,21 @@ internal static unsafe class Topo
 		if (Writable(t) is int r && r != 0) return r;
 		var f = Find(t, "F", id);
 		if (f == IntPtr.Zero) return (int)EC.ErrorTopologyIdNotExist;
-		DropEdge(t, f); E.Set(t, "Sig", Sig(t));
+		DropEdge(t, f); EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
 	static void DropEdge(void* t, IntPtr f)
 	{
-		var h = new[] { E.Get<IntPtr>(P(f), "H+"), E.Get<IntPtr>(P(f), "H-") };
+		var h = new[] { EngineStore.Get<IntPtr>(P(f), "H+"), EngineStore.Get<IntPtr>(P(f), "H-") };
 		foreach (var p in L(t, "P").Where(p => L(P(p), "R").Any(r => L(P(r), "H").Intersect(h).Any())).ToList()) DropPolygon(t, p);
-		L(t, "F").Remove(f); Src(t, "Edges").Remove(E.Get<ObjectId>(P(f), "Object"));
+		L(t, "F").Remove(f); Src(t, "Edges").Remove(EngineStore.Get<ObjectId>(P(f), "Object"));
 	}
 	static void DropPolygon(void* t, IntPtr p) => L(t, "P").Remove(p);
 	internal static int DeletePolygon(void* t, IntPtr p)
 	{
 		if (Writable(t) is int r && r != 0) return r;
 		if (!L(t, "P").Contains(p)) return (int)EC.ErrorTopologyIdNotExist;
-		DropPolygon(t, p); E.Set(t, "Sig", Sig(t));
+		DropPolygon(t, p); EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
 	internal static int DeletePolygon(void* t, int id) => DeletePolygon(t, Find(t, "P", id));
@@ -254,15 +254,15 @@ internal static unsafe class Topo
 		{
 			var c = EntityIds.Entity(id) is AcadEntity e ? Linear(e) : null;
 			if (c == null) return (int)EC.ErrorTopologySourceObjectId;
-			if (Math.Abs(c[0] - c[c.Length - 2]) > E.Get<double>(t, "Tol") || Math.Abs(c[1] - c[c.Length - 1]) > E.Get<double>(t, "Tol")) return (int)EC.ErrorTopologyBuildPolygon;
+			if (Math.Abs(c[0] - c[c.Length - 2]) > EngineStore.Get<double>(t, "Tol") || Math.Abs(c[1] - c[c.Length - 1]) > EngineStore.Get<double>(t, "Tol")) return (int)EC.ErrorTopologyBuildPolygon;
 		}
 		foreach (var id in ids)
 		{
-			var f = L(t, "F").FirstOrDefault(x => E.Get<ObjectId>(P(x), "Object") == id);
-			if (f == IntPtr.Zero) { Src(t, "Edges").Add(id); f = (IntPtr)NewEdge(t, Linear(EntityIds.Entity(id)), id, E.Get<double>(t, "Tol")); }
+			var f = L(t, "F").FirstOrDefault(x => EngineStore.Get<ObjectId>(P(x), "Object") == id);
+			if (f == IntPtr.Zero) { Src(t, "Edges").Add(id); f = (IntPtr)NewEdge(t, Linear(EntityIds.Entity(id)), id, EngineStore.Get<double>(t, "Tol")); }
 			NewPolygon(t, P(f));
 		}
-		E.Set(t, "Sig", Sig(t));
+		EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
 	/// <summary>The first polygon takes the second's area and boundary; edges the two share leave the boundary.</summary>
@@ -271,15 +271,15 @@ internal static unsafe class Topo
 		if (Writable(t) is int r && r != 0) return r;
 		if (!L(t, "P").Contains(a) || !L(t, "P").Contains(b) || a == b) return (int)EC.ErrorTopologyIdNotExist;
 		var hs = L(P(a), "R").Concat(L(P(b), "R")).SelectMany(x => L(P(x), "H")).ToList();
-		var edges = hs.Select(h => E.Get<IntPtr>(P(h), "Edge")).ToList();
-		var ring = E.New<AcMapTopoRing>();
-		E.Set(ring, "Exterior", true);
-		L(ring, "H").AddRange(hs.Where(h => edges.Count(f => f == E.Get<IntPtr>(P(h), "Edge")) == 1));
-		E.Set(ring, "Area", PolygonArea(P(a)) + PolygonArea(P(b)));
-		E.Set(ring, "Length", L(ring, "H").Sum(h => E.Get<double>(P(E.Get<IntPtr>(P(h), "Edge")), "Length")));
+		var edges = hs.Select(h => EngineStore.Get<IntPtr>(P(h), "Edge")).ToList();
+		var ring = EngineStore.New<AcMapTopoRing>();
+		EngineStore.Set(ring, "Exterior", true);
+		L(ring, "H").AddRange(hs.Where(h => edges.Count(f => f == EngineStore.Get<IntPtr>(P(h), "Edge")) == 1));
+		EngineStore.Set(ring, "Area", PolygonArea(P(a)) + PolygonArea(P(b)));
+		EngineStore.Set(ring, "Length", L(ring, "H").Sum(h => EngineStore.Get<double>(P(EngineStore.Get<IntPtr>(P(h), "Edge")), "Length")));
 		L(P(a), "R").Clear(); L(P(a), "R").Add((IntPtr)ring);
-		E.Get<List<double[]>>(P(a), "Pts").AddRange(E.Get<List<double[]>>(P(b), "Pts"));
-		if (E.Get<ObjectId>(P(a), "Centroid") == ObjectId.Null) E.Set(P(a), "Centroid", E.Get<ObjectId>(P(b), "Centroid"));
+		EngineStore.Get<List<double[]>>(P(a), "Pts").AddRange(EngineStore.Get<List<double[]>>(P(b), "Pts"));
+		if (EngineStore.Get<ObjectId>(P(a), "Centroid") == ObjectId.Null) EngineStore.Set(P(a), "Centroid", EngineStore.Get<ObjectId>(P(b), "Centroid"));
 		L(t, "P").Remove(b);
 		return 0;
 	}
@@ -287,8 +287,8 @@ internal static unsafe class Topo
 	internal static int Merge(void* t, int a, int b) => Merge(t, Find(t, "P", a), Find(t, "P", b));
 	internal static IEnumerable<IntPtr> Children(void* p)
 	{
-		void* t = P(E.Get<IntPtr>(p, "Topo"));
-		return L(t, "P").Where(q => P(q) != p && PolygonArea(P(q)) < PolygonArea(p) && E.Get<List<double[]>>(P(q), "Pts").All(g => Contains(p, g[0], g[1])));
+		void* t = P(EngineStore.Get<IntPtr>(p, "Topo"));
+		return L(t, "P").Where(q => P(q) != p && PolygonArea(P(q)) < PolygonArea(p) && EngineStore.Get<List<double[]>>(P(q), "Pts").All(g => Contains(p, g[0], g[1])));
 	}
 
 	/// <summary>Least-cost walk from a node: a half edge costs its resistance plus the resistance of the node it enters; an edge is walked only along its direction.</summary>
@@ -301,12 +301,12 @@ internal static unsafe class Topo
 			done.Add(u);
 			foreach (var f in L(t, "F"))
 			{
-				int dir = E.Get<int>(P(f), "Direction");
+				int dir = EngineStore.Get<int>(P(f), "Direction");
 				foreach (var fw in new[] { true, false })
 				{
-					if (E.Get<IntPtr>(P(f), fw ? "S" : "T") != u || dir == (fw ? -1 : 1)) continue;
-					var v = E.Get<IntPtr>(P(f), fw ? "T" : "S");
-					double c = best[u].c + E.Get<double>(P(E.Get<IntPtr>(P(f), fw ? "H+" : "H-")), "Resistance") + E.Get<double>(P(v), "Resistance");
+					if (EngineStore.Get<IntPtr>(P(f), fw ? "S" : "T") != u || dir == (fw ? -1 : 1)) continue;
+					var v = EngineStore.Get<IntPtr>(P(f), fw ? "T" : "S");
+					double c = best[u].c + EngineStore.Get<double>(P(EngineStore.Get<IntPtr>(P(f), fw ? "H+" : "H-")), "Resistance") + EngineStore.Get<double>(P(v), "Resistance");
 					if (!best.ContainsKey(v) || c < best[v].c) best[v] = (c, f, u);
 				}
 			}
@@ -362,12 +362,12 @@ internal static unsafe class Topo
 		if (!Registered(source) || overlay == null || !Registered(overlay)) return (int)EC.ErrorTopologyNotExist;
 		if (source == overlay) return (int)EC.ErrorTopologyOverlayItself;
 		var t = New(name);
-		int r = Create(t, Src(source, "Edges").ToArray(), Src(source, "Nodes").ToArray(), Src(source, "Centroids").ToArray(), E.Get<int>(source, "Type"), E.Get<int>(source, "Opts"), E.Get<double>(source, "Tol"));
-		if (r != 0) { E.Free(t); return r; }
-		E.Set(t, "Description", description); E.Set(t, "Operation", op); E.Set(t, "Overlay", E.Get<string>(overlay, "Name")); E.Set(t, "Status", 0);
+		int r = Create(t, Src(source, "Edges").ToArray(), Src(source, "Nodes").ToArray(), Src(source, "Centroids").ToArray(), EngineStore.Get<int>(source, "Type"), EngineStore.Get<int>(source, "Opts"), EngineStore.Get<double>(source, "Tol"));
+		if (r != 0) { EngineStore.Free(t); return r; }
+		EngineStore.Set(t, "Description", description); EngineStore.Set(t, "Operation", op); EngineStore.Set(t, "Overlay", EngineStore.Get<string>(overlay, "Name")); EngineStore.Set(t, "Status", 0);
 		return 0;
 	}
-	internal static void* Markers(void* t) { var p = E.Get<IntPtr>(t, "Markers"); if (p == IntPtr.Zero) E.Set(t, "Markers", p = (IntPtr)E.New<AcMapMarkerStyles>()); return P(p); }
+	internal static void* Markers(void* t) { var p = EngineStore.Get<IntPtr>(t, "Markers"); if (p == IntPtr.Zero) EngineStore.Set(t, "Markers", p = (IntPtr)EngineStore.New<AcMapMarkerStyles>()); return P(p); }
 }
 internal unsafe partial class Module1
 {
@@ -403,7 +403,7 @@ internal unsafe partial class Module1
 	internal static nint tpm_varlist(double a0)
 	{
 		resbuf* head = null;
-		if (s_vars.TryGetValue(a0, out var l)) for (int i = l.Count - 1; i >= 0; i--) { var b = E.New<resbuf>(); b->restype = (short)l[i].action; b->rbnext = head; head = b; }
+		if (s_vars.TryGetValue(a0, out var l)) for (int i = l.Count - 1; i >= 0; i--) { var b = EngineStore.New<resbuf>(); b->restype = (short)l[i].action; b->rbnext = head; head = b; }
 		return (nint)head;
 	}
 	internal static int TopologyAddPolygons(AcMapTopology* a0, NativeObjectIdArray* a1) => Topo.AddPolygons(a0, Topo.Ids(a1));
@@ -415,50 +415,50 @@ internal unsafe partial class Module1
 	internal static int TopologyDeleteNode(AcMapTopology* a0, int a1) => Topo.DeleteNode(a0, a1);
 	internal static int TopologyDeletePolygon(AcMapTopology* a0, AcMapTopoPolygon* a1) => Topo.DeletePolygon(a0, (IntPtr)a1);
 	internal static int TopologyDeletePolygon(AcMapTopology* a0, int a1) => Topo.DeletePolygon(a0, a1);
-	internal static char* TopologyGetDescription(AcMapTopology* a0) => E.Str(a0, "Description");
+	internal static char* TopologyGetDescription(AcMapTopology* a0) => EngineStore.Str(a0, "Description");
 	internal static int TopologyGetEntityIds(AcMapTopology* a0, NativeObjectIdArray* a1) => Topo.EntityIdsOf(a0, a1);
 	internal static int TopologyGetFullEdges(AcMapTopology* a0, NativeFullEdgeArray* a1) => Topo.Fill(a0, "F", a1);
 	internal static void* TopologyGetMarkerStyles(AcMapTopology* a0) => Topo.Markers(a0);
-	internal static char* TopologyGetName(AcMapTopology* a0) => E.Str(a0, "Name");
+	internal static char* TopologyGetName(AcMapTopology* a0) => EngineStore.Str(a0, "Name");
 	internal static int TopologyGetNodes(AcMapTopology* a0, NativeNodeArray* a1) => Topo.Fill(a0, "N", a1);
 	internal static int TopologyGetPolygons(AcMapTopology* a0, NativePolygonArray* a1) => Topo.Fill(a0, "P", a1);
 	internal static Autodesk.Gis.Map.Topology.Status TopologyGetStatus(AcMapTopology* a0) => (Autodesk.Gis.Map.Topology.Status)Topo.Status(a0);
-	internal static TT TopologyGetType(AcMapTopology* a0) => (TT)E.Get<int>(a0, "Type");
+	internal static TT TopologyGetType(AcMapTopology* a0) => (TT)EngineStore.Get<int>(a0, "Type");
 	internal static bool TopologyIsComplete(AcMapTopology* a0) => Topo.IsComplete(a0);
-	internal static bool TopologyIsFixed(AcMapTopology* a0) => (E.Get<int>(a0, "Type") & (int)TT.Fixed) != 0;
-	internal static bool TopologyIsLinear(AcMapTopology* a0) => (E.Get<int>(a0, "Type") & (int)TT.Linear) != 0;
-	internal static bool TopologyIsLogical(AcMapTopology* a0) => (E.Get<int>(a0, "Type") & (int)TT.Logical) != 0;
-	internal static bool TopologyIsPoint(AcMapTopology* a0) => (E.Get<int>(a0, "Type") & (int)TT.Point) != 0;
-	internal static bool TopologyIsPolygon(AcMapTopology* a0) => (E.Get<int>(a0, "Type") & (int)TT.Polygon) != 0;
+	internal static bool TopologyIsFixed(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Fixed) != 0;
+	internal static bool TopologyIsLinear(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Linear) != 0;
+	internal static bool TopologyIsLogical(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Logical) != 0;
+	internal static bool TopologyIsPoint(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Point) != 0;
+	internal static bool TopologyIsPolygon(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Polygon) != 0;
 	internal static int TopologyMergePolygons(AcMapTopology* a0, AcMapTopoPolygon* a1, AcMapTopoPolygon* a2) => Topo.Merge(a0, (IntPtr)a1, (IntPtr)a2);
-	internal static int TopologyMergePolygons(AcMapTopology* a0, NativeLongList* a1) => Topo.Merge(a0, Items(a1).Select(i => Topo.L(a0, "P").FirstOrDefault(p => E.Get<int>((void*)p, "Id") == (int)i)));
+	internal static int TopologyMergePolygons(AcMapTopology* a0, NativeLongList* a1) => Topo.Merge(a0, Items(a1).Select(i => Topo.L(a0, "P").FirstOrDefault(p => EngineStore.Get<int>((void*)p, "Id") == (int)i)));
 	internal static int TopologyMergePolygons(AcMapTopology* a0, NativePolygonArray* a1) => Topo.Merge(a0, Items(a1).Cast<IntPtr>());
 	internal static int TopologyMergePolygons(AcMapTopology* a0, int a1, int a2) => Topo.Merge(a0, a1, a2);
 	internal static bool TopologyNeedsRefresh(AcMapTopology* a0) => Topo.NeedsRefresh(a0);
 	internal static int TopologyOpen(AcMapTopology* a0, AcMapTopology.EOpenMode a1) => Topo.Open(a0, (int)a1);
 	internal static int TopologyOpen(AcMapTopology* a0, AcMapTopology.EOpenMode a1, bool a2, bool a3, object a4) => Topo.Open(a0, (int)a1);
 	internal static int TopologyRefresh(AcMapTopology* a0) => Topo.Refresh(a0);
-	internal static int TopologySetCentroidCreationSettings(AcMapTopology* a0, AcMapPointCreationSettings* a1) => E.Set(a0, "CentroidSettings", (IntPtr)a1);
-	internal static int TopologySetEdgeCreationSettings(AcMapTopology* a0, AcMapEntityCreationSettings* a1) => E.Set(a0, "EdgeSettings", (IntPtr)a1);
-	internal static int TopologySetNodeCreationSettings(AcMapTopology* a0, AcMapPointCreationSettings* a1) => E.Set(a0, "NodeSettings", (IntPtr)a1);
-	internal static int TopologyShowGeometry(AcMapTopology* a0, int a1) => a1 < 0 || a1 > 256 ? (int)EC.ErrorTopologyInvalidColor : E.Set(a0, "Color", a1);
+	internal static int TopologySetCentroidCreationSettings(AcMapTopology* a0, AcMapPointCreationSettings* a1) => EngineStore.Set(a0, "CentroidSettings", (IntPtr)a1);
+	internal static int TopologySetEdgeCreationSettings(AcMapTopology* a0, AcMapEntityCreationSettings* a1) => EngineStore.Set(a0, "EdgeSettings", (IntPtr)a1);
+	internal static int TopologySetNodeCreationSettings(AcMapTopology* a0, AcMapPointCreationSettings* a1) => EngineStore.Set(a0, "NodeSettings", (IntPtr)a1);
+	internal static int TopologyShowGeometry(AcMapTopology* a0, int a1) => a1 < 0 || a1 > 256 ? (int)EC.ErrorTopologyInvalidColor : EngineStore.Set(a0, "Color", a1);
 	internal static int TopologyTraceBestPath(AcMapTopology* a0, NativeElementArray* a1, AcMapTopoNode* a2, AcMapTopoNode* a3, NativeNodeArray* a4, AcMapTraceParameters* a5) => Topo.BestPath(a0, a1, (IntPtr)a2, (IntPtr)a3, Items(a4).Cast<IntPtr>().ToList());
 	internal static int TopologyTraceFlood(AcMapTopology* a0, NativeElementArray* a1, AcMapTopoNode* a2, AcMapFloodParameters* a3) => Topo.Flood(a0, a1, (IntPtr)a2);
 	internal static int TopologyTraceLeastCostPath(AcMapTopology* a0, NativeElementArray* a1, AcMapTopoNode* a2, AcMapTopoNode* a3, AcMapTraceParameters* a4) => Topo.LeastCost(a0, a1, (IntPtr)a2, (IntPtr)a3);
-	internal static Autodesk.Gis.Map.Topology.FullEdgeDirection ngf(AcMapTopoFullEdge* a0) => (Autodesk.Gis.Map.Topology.FullEdgeDirection)E.Get<int>(a0, "Direction");
+	internal static Autodesk.Gis.Map.Topology.FullEdgeDirection ngf(AcMapTopoFullEdge* a0) => (Autodesk.Gis.Map.Topology.FullEdgeDirection)EngineStore.Get<int>(a0, "Direction");
 	internal static int ngg(AcMapTopoFullEdge* a0, AcMapTopoFullEdge.EDirection a1) => (int)a1 < -1 || (int)a1 > 1 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Direction", (int)a1);
-	internal static double ngh(AcMapTopoFullEdge* a0, bool a1) => E.Get<double>((void*)E.Get<IntPtr>(a0, a1 ? "H+" : "H-"), "Resistance");
-	internal static int ngi(AcMapTopoFullEdge* a0, bool a1, double a2) => ngq((AcMapTopoHalfEdge*)E.Get<IntPtr>(a0, a1 ? "H+" : "H-"), a2);
-	internal static double ngj(AcMapTopoFullEdge* a0) => E.Get<double>(a0, "Length");
+	internal static double ngh(AcMapTopoFullEdge* a0, bool a1) => EngineStore.Get<double>((void*)EngineStore.Get<IntPtr>(a0, a1 ? "H+" : "H-"), "Resistance");
+	internal static int ngi(AcMapTopoFullEdge* a0, bool a1, double a2) => ngq((AcMapTopoHalfEdge*)EngineStore.Get<IntPtr>(a0, a1 ? "H+" : "H-"), a2);
+	internal static double ngj(AcMapTopoFullEdge* a0) => EngineStore.Get<double>(a0, "Length");
 	internal static int ngq(AcMapTopoHalfEdge* a0, double a1) => a1 < 0 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Resistance", a1);
-	internal static double ngr(AcMapTopoHalfEdge* a0) => E.Get<double>(a0, "Resistance");
+	internal static double ngr(AcMapTopoHalfEdge* a0) => EngineStore.Get<double>(a0, "Resistance");
 	internal static int nka(AcMapTopoPolygon* a0, NativePolygonArray* a1) { Items(a1).AddRange(Topo.Children(a0).Cast<object>()); return 0; }
-	internal static double nkc(AcMapTopoPolygon* a0) => Topo.L(a0, "R").Sum(r => E.Get<double>((void*)r, "Length"));
+	internal static double nkc(AcMapTopoPolygon* a0) => Topo.L(a0, "R").Sum(r => EngineStore.Get<double>((void*)r, "Length"));
 	internal static double nkd(AcMapTopoPolygon* a0) => Topo.PolygonArea(a0);
 	internal static int nkf(AcMapTopoPolygon* a0, NativeRingArray* a1) { Items(a1).AddRange(Topo.L(a0, "R").Cast<object>()); return 0; }
-	internal static double nkg(AcMapTopoRing* a0) => E.Get<double>(a0, "Length");
-	internal static double nkh(AcMapTopoRing* a0) => E.Get<double>(a0, "Area");
-	internal static bool nki(AcMapTopoRing* a0) => E.Get<bool>(a0, "Exterior");
+	internal static double nkg(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Length");
+	internal static double nkh(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Area");
+	internal static bool nki(AcMapTopoRing* a0) => EngineStore.Get<bool>(a0, "Exterior");
 	internal static void SetOverlayDataElement(long a0, AcMapTopoOverlayData* a1) { }
 	internal static int nkk(AcMapTopoRing* a0, HalfEdgeCollectionImp* a1) { Items(a1).AddRange(Topo.L(a0, "H").Cast<object>()); return 0; }
 	internal static AcMapTopology* TopologyByName(string name) => Topo.ByName(name);

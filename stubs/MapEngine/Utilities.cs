@@ -5,9 +5,9 @@ using System.Runtime.InteropServices;
 
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapObjectId
 {
-	public ulong drawingId() { fixed (void* p = &this) return E.Get<ulong>(p, "Drawing"); }
-	public bool equals(AcMapObjectId* a0) { fixed (void* p = &this) return drawingId() == a0->drawingId() && E.Get<int>(p, "Object") == E.Get<int>(a0, "Object"); }
-	public int init(AcMapObjectId* a0) { fixed (void* p = &this) { E.Set(p, "Drawing", a0->drawingId()); E.Set(p, "Object", E.Get<int>(a0, "Object")); } return 0; }
-	public void nullId() { fixed (void* p = &this) { E.Remove(p, "Drawing"); E.Remove(p, "Object"); } }
+	public ulong drawingId() { fixed (void* p = &this) return EngineStore.Get<ulong>(p, "Drawing"); }
+	public bool equals(AcMapObjectId* a0) { fixed (void* p = &this) return drawingId() == a0->drawingId() && EngineStore.Get<int>(p, "Object") == EngineStore.Get<int>(a0, "Object"); }
+	public int init(AcMapObjectId* a0) { fixed (void* p = &this) { EngineStore.Set(p, "Drawing", a0->drawingId()); EngineStore.Set(p, "Object", EngineStore.Get<int>(a0, "Object")); } return 0; }
+	public void nullId() { fixed (void* p = &this) { EngineStore.Remove(p, "Drawing"); EngineStore.Remove(p, "Object"); } }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct QueryUnitCollectionImpl { }
