@@ -13,7 +13,7 @@ namespace Autodesk.AutoCAD.Interop
     {
         public AcadDocument ActiveDocument => ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Com ?? throw new COMException("No active document");
         public AcadDocuments Documents { get; } = new AcadDocuments();
-        public void ZoomCenter(object Center, double Magnify) { var d = ActiveDocument; d.Vars["VIEWCTR"] = Acad.P(Center); d.Vars["VIEWSIZE"] = Magnify; }
+        public void ZoomCenter(object Center, double Magnify) { var d = ActiveDocument; d.Vars["VIEWCTR"] = Acad.Point(Center); d.Vars["VIEWSIZE"] = Magnify; }
     }
 
     public class AcadDocuments
@@ -46,7 +46,7 @@ namespace Autodesk.AutoCAD.Interop
         public void SetVariable(string Name, object Value)
         {
             var old = GetVariable(Name);
-            Vars[Name] = old is double[] ? Acad.P(Value is string s ? s.Split(',') : Value) : Convert.ChangeType(Value, old.GetType(), CultureInfo.InvariantCulture);
+            Vars[Name] = old is double[] ? Acad.Point(Value is string s ? s.Split(',') : Value) : Convert.ChangeType(Value, old.GetType(), CultureInfo.InvariantCulture);
         }
         public event BeginDocCloseEventHandler BeginDocClose;
         public event EndCommandEventHandler EndCommand;
@@ -81,7 +81,7 @@ namespace Autodesk.AutoCAD.Interop
         public void Delete() => owner.L.Remove(this);
         public void SelectByPolygon(AcSelect Mode, object PointsList, object FilterType = null, object FilterData = null)
         {
-            var a = Acad.D(PointsList); var g = new double[a.Length / 3 * 2];
+            var a = Acad.Doubles(PointsList); var g = new double[a.Length / 3 * 2];
             for (int i = 0; i < g.Length / 2; i++) { g[2 * i] = a[3 * i]; g[2 * i + 1] = a[3 * i + 1]; }
             foreach (AcadEntity e in owner.D.ModelSpace)
             {
@@ -121,9 +121,9 @@ namespace Autodesk.AutoCAD.Interop.Common
     static class Acad
     {
         internal static bool Eq(string a, string b) => string.Equals(a, b, StringComparison.OrdinalIgnoreCase);
-        internal static double[] D(object o) => ((IEnumerable)o).Cast<object>().Select(x => Convert.ToDouble(x, CultureInfo.InvariantCulture)).ToArray();
-        internal static double[] P(object o) { var d = D(o); Array.Resize(ref d, 3); return d; }
-        internal static string F(double[] p) => string.Join(" ", Enumerable.Range(0, p.Length / 2).Select(i => p[2 * i].ToString("0.###", CultureInfo.InvariantCulture) + "," + p[2 * i + 1].ToString("0.###", CultureInfo.InvariantCulture)));
+        internal static double[] Doubles(object o) => ((IEnumerable)o).Cast<object>().Select(x => Convert.ToDouble(x, CultureInfo.InvariantCulture)).ToArray();
+        internal static double[] Point(object o) { var d = Doubles(o); Array.Resize(ref d, 3); return d; }
+        internal static string FormatPoints(double[] p) => string.Join(" ", Enumerable.Range(0, p.Length / 2).Select(i => p[2 * i].ToString("0.###", CultureInfo.InvariantCulture) + "," + p[2 * i + 1].ToString("0.###", CultureInfo.InvariantCulture)));
         internal static bool Inside(double[] g, double x, double y)
         {
             bool c = false;
@@ -131,10 +131,10 @@ namespace Autodesk.AutoCAD.Interop.Common
                 if ((g[i + 1] > y) != (g[j + 1] > y) && x < (g[j] - g[i]) * (y - g[i + 1]) / (g[j + 1] - g[i + 1]) + g[i]) c = !c;
             return c;
         }
-        static double O(double ax, double ay, double bx, double by, double cx, double cy) => Math.Sign((bx - ax) * (cy - ay) - (by - ay) * (cx - ax));
+        static double Orientation(double ax, double ay, double bx, double by, double cx, double cy) => Math.Sign((bx - ax) * (cy - ay) - (by - ay) * (cx - ax));
         static bool Seg(double[] a, int i, double[] b, int j) =>
-            O(a[i], a[i + 1], a[i + 2], a[i + 3], b[j], b[j + 1]) * O(a[i], a[i + 1], a[i + 2], a[i + 3], b[j + 2], b[j + 3]) <= 0 &&
-            O(b[j], b[j + 1], b[j + 2], b[j + 3], a[i], a[i + 1]) * O(b[j], b[j + 1], b[j + 2], b[j + 3], a[i + 2], a[i + 3]) <= 0 &&
+            Orientation(a[i], a[i + 1], a[i + 2], a[i + 3], b[j], b[j + 1]) * Orientation(a[i], a[i + 1], a[i + 2], a[i + 3], b[j + 2], b[j + 3]) <= 0 &&
+            Orientation(b[j], b[j + 1], b[j + 2], b[j + 3], a[i], a[i + 1]) * Orientation(b[j], b[j + 1], b[j + 2], b[j + 3], a[i + 2], a[i + 3]) <= 0 &&
             Math.Max(a[i], a[i + 2]) >= Math.Min(b[j], b[j + 2]) && Math.Max(b[j], b[j + 2]) >= Math.Min(a[i], a[i + 2]) &&
             Math.Max(a[i + 1], a[i + 3]) >= Math.Min(b[j + 1], b[j + 3]) && Math.Max(b[j + 1], b[j + 3]) >= Math.Min(a[i + 1], a[i + 3]);
         internal static bool Crosses(double[] g, double[] p)
@@ -209,7 +209,7 @@ namespace Autodesk.AutoCAD.Interop.Common
         internal virtual double[] Pts => new double[0];
         internal virtual string Info => "";
         public override string ToString() => Handle + " " + ObjectName + " " + layer + (C.ColorMethod == AcColorMethod.acColorMethodByLayer ? "" : " c=" + C)
-            + (Lineweight == ACAD_LWEIGHT.acLnWtByLayer ? "" : " w=" + (int)Lineweight) + " " + Acad.F(Pts) + Info;
+            + (Lineweight == ACAD_LWEIGHT.acLnWtByLayer ? "" : " w=" + (int)Lineweight) + " " + Acad.FormatPoints(Pts) + Info;
     }
 
     public class AcadModelSpace : IEnumerable
@@ -220,15 +220,15 @@ namespace Autodesk.AutoCAD.Interop.Common
         public AcadEntity Item(object Index) => L[Convert.ToInt32(Index)];
         public IEnumerator GetEnumerator() => L.ToList().GetEnumerator();
         internal T Add<T>(T e) where T : AcadEntity { L.Add(e); return e; }
-        public AcadLWPolyline AddLightWeightPolyline(object VerticesList) => Add(new AcadLWPolyline(d) { Coordinates = Acad.D(VerticesList) });
-        public AcadPoint AddPoint(object Point) => Add(new AcadPoint(d) { Coordinates = Acad.P(Point) });
-        public AcadText AddText(string TextString, object InsertionPoint, double Height) => Add(new AcadText(d) { TextString = TextString, InsertionPoint = Acad.P(InsertionPoint), Height = Height });
+        public AcadLWPolyline AddLightWeightPolyline(object VerticesList) => Add(new AcadLWPolyline(d) { Coordinates = Acad.Doubles(VerticesList) });
+        public AcadPoint AddPoint(object Point) => Add(new AcadPoint(d) { Coordinates = Acad.Point(Point) });
+        public AcadText AddText(string TextString, object InsertionPoint, double Height) => Add(new AcadText(d) { TextString = TextString, InsertionPoint = Acad.Point(InsertionPoint), Height = Height });
         public AcadDimAligned AddDimAligned(object ExtLine1Point, object ExtLine2Point, object TextPosition) => Add(new AcadDimAligned(d, ExtLine1Point, ExtLine2Point, TextPosition));
         public AcadDimAngular AddDimAngular(object AngleVertex, object FirstEndPoint, object SecondEndPoint, object TextPoint) => Add(new AcadDimAngular(d, AngleVertex, FirstEndPoint, SecondEndPoint, TextPoint));
         public AcadBlockReference InsertBlock(object InsertionPoint, string Name, double Xscale, double Yscale, double ZScale, double Rotation, object Password = null)
         {
             var b = d.Blocks.Item(Name);
-            return Add(new AcadBlockReference(d, b) { InsertionPoint = Acad.P(InsertionPoint) });
+            return Add(new AcadBlockReference(d, b) { InsertionPoint = Acad.Point(InsertionPoint) });
         }
         public Acad3DSolid AddExtrudedSolid(AcadRegion Profile, double Height, double TaperAngle) => Add(new Acad3DSolid(d) { Profile = Profile.Coordinates, Height = Height });
     }
@@ -268,7 +268,7 @@ namespace Autodesk.AutoCAD.Interop.Common
     public class AcadDimension : AcadEntity
     {
         internal readonly double[][] P;
-        internal AcadDimension(AcadDocument d, string name, object[] pts) : base(d, name) { P = pts.Select(Acad.P).ToArray(); }
+        internal AcadDimension(AcadDocument d, string name, object[] pts) : base(d, name) { P = pts.Select(Acad.Point).ToArray(); }
         public string TextOverride { get; set; } = "";
         public double TextHeight { get; set; } = 2.5;
         public double ArrowheadSize { get; set; } = 2.5;

@@ -25,7 +25,7 @@ internal unsafe partial class Module1
 	/// <summary>The annotation template name of a block definition of the active drawing (its ObjectId: the block's handle), when its name has the template prefix.</summary>
 	internal static string AnnotationTemplateName(Autodesk.AutoCAD.DatabaseServices.ObjectId id)
 	{
-		foreach (Autodesk.AutoCAD.Interop.Common.AcadBlock b in ((Autodesk.AutoCAD.Interop.AcadDocument)EngineStore.Get<Autodesk.AutoCAD.ApplicationServices.Document>(Dm.Active(), "Document").AcadDocument).Blocks)
+		foreach (Autodesk.AutoCAD.Interop.Common.AcadBlock b in ((Autodesk.AutoCAD.Interop.AcadDocument)EngineStore.Get<Autodesk.AutoCAD.ApplicationServices.Document>(DisplayEngine.Active(), "Document").AcadDocument).Blocks)
 			if (Convert.ToInt64(b.Handle, 16) == id.OldId && b.Name.StartsWith(AcMapAnnotationManager.Prefix, StringComparison.OrdinalIgnoreCase)) return b.Name.Substring(AcMapAnnotationManager.Prefix.Length);
 		return null;
 	}

@@ -18,9 +18,9 @@ using Autodesk.Gis.Map.DisplayManagement;
 	{
 		fixed (void* p = &this)
 		{
-			if (p == null || a0 == null) return Dm.eNullPtr;
+			if (p == null || a0 == null) return DisplayEngine.eNullPtr;
 			var ids = EntityIds.Ids((IntPtr)a0);
-			if (ids.Any(i => EntityIds.Entity(i) == null)) return Dm.eInvalidInput;
+			if (ids.Any(i => EntityIds.Entity(i) == null)) return DisplayEngine.eInvalidInput;
 			foreach (var i in ids) Module1.Items(p).Add(new System.Collections.DictionaryEntry(i, EntityIds.IdOf(EntityIds.Entity(i).Copy())));
 			return 0;
 		}
@@ -37,10 +37,10 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMDefaultStyle
 {
-	public int ClearFade() { fixed (void* p = &this) return Dm.Modified(p, EngineStore.Remove(p, "Fade")); }
+	public int ClearFade() { fixed (void* p = &this) return DisplayEngine.Modified(p, EngineStore.Remove(p, "Fade")); }
 	public AcMapDMDefaultStyle.DefaultStyleType GetStyleType() { fixed (void* p = &this) return EngineStore.Get<AcMapDMDefaultStyle.DefaultStyleType>(p, "StyleType"); }
 	public bool IsFadeCleared() { fixed (void* p = &this) return !EngineStore.Has(p, "Fade"); }
-	public int SetFade(byte a0) { fixed (void* p = &this) return Dm.Modified(p, EngineStore.Set(p, "Fade", a0)); }
+	public int SetFade(byte a0) { fixed (void* p = &this) return DisplayEngine.Modified(p, EngineStore.Set(p, "Fade", a0)); }
 	public int SetStyleType(AcMapDMDefaultStyle.DefaultStyleType a0) { fixed (void* p = &this) return EngineStore.Set(p, "StyleType", a0); }
 	internal enum DefaultStyleType {  }
 }
@@ -59,22 +59,22 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMEntityStyle
 {
-	internal static int clearColor(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Color"));
-	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "LineWeight"));
-	internal static int clearLinetype(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Linetype"));
-	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "LinetypeScale"));
-	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "PlotstyleName"));
+	internal static int clearColor(AcMapDMEntityStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "Color"));
+	internal static int clearLineWeight(AcMapDMEntityStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "LineWeight"));
+	internal static int clearLinetype(AcMapDMEntityStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "Linetype"));
+	internal static int clearLinetypeScale(AcMapDMEntityStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "LinetypeScale"));
+	internal static int clearPlotstyleName(AcMapDMEntityStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "PlotstyleName"));
 	internal static bool isColorCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "Color");
 	internal static bool isLineWeightCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "LineWeight");
 	internal static bool isLinetypeCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "Linetype");
 	internal static bool isLinetypeScaleCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "LinetypeScale");
 	internal static bool isPlotstyleNameCleared(AcMapDMEntityStyle* a0) => !EngineStore.Has(a0, "PlotstyleName");
-	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, EngineStore.Set(a0, "LineWeight", a1));
-	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => a1 <= 0 ? Dm.eInvalidInput : Dm.Modified(a0, EngineStore.Set(a0, "LinetypeScale", a1));
+	internal static int setLineWeight(AcMapDMEntityStyle* a0, AcDb.LineWeight a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "LineWeight", a1));
+	internal static int setLinetypeScale(AcMapDMEntityStyle* a0, double a1) => a1 <= 0 ? DisplayEngine.eInvalidInput : DisplayEngine.Modified(a0, EngineStore.Set(a0, "LinetypeScale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureDataSourceDescriptor
 {
-	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => Dm.Made(a0);
+	internal static AcMapDMFeatureDataSourceDescriptor* operator_new(AcMapDMFeatureDataSourceDescriptor* a0) => DisplayEngine.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMFeatureElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGisDataSourceDescriptor { }
@@ -83,7 +83,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMGroup
 {
 	public bool HasChildrenInSpecifiedVisibleState(bool a0, double a1) => default;
-	public long NewIterator(bool a0, bool a1) { fixed (void* p = &this) return Dm.Iterator<AcMapDMAllItemsIterator>(p, a0); }
+	public long NewIterator(bool a0, bool a1) { fixed (void* p = &this) return DisplayEngine.Iterator<AcMapDMAllItemsIterator>(p, a0); }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMItem
 {
@@ -94,7 +94,7 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerDataSourceDescriptor
 {
-	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => Dm.Made(a0);
+	internal static AcMapDMLayerDataSourceDescriptor* operator_new(AcMapDMLayerDataSourceDescriptor* a0) => DisplayEngine.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLayerElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMLegend { }
@@ -102,16 +102,16 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMMap
 {
 	void* P { get { fixed (void* p = &this) return p; } }
-	List<object> T => Dm.L(P, "Scales");
+	List<object> T => DisplayEngine.ListAt(P, "Scales");
 	public void ActivateDrawOrder() => EngineStore.Set(P, "DrawOrderDefined", true);
-	public long GetReverseEnumerator(bool a0, bool a1) => Dm.Iterator<AcMapDMAllDrawOrderItemsIterator>(P, false);
+	public long GetReverseEnumerator(bool a0, bool a1) => DisplayEngine.Iterator<AcMapDMAllDrawOrderItemsIterator>(P, false);
 	public int addScaleThreshold(double a0, double a1) => Add(a0, false);
-	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : Dm.eInvalidInput;
+	public int copyScaleThreshold(double a0, double a1) => T.Contains(a1) ? Add(a0, true) : DisplayEngine.eInvalidInput;
 	int Add(double s, bool copy)
 	{
-		if (s <= 0 || T.Contains(s)) return Dm.eInvalidInput;
+		if (s <= 0 || T.Contains(s)) return DisplayEngine.eInvalidInput;
 		T.Add(s); T.Sort();
-		var p = P; Dm.MapFire(p, 1 << 4, m => m.FireScaleAdded(new ScaleAddedEventArgs(s, copy)));
+		var p = P; DisplayEngine.MapFire(p, 1 << 4, m => m.FireScaleAdded(new ScaleAddedEventArgs(s, copy)));
 		return 0;
 	}
 	public double currentScaleThreshold() => getThresholdFor(getCurrentScale());
@@ -128,36 +128,36 @@ using Autodesk.Gis.Map.DisplayManagement;
 	public int modifyScaleThreshold(double a0, double a1)
 	{
 		int i = T.IndexOf(a0);
-		if (i < 0 || a1 <= 0 || T.Contains(a1)) return Dm.eInvalidInput;
+		if (i < 0 || a1 <= 0 || T.Contains(a1)) return DisplayEngine.eInvalidInput;
 		T[i] = a1; T.Sort();
-		var p = P; Dm.MapFire(p, 1 << 6, m => m.FireScaleModified(new ScaleModifiedEventArgs(a1, a0)));
+		var p = P; DisplayEngine.MapFire(p, 1 << 6, m => m.FireScaleModified(new ScaleModifiedEventArgs(a1, a0)));
 		return 0;
 	}
-	public int removeScaleThreshold(double a0) => T.IndexOf(a0) is int i && i >= 0 ? removeScaleThreshold((ulong)i) : Dm.eInvalidInput;
+	public int removeScaleThreshold(double a0) => T.IndexOf(a0) is int i && i >= 0 ? removeScaleThreshold((ulong)i) : DisplayEngine.eInvalidInput;
 	public int removeScaleThreshold(ulong a0)
 	{
-		if (a0 >= (ulong)T.Count) return Dm.eInvalidIndex;
+		if (a0 >= (ulong)T.Count) return DisplayEngine.eInvalidIndex;
 		var s = (double)T[(int)a0]; T.RemoveAt((int)a0);
-		var p = P; Dm.MapFire(p, 1 << 5, m => m.FireScaleErased(new ScaleErasedEventArgs(s)));
+		var p = P; DisplayEngine.MapFire(p, 1 << 5, m => m.FireScaleErased(new ScaleErasedEventArgs(s)));
 		return 0;
 	}
 	public int requery()
 	{
-		var p = P; var w = (Map)Dm.W(p);
-		Dm.MapFire(p, 1 << 16, m => m.FireUpdateStylizationBegin(new UpdateStylizationBeginEventArgs(w)));
+		var p = P; var w = (Map)DisplayEngine.Wrap(p);
+		DisplayEngine.MapFire(p, 1 << 16, m => m.FireUpdateStylizationBegin(new UpdateStylizationBeginEventArgs(w)));
 		EngineStore.Set(p, "Stylized", true);
-		Dm.MapFire(p, 1 << 18, m => m.FireUpdateStylizationEnd(new UpdateStylizationEndEventArgs(w)));
+		DisplayEngine.MapFire(p, 1 << 18, m => m.FireUpdateStylizationEnd(new UpdateStylizationEndEventArgs(w)));
 		return 0;
 	}
 	public int resumeFixingDrawOrder(bool a0) { int n = Math.Max(0, EngineStore.Get<int>(P, "Suspended") - 1); EngineStore.Set(P, "Suspended", n); return n; }
 	public int save(void* a0, int a1) => default;
 	public int scaleThresholdCount() => T.Count;
-	public int setCurrentScale(double a0, bool a1) => Dm.SetScale(P, a0);
-	public int setCurrentScaleThresholdIndex(ulong a0) => a0 < (ulong)T.Count ? Dm.SetScale(P, (double)T[(int)a0]) : Dm.eInvalidIndex;
+	public int setCurrentScale(double a0, bool a1) => DisplayEngine.SetScale(P, a0);
+	public int setCurrentScaleThresholdIndex(ulong a0) => a0 < (ulong)T.Count ? DisplayEngine.SetScale(P, (double)T[(int)a0]) : DisplayEngine.eInvalidIndex;
 	public void setDrawOrderMode(int a0) => EngineStore.Set(P, "DrawOrderMode", a0);
-	public int setLinetypeScale(double a0, double a1) => a0 > 0 ? EngineStore.Set(P, "Ltscale@" + getThresholdFor(a1), a0) : Dm.eInvalidInput;
+	public int setLinetypeScale(double a0, double a1) => a0 > 0 ? EngineStore.Set(P, "Ltscale@" + getThresholdFor(a1), a0) : DisplayEngine.eInvalidInput;
 	public int setLinkToFileEnabled(bool a0, double a1) => EngineStore.Set(P, "Link@" + getThresholdFor(a1), a0);
-	public int setThumbnailDimensions(double a0, double a1) => a0 > 0 && a1 > 0 ? EngineStore.Set(P, "Thumbnail", new[] { a0, a1 }) : Dm.eInvalidInput;
+	public int setThumbnailDimensions(double a0, double a1) => a0 > 0 && a1 > 0 ? EngineStore.Set(P, "Thumbnail", new[] { a0, a1 }) : DisplayEngine.eInvalidInput;
 	public void setThumbnailFraming(bool a0) => EngineStore.Set(P, "ThumbnailFraming", a0);
 	public int suspendFixingDrawOrder() { int n = EngineStore.Get<int>(P, "Suspended") + 1; EngineStore.Set(P, "Suspended", n); return n; }
 }
@@ -175,56 +175,56 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMRasterStyle
 {
-	internal static int clearBrightness(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Brightness"));
-	internal static int clearContrast(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Contrast"));
-	internal static int clearFade(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Fade"));
-	internal static int clearTransparency(AcMapDMRasterStyle* a0) => Dm.Modified(a0, EngineStore.Remove(a0, "Transparency"));
+	internal static int clearBrightness(AcMapDMRasterStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "Brightness"));
+	internal static int clearContrast(AcMapDMRasterStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "Contrast"));
+	internal static int clearFade(AcMapDMRasterStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "Fade"));
+	internal static int clearTransparency(AcMapDMRasterStyle* a0) => DisplayEngine.Modified(a0, EngineStore.Remove(a0, "Transparency"));
 	internal static bool isBrightnessCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Brightness");
 	internal static bool isContrastCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Contrast");
 	internal static bool isFadeCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Fade");
 	internal static bool isTransparencyCleared(AcMapDMRasterStyle* a0) => !EngineStore.Has(a0, "Transparency");
-	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, EngineStore.Set(a0, "Brightness", a1));
-	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, EngineStore.Set(a0, "Contrast", a1));
-	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => Dm.Modified(a0, EngineStore.Set(a0, "Fade", a1));
-	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => Dm.Modified(a0, EngineStore.Set(a0, "Transparency", a1));
+	internal static int setBrightness(AcMapDMRasterStyle* a0, sbyte a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Brightness", a1));
+	internal static int setContrast(AcMapDMRasterStyle* a0, sbyte a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Contrast", a1));
+	internal static int setFade(AcMapDMRasterStyle* a0, sbyte a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Fade", a1));
+	internal static int setTransparency(AcMapDMRasterStyle* a0, bool a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Transparency", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEAnnotationStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
-	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
+	internal static int getColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => DisplayEngine.GetColor(a0, a1);
 	internal static bool isSymbolStyle(AcMapDMSEAnnotationStyle* a0) => EngineStore.Get<bool>(a0, "SymbolStyle");
 	internal static bool layerIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool lineWeightIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool linetypeIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEAnnotationStyle* a0) => default;
-	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
-	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => Dm.Modified(a0, EngineStore.Set(a0, "LineWeight", a1));
-	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
-	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Scale", a1));
+	internal static int setColor(AcMapDMSEAnnotationStyle* a0, AcCmColor* a1) => DisplayEngine.SetColor(a0, a1);
+	internal static int setLineWeight(AcMapDMSEAnnotationStyle* a0, AcDb.LineWeight a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "LineWeight", a1));
+	internal static int setRotation(AcMapDMSEAnnotationStyle* a0, double a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
+	internal static int setScale(AcMapDMSEAnnotationStyle* a0, double a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Scale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSEHatchStyle
 {
 	internal static bool colorIsExpression(AcMapDMSEHatchStyle* a0) => default;
-	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
+	internal static int getColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => DisplayEngine.GetColor(a0, a1);
 	internal static bool layerIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSEHatchStyle* a0) => default;
 	internal static bool scaleIsExpression(AcMapDMSEHatchStyle* a0) => default;
-	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => Dm.SetColor(a0, a1);
-	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
-	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Scale", a1));
+	internal static int setColor(AcMapDMSEHatchStyle* a0, AcCmColor* a1) => DisplayEngine.SetColor(a0, a1);
+	internal static int setRotation(AcMapDMSEHatchStyle* a0, double a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
+	internal static int setScale(AcMapDMSEHatchStyle* a0, double a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Scale", a1));
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMSETextStyle
 {
 	internal static bool colorIsExpression(AcMapDMSETextStyle* a0) => default;
-	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => Dm.GetColor(a0, a1);
+	internal static int getColor(AcMapDMSETextStyle* a0, AcCmColor* a1) => DisplayEngine.GetColor(a0, a1);
 	internal static bool heightIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool justificationIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool layerIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal static bool rotationIsExpression(AcMapDMSETextStyle* a0) => default;
-	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Height", a1));
-	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => Dm.Modified(a0, EngineStore.Set(a0, "Justification", a1));
-	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => Dm.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
+	internal static int setHeight(AcMapDMSETextStyle* a0, double a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Height", a1));
+	internal static int setJustification(AcMapDMSETextStyle* a0, AcMapDMSETextStyle.Justification a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Justification", a1));
+	internal static int setRotation(AcMapDMSETextStyle* a0, double a1) => DisplayEngine.Modified(a0, EngineStore.Set(a0, "Rotation", a1));
 	internal static bool styleIsExpression(AcMapDMSETextStyle* a0) => default;
 	internal enum Justification {  }
 }
@@ -292,16 +292,16 @@ using Autodesk.Gis.Map.DisplayManagement;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoElementDataSourceDescriptor
 {
-	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => Dm.Made(a0);
+	internal static AcMapDMTopoElementDataSourceDescriptor* operator_new(AcMapDMTopoElementDataSourceDescriptor* a0) => DisplayEngine.Made(a0);
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryDataSourceDescriptor { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDMTopoQueryElement { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapDisplayManager
 {
-	internal static uint getStatus() => Dm.Writing > 0 ? 1u : 0u;
-	internal static bool hasDMData(AcMapProject* a0) => Dm.L(a0, "dm:maps").Count > 0 || EngineStore.Ptr(a0, "dm:lib") is var l && l != null && Module1.Items(l).Count > 0;
-	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) => Dm.Writing++;
-	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { if (Dm.Writing > 0) Dm.Writing--; }
+	internal static uint getStatus() => DisplayEngine.Writing > 0 ? 1u : 0u;
+	internal static bool hasDMData(AcMapProject* a0) => DisplayEngine.ListAt(a0, "dm:maps").Count > 0 || EngineStore.Ptr(a0, "dm:lib") is var l && l != null && Module1.Items(l).Count > 0;
+	internal static void onBeginWritingToDataStore(AcDbDatabase* a0) => DisplayEngine.Writing++;
+	internal static void onEndWritingToDataStore(AcDbDatabase* a0) { if (DisplayEngine.Writing > 0) DisplayEngine.Writing--; }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapHatchAlteration { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapProject { }
@@ -319,15 +319,15 @@ using Autodesk.Gis.Map.DisplayManagement;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleCategory
 {
-	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => Dm.Move(a0, a1, a2, 256, d => d.FireCategoryModified(new CategoryModifiedEventArgs((StyleCategory)Dm.W(a0))));
-	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => Dm.RemoveAt(a0, a1, 1024, (d, s) => d.FireStyleUnappended(new StyleUnappendedEventArgs((Style)s, true)));
+	internal static int move(AcMapDMStyleCategory* a0, ushort a1, ushort a2) => DisplayEngine.Move(a0, a1, a2, 256, d => d.FireCategoryModified(new CategoryModifiedEventArgs((StyleCategory)DisplayEngine.Wrap(a0))));
+	internal static int removeAt(AcMapDMStyleCategory* a0, ushort a1) => DisplayEngine.RemoveAt(a0, a1, 1024, (d, s) => d.FireStyleUnappended(new StyleUnappendedEventArgs((Style)s, true)));
 	internal static ushort styleCount(AcMapDMStyleCategory* a0) => (ushort)Module1.Items(a0).Count;
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct CMapDMStyleLibrary
 {
 	internal static ushort categoryCount(AcMapDMStyleLibrary* a0) => (ushort)Module1.Items(a0).Count;
-	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => Dm.Move(a0, a1, a2, 0, null);
-	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => Dm.RemoveAt(a0, a1, 128, (d, c) => d.FireCategoryUnappended(new CategoryUnappendedEventArgs((StyleLibrary)Dm.W(a0), (StyleCategory)c, true)));
+	internal static int move(AcMapDMStyleLibrary* a0, ushort a1, ushort a2) => DisplayEngine.Move(a0, a1, a2, 0, null);
+	internal static int removeAt(AcMapDMStyleLibrary* a0, ushort a1) => DisplayEngine.RemoveAt(a0, a1, 128, (d, c) => d.FireCategoryUnappended(new CategoryUnappendedEventArgs((StyleLibrary)DisplayEngine.Wrap(a0), (StyleCategory)c, true)));
 }
 namespace AcDb
 {
@@ -335,15 +335,15 @@ namespace AcDb
 }
 internal unsafe partial class Module1
 {
-	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => Dm.Made(a0);
-	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => Dm.Made(a0);
-	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => Dm.Made(a0);
+	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => DisplayEngine.Made(a0);
+	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => DisplayEngine.Made(a0);
+	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => DisplayEngine.Made(a0);
 	internal static void lvh(AcMapDMThematicTableRow* a0) { }
 	internal static void nwd(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
 }
 
 /// <summary>Each project's display-management data (maps, current map, style library of categories of styles), the engine commands that change it, and the project reactor callbacks the changes fire.</summary>
-internal static unsafe class Dm
+internal static unsafe class DisplayEngine
 {
 	internal const int eNullPtr = 2, eInvalidInput = 3, eInvalidIndex = 5;
 	/// <summary>A constructor run in place: the block becomes an engine object of its class.</summary>
@@ -353,21 +353,21 @@ internal static unsafe class Dm
 	internal static int SetColor(void* style, void* c) { if (c == null) return eNullPtr; EngineStore.Free(EngineStore.Ptr(style, "Color")); EngineStore.Set(style, "Color", (IntPtr)EngineStore.Clone(c)); return Modified(style, 0); }
 	internal static Autodesk.AutoCAD.Colors.Color NewColor() => (Autodesk.AutoCAD.Colors.Color)DisposableWrapper.Create(typeof(Autodesk.AutoCAD.Colors.Color), (IntPtr)EngineStore.New<AcCmColor>(), true);
 	internal static int Writing;
-	internal static List<object> L(void* p, string key) { var l = EngineStore.Get<List<object>>(p, key); if (l == null) EngineStore.Set(p, key, l = new List<object>()); return l; }
+	internal static List<object> ListAt(void* p, string key) { var l = EngineStore.Get<List<object>>(p, key); if (l == null) EngineStore.Set(p, key, l = new List<object>()); return l; }
 	internal static void* Lib(void* p) { var l = EngineStore.Ptr(p, "dm:lib"); if (l == null) { l = New<AcMapDMStyleLibrary>(p, null); EngineStore.Set(p, "dm:lib", (IntPtr)l); } return l; }
 	static T* New<T>(void* p, string name) where T : unmanaged => (T*)New(p, name, typeof(T).Name);
 	static void* New(void* p, string name, string cls) { var o = EngineStore.New(8, cls); EngineStore.Set(o, "Project", (IntPtr)p); EngineStore.Set(o, "MapProject", (IntPtr)p); EngineStore.Set(o, "Name", name); return o; }
-	internal static object W(void* o) => Module1.Wrap((IntPtr)o);
+	internal static object Wrap(void* o) => Module1.Wrap((IntPtr)o);
 	static void* Proj(void* o) => EngineStore.Ptr(o, "Project");
 	internal static void Fire(void* proj, long flag, Action<DisplayManager> f) => Session.Fire(flag == 4096 ? "ScaleChangeReactor" : "ConcreteProjectReactor", flag, o => { if (o is DisplayManager d && d.Project?.UnmanagedObject == (IntPtr)proj) f(d); });
-	internal static int Modified(void* style, int r) { Fire(Proj(style), 2048, d => d.FireStyleModified(new StyleModifiedEventArgs((Style)W(style)))); return r; }
+	internal static int Modified(void* style, int r) { Fire(Proj(style), 2048, d => d.FireStyleModified(new StyleModifiedEventArgs((Style)Wrap(style)))); return r; }
 	internal static int SetScale(void* map, double s)
 	{
 		if (s <= 0) return eInvalidInput;
 		double old = EngineStore.Get<double>(map, "CurrentScale");
 		EngineStore.Set(map, "CurrentScale", s);
 		Fire(Proj(map), 4096, d => d.FireScaleChanged(new ScaleChangedEventArgs()));
-		MapFire(map, 1 << 3, m => m.FireCurrentScaleModified(new CurrentScaleModifiedEventArgs((Map)W(map), old, s)));
+		MapFire(map, 1 << 3, m => m.FireCurrentScaleModified(new CurrentScaleModifiedEventArgs((Map)Wrap(map), old, s)));
 		return 0;
 	}
 	internal static void MapFire(void* map, long flag, Action<CMgdDMMapEventImpl> f) => Session.Fire("CDMMapReactorImpl", flag, o => { if (o is CMgdDMMapEventImpl m && m.Native == map) f(m); });
@@ -383,7 +383,7 @@ internal static unsafe class Dm
 	{
 		var l = Module1.Items(o);
 		if (i >= l.Count) return eInvalidIndex;
-		var x = W((void*)(IntPtr)l[i]); l.RemoveAt(i);
+		var x = Wrap((void*)(IntPtr)l[i]); l.RemoveAt(i);
 		Fire(Proj(o), flag, d => f(d, x));
 		return 0;
 	}
@@ -392,33 +392,33 @@ internal static unsafe class Dm
 	static void* Find(List<object> l, string name) { foreach (IntPtr o in l) if (string.Equals(EngineStore.Get<string>((void*)o, "Name"), name, StringComparison.OrdinalIgnoreCase)) return (void*)o; throw new ArgumentException("No such item: " + name); }
 	[CommandMethod("DMMAP")] static void AddMap()
 	{
-		var p = Active(); var n = Ask("New map name: "); var l = L(p, "dm:maps");
+		var p = Active(); var n = Ask("New map name: "); var l = ListAt(p, "dm:maps");
 		foreach (IntPtr o in l) if (string.Equals(EngineStore.Get<string>((void*)o, "Name"), n, StringComparison.OrdinalIgnoreCase)) throw new ArgumentException("Map exists: " + n);
 		var m = New<AcMapDMMap>(p, n); l.Add((IntPtr)m);
-		Fire(p, 1, d => d.FireMapAppended(new MapAppendedEventArgs((Map)W(m))));
+		Fire(p, 1, d => d.FireMapAppended(new MapAppendedEventArgs((Map)Wrap(m))));
 	}
 	[CommandMethod("DMCURRENT")] static void SetCurrent()
 	{
-		var p = Active(); var m = Find(L(p, "dm:maps"), Ask("Map name: "));
-		Fire(p, 4, d => d.FireMapSetCurrentBegin(new MapSetCurrentBeginEventArgs((Map)W(m))));
-		if (Writing > 0) { Fire(p, 16, d => d.FireMapSetCurrentFails(new MapSetCurrentFailsEventArgs((Map)W(m)))); return; }
+		var p = Active(); var m = Find(ListAt(p, "dm:maps"), Ask("Map name: "));
+		Fire(p, 4, d => d.FireMapSetCurrentBegin(new MapSetCurrentBeginEventArgs((Map)Wrap(m))));
+		if (Writing > 0) { Fire(p, 16, d => d.FireMapSetCurrentFails(new MapSetCurrentFailsEventArgs((Map)Wrap(m)))); return; }
 		EngineStore.Set(p, "dm:current", (IntPtr)m);
-		Fire(p, 8, d => d.FireMapSetCurrentEnd(new MapSetCurrentEndEventArgs((Map)W(m))));
+		Fire(p, 8, d => d.FireMapSetCurrentEnd(new MapSetCurrentEndEventArgs((Map)Wrap(m))));
 	}
 	[CommandMethod("DMERASE")] static void EraseMap()
 	{
-		var p = Active(); var l = L(p, "dm:maps"); var m = Find(l, Ask("Map name: "));
+		var p = Active(); var l = ListAt(p, "dm:maps"); var m = Find(l, Ask("Map name: "));
 		l.Remove((IntPtr)m);
 		if (EngineStore.Ptr(p, "dm:current") == m) EngineStore.Remove(p, "dm:current");
-		Fire(p, 2, d => d.FireMapUnappended(new MapUnappendedEventArgs((Map)W(m), true)));
-		Fire(p, 32, d => d.FireMapGoodBye(new MapGoodByeEventArgs((Map)W(m))));
+		Fire(p, 2, d => d.FireMapUnappended(new MapUnappendedEventArgs((Map)Wrap(m), true)));
+		Fire(p, 32, d => d.FireMapGoodBye(new MapGoodByeEventArgs((Map)Wrap(m))));
 		EngineStore.Free(m);
 	}
 	[CommandMethod("DMCATEGORY")] static void AddCategory()
 	{
 		var p = Active(); var lib = Lib(p); var c = New<AcMapDMStyleCategory>(p, Ask("New category name: "));
 		Module1.Items(lib).Add((IntPtr)c);
-		Fire(p, 64, d => d.FireCategoryAppended(new CategoryAppendedEventArgs((StyleLibrary)W(lib), (StyleCategory)W(c))));
+		Fire(p, 64, d => d.FireCategoryAppended(new CategoryAppendedEventArgs((StyleLibrary)Wrap(lib), (StyleCategory)Wrap(c))));
 	}
 	[CommandMethod("DMSTYLE")] static void AddStyle()
 	{
@@ -429,6 +429,6 @@ internal static unsafe class Dm
 		if (a.Length < 2 || RXObject.WrapperType(cls) == null) throw new ArgumentException("Style name or kind");
 		var s = New(p, a[1], cls);
 		Module1.Items(c).Add((IntPtr)s);
-		Fire(p, 512, d => d.FireStyleAppendedToCategory(new StyleAppendedToCategoryEventArgs((StyleCategory)W(c), (Style)W(s))));
+		Fire(p, 512, d => d.FireStyleAppendedToCategory(new StyleAppendedToCategoryEventArgs((StyleCategory)Wrap(c), (Style)Wrap(s))));
 	}
 }

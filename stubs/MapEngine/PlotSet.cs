@@ -9,7 +9,7 @@ internal static unsafe partial class NativeMethods
 	const int RTNORM = 5100, RTERROR = -5001, RTREAL = 5001, RTSTR = 5005, RTNIL = 5019, RTT = 5021;
 	static readonly string[] s_keys = { "Plot Layer", "PageSize", "Plot Output", "Plot Title", "Plot Device name", "Plot Style", "Show SBT", "Block Name", "Plot Rotation", "Plot RWD" };
 	static readonly string[] s_defaults = { "Off", "11.38, 8.05, 0.46, 0.22", "Paper", "", "", "", "Off", "", "0", "" };
-	static void* P => Dm.Active();
+	static void* P => DisplayEngine.Active();
 	static Dictionary<string, string> Table => EngineStore.Get<Dictionary<string, string>>(P, "plt:table");
 	static int Step(Func<bool> ok) => Table != null && ok() ? RTNORM : RTERROR;
 	static int Copy(string from, string to) => Step(() => EngineStore.Get<Dictionary<string, string>>(P, from) is var d && d != null && EngineStore.Set(P, to, new Dictionary<string, string>(d)) == 0);

@@ -69,13 +69,13 @@ namespace LISP_Behind
 /// <summary>The topology model: nodes, full edges (two half edges each), polygons (rings of half edges) built from drawing objects, kept per project by name.</summary>
 internal static unsafe class Topo
 {
-	internal static List<IntPtr> L(void* p, string k) { var l = EngineStore.Get<List<IntPtr>>(p, k); if (l == null) EngineStore.Set(p, k, l = new List<IntPtr>()); return l; }
+	internal static List<IntPtr> ListAt(void* p, string k) { var l = EngineStore.Get<List<IntPtr>>(p, k); if (l == null) EngineStore.Set(p, k, l = new List<IntPtr>()); return l; }
 	internal static List<ObjectId> Src(void* t, string k) { var l = EngineStore.Get<List<ObjectId>>(t, k); if (l == null) EngineStore.Set(t, k, l = new List<ObjectId>()); return l; }
-	static void* P(IntPtr p) => (void*)p;
+	static void* AsPointer(IntPtr p) => (void*)p;
 	static Dictionary<string, IntPtr> Table()
 	{
 		void* scope = AcMapGetSession();
-		foreach (IntPtr p in SyncProjects()) if (EngineStore.Get<bool>(P(p), "Active")) scope = P(p);
+		foreach (IntPtr p in SyncProjects()) if (EngineStore.Get<bool>(AsPointer(p), "Active")) scope = AsPointer(p);
 		var d = EngineStore.Get<Dictionary<string, IntPtr>>(scope, "Topologies");
 		if (d == null) EngineStore.Set(scope, "Topologies", d = new Dictionary<string, IntPtr>(StringComparer.OrdinalIgnoreCase));
 		return d;
@@ -83,11 +83,11 @@ internal static unsafe class Topo
 	internal static AcMapTopology* ByName(string name) => Table().TryGetValue(name ?? "", out var p) ? (AcMapTopology*)p : New(name);
 	static AcMapTopology* New(string name) { var t = EngineStore.New<AcMapTopology>(); EngineStore.Set(t, "Name", name); return t; }
 	internal static bool Exists(string name) => name != null && Table().ContainsKey(name);
-	static bool Registered(void* t) => Table().TryGetValue(EngineStore.Get<string>(t, "Name") ?? "", out var p) && P(p) == t;
+	static bool Registered(void* t) => Table().TryGetValue(EngineStore.Get<string>(t, "Name") ?? "", out var p) && AsPointer(p) == t;
 	internal static int Status(void* t) => EngineStore.Get<int>(t, "Status");
 	internal static int Readable(void* t) => !Registered(t) ? (int)EC.ErrorTopologyNotExist : Status(t) == 0 ? (int)EC.ErrorTopologyNotLoaded : 0;
 	internal static int Writable(void* t) => Readable(t) is int r && r != 0 ? r : Status(t) != 2 ? (int)EC.ErrorTopologyNotOpenForWrite : 0;
-	internal static int SetAttr(void* p, string k, object v) => Writable(P(EngineStore.Get<IntPtr>(p, "Topo"))) is int r && r != 0 ? r : EngineStore.Set(p, k, v);
+	internal static int SetAttr(void* p, string k, object v) => Writable(AsPointer(EngineStore.Get<IntPtr>(p, "Topo"))) is int r && r != 0 ? r : EngineStore.Set(p, k, v);
 
 	internal static int Create(AcMapTopology* t, ObjectId[] edges, ObjectId[] nodes, ObjectId[] cents, int type, int opts, double tol)
 	{
@@ -118,7 +118,7 @@ internal static unsafe class Topo
 
 	static int Build(void* t)
 	{
-		foreach (var k in new[] { "N", "F", "P" }) L(t, k).Clear();
+		foreach (var k in new[] { "N", "F", "P" }) ListAt(t, k).Clear();
 		foreach (var k in new[] { "NextN", "NextF", "NextP" }) EngineStore.Set(t, k, 0);
 		double tol = EngineStore.Get<double>(t, "Tol");
 		foreach (var id in Src(t, "Nodes").Concat(Src(t, "Centroids")))
@@ -138,10 +138,10 @@ internal static unsafe class Topo
 	static int Next(void* t, string k) { int n = EngineStore.Get<int>(t, k) + 1; EngineStore.Set(t, k, n); return n; }
 	static void* NodeAt(void* t, double x, double y, double tol)
 	{
-		foreach (var n in L(t, "N")) if (Math.Abs(EngineStore.Get<double>(P(n), "X") - x) <= tol && Math.Abs(EngineStore.Get<double>(P(n), "Y") - y) <= tol) return P(n);
+		foreach (var n in ListAt(t, "N")) if (Math.Abs(EngineStore.Get<double>(AsPointer(n), "X") - x) <= tol && Math.Abs(EngineStore.Get<double>(AsPointer(n), "Y") - y) <= tol) return AsPointer(n);
 		var p = EngineStore.New<AcMapTopoNode>();
 		EngineStore.Set(p, "Topo", (IntPtr)t); EngineStore.Set(p, "Id", Next(t, "NextN")); EngineStore.Set(p, "X", x); EngineStore.Set(p, "Y", y);
-		L(t, "N").Add((IntPtr)p);
+		ListAt(t, "N").Add((IntPtr)p);
 		return p;
 	}
 	static double Length(double[] c) { double s = 0; for (int i = 2; i + 1 < c.Length; i += 2) s += Math.Sqrt(Math.Pow(c[i] - c[i - 2], 2) + Math.Pow(c[i + 1] - c[i - 1], 2)); return s; }
@@ -164,28 +164,28 @@ internal static unsafe class Topo
 			EngineStore.Set(h, "Topo", (IntPtr)t); EngineStore.Set(h, "Edge", (IntPtr)f); EngineStore.Set(h, "Resistance", Length(c));
 			EngineStore.Set(f, fw ? "H+" : "H-", (IntPtr)h);
 		}
-		L(t, "F").Add((IntPtr)f);
+		ListAt(t, "F").Add((IntPtr)f);
 		return f;
 	}
 	static void NewPolygon(void* t, void* f)
 	{
 		var pts = EngineStore.Get<double[]>(f, "Pts");
 		var r = EngineStore.New<AcMapTopoRing>();
-		L(r, "H").Add(EngineStore.Get<IntPtr>(f, "H+")); EngineStore.Set(r, "Exterior", true); EngineStore.Set(r, "Area", Area(pts)); EngineStore.Set(r, "Length", Length(pts));
+		ListAt(r, "H").Add(EngineStore.Get<IntPtr>(f, "H+")); EngineStore.Set(r, "Exterior", true); EngineStore.Set(r, "Area", Area(pts)); EngineStore.Set(r, "Length", Length(pts));
 		var p = EngineStore.New<AcMapTopoPolygon>();
-		EngineStore.Set(p, "Topo", (IntPtr)t); EngineStore.Set(p, "Id", Next(t, "NextP")); L(p, "R").Add((IntPtr)r); EngineStore.Set(p, "Pts", new List<double[]> { pts });
-		L(t, "P").Add((IntPtr)p);
-		foreach (var q in L(t, "P")) EngineStore.Set(P(q), "Centroid", Centroid(t, P(q)));
+		EngineStore.Set(p, "Topo", (IntPtr)t); EngineStore.Set(p, "Id", Next(t, "NextP")); ListAt(p, "R").Add((IntPtr)r); EngineStore.Set(p, "Pts", new List<double[]> { pts });
+		ListAt(t, "P").Add((IntPtr)p);
+		foreach (var q in ListAt(t, "P")) EngineStore.Set(AsPointer(q), "Centroid", Centroid(t, AsPointer(q)));
 	}
 	static bool Contains(void* p, double x, double y) => EngineStore.Get<List<double[]>>(p, "Pts").Any(g => Inside(g, x, y));
-	internal static double PolygonArea(void* p) => L(p, "R").Sum(r => EngineStore.Get<double>(P(r), "Area"));
+	internal static double PolygonArea(void* p) => ListAt(p, "R").Sum(r => EngineStore.Get<double>(AsPointer(r), "Area"));
 	/// <summary>The centroid object inside the polygon and inside none of the smaller polygons within it.</summary>
 	static ObjectId Centroid(void* t, void* p)
 	{
 		foreach (var id in Src(t, "Centroids"))
 		{
 			var c = ((AcadPoint)EntityIds.Entity(id))?.Coordinates;
-			if (c != null && Contains(p, c[0], c[1]) && !L(t, "P").Any(q => P(q) != p && PolygonArea(P(q)) < PolygonArea(p) && Contains(P(q), c[0], c[1]))) return id;
+			if (c != null && Contains(p, c[0], c[1]) && !ListAt(t, "P").Any(q => AsPointer(q) != p && PolygonArea(AsPointer(q)) < PolygonArea(p) && Contains(AsPointer(q), c[0], c[1]))) return id;
 		}
 		return ObjectId.Null;
 	}
@@ -196,29 +196,29 @@ internal static unsafe class Topo
 		foreach (var k in new[] { "Nodes", "Edges", "Centroids" }) Src(t, k).RemoveAll(i => EntityIds.Entity(i) == null);
 		return Build(t);
 	}
-	internal static bool IsComplete(void* t) => L(t, "P").All(p => EngineStore.Get<ObjectId>(P(p), "Centroid") != ObjectId.Null);
+	internal static bool IsComplete(void* t) => ListAt(t, "P").All(p => EngineStore.Get<ObjectId>(AsPointer(p), "Centroid") != ObjectId.Null);
 	internal static List<IntPtr> NodeEdges(void* n)
 	{
 		var l = new List<IntPtr>();
-		foreach (var f in L(P(EngineStore.Get<IntPtr>(n, "Topo")), "F"))
+		foreach (var f in ListAt(AsPointer(EngineStore.Get<IntPtr>(n, "Topo")), "F"))
 		{
-			if (EngineStore.Get<IntPtr>(P(f), "S") == (IntPtr)n) l.Add(EngineStore.Get<IntPtr>(P(f), "H+"));
-			if (EngineStore.Get<IntPtr>(P(f), "T") == (IntPtr)n) l.Add(EngineStore.Get<IntPtr>(P(f), "H-"));
+			if (EngineStore.Get<IntPtr>(AsPointer(f), "S") == (IntPtr)n) l.Add(EngineStore.Get<IntPtr>(AsPointer(f), "H+"));
+			if (EngineStore.Get<IntPtr>(AsPointer(f), "T") == (IntPtr)n) l.Add(EngineStore.Get<IntPtr>(AsPointer(f), "H-"));
 		}
 		return l;
 	}
-	internal static int Fill(void* t, string k, void* a) { int r = Readable(t); if (r == 0) Module1.Items(a).AddRange(L(t, k).Cast<object>()); return r; }
+	internal static int Fill(void* t, string k, void* a) { int r = Readable(t); if (r == 0) Module1.Items(a).AddRange(ListAt(t, k).Cast<object>()); return r; }
 	internal static int EntityIdsOf(void* t, void* a) { var l = EntityIds.Ids((IntPtr)a); if (Registered(t)) foreach (var i in new[] { "Nodes", "Edges", "Centroids" }.SelectMany(k => Src(t, k)).Distinct()) l?.Add(i); return Registered(t) ? 0 : (int)EC.ErrorTopologyNotExist; }
 	internal static int Open(void* t, int mode) => !Registered(t) ? (int)EC.ErrorTopologyNotExist : Status(t) != 0 ? (int)EC.ErrorTopologyLoaded : mode < 0 || mode > 1 ? (int)EC.ErrorWrongMode : EngineStore.Set(t, "Status", mode + 1);
 	internal static int Close(void* t) => Readable(t) is int r && r != 0 ? r : EngineStore.Set(t, "Status", 0);
-	static IntPtr Find(void* t, string k, int id) => L(t, k).FirstOrDefault(p => EngineStore.Get<int>(P(p), "Id") == id);
+	static IntPtr Find(void* t, string k, int id) => ListAt(t, k).FirstOrDefault(p => EngineStore.Get<int>(AsPointer(p), "Id") == id);
 
 	internal static int DeleteNode(void* t, IntPtr n)
 	{
 		if (Writable(t) is int r && r != 0) return r;
-		if (!L(t, "N").Contains(n)) return (int)EC.ErrorTopologyIdNotExist;
-		foreach (var f in L(t, "F").Where(f => EngineStore.Get<IntPtr>(P(f), "S") == n || EngineStore.Get<IntPtr>(P(f), "T") == n).ToList()) DropEdge(t, f);
-		L(t, "N").Remove(n); Src(t, "Nodes").Remove(EngineStore.Get<ObjectId>(P(n), "Object"));
+		if (!ListAt(t, "N").Contains(n)) return (int)EC.ErrorTopologyIdNotExist;
+		foreach (var f in ListAt(t, "F").Where(f => EngineStore.Get<IntPtr>(AsPointer(f), "S") == n || EngineStore.Get<IntPtr>(AsPointer(f), "T") == n).ToList()) DropEdge(t, f);
+		ListAt(t, "N").Remove(n); Src(t, "Nodes").Remove(EngineStore.Get<ObjectId>(AsPointer(n), "Object"));
 		EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
@@ -233,15 +233,15 @@ internal static unsafe class Topo
 	}
 	static void DropEdge(void* t, IntPtr f)
 	{
-		var h = new[] { EngineStore.Get<IntPtr>(P(f), "H+"), EngineStore.Get<IntPtr>(P(f), "H-") };
-		foreach (var p in L(t, "P").Where(p => L(P(p), "R").Any(r => L(P(r), "H").Intersect(h).Any())).ToList()) DropPolygon(t, p);
-		L(t, "F").Remove(f); Src(t, "Edges").Remove(EngineStore.Get<ObjectId>(P(f), "Object"));
+		var h = new[] { EngineStore.Get<IntPtr>(AsPointer(f), "H+"), EngineStore.Get<IntPtr>(AsPointer(f), "H-") };
+		foreach (var p in ListAt(t, "P").Where(p => ListAt(AsPointer(p), "R").Any(r => ListAt(AsPointer(r), "H").Intersect(h).Any())).ToList()) DropPolygon(t, p);
+		ListAt(t, "F").Remove(f); Src(t, "Edges").Remove(EngineStore.Get<ObjectId>(AsPointer(f), "Object"));
 	}
-	static void DropPolygon(void* t, IntPtr p) => L(t, "P").Remove(p);
+	static void DropPolygon(void* t, IntPtr p) => ListAt(t, "P").Remove(p);
 	internal static int DeletePolygon(void* t, IntPtr p)
 	{
 		if (Writable(t) is int r && r != 0) return r;
-		if (!L(t, "P").Contains(p)) return (int)EC.ErrorTopologyIdNotExist;
+		if (!ListAt(t, "P").Contains(p)) return (int)EC.ErrorTopologyIdNotExist;
 		DropPolygon(t, p); EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
 	}
@@ -258,9 +258,9 @@ internal static unsafe class Topo
 		}
 		foreach (var id in ids)
 		{
-			var f = L(t, "F").FirstOrDefault(x => EngineStore.Get<ObjectId>(P(x), "Object") == id);
+			var f = ListAt(t, "F").FirstOrDefault(x => EngineStore.Get<ObjectId>(AsPointer(x), "Object") == id);
 			if (f == IntPtr.Zero) { Src(t, "Edges").Add(id); f = (IntPtr)NewEdge(t, Linear(EntityIds.Entity(id)), id, EngineStore.Get<double>(t, "Tol")); }
-			NewPolygon(t, P(f));
+			NewPolygon(t, AsPointer(f));
 		}
 		EngineStore.Set(t, "Sig", Sig(t));
 		return 0;
@@ -269,26 +269,26 @@ internal static unsafe class Topo
 	internal static int Merge(void* t, IntPtr a, IntPtr b)
 	{
 		if (Writable(t) is int r && r != 0) return r;
-		if (!L(t, "P").Contains(a) || !L(t, "P").Contains(b) || a == b) return (int)EC.ErrorTopologyIdNotExist;
-		var hs = L(P(a), "R").Concat(L(P(b), "R")).SelectMany(x => L(P(x), "H")).ToList();
-		var edges = hs.Select(h => EngineStore.Get<IntPtr>(P(h), "Edge")).ToList();
+		if (!ListAt(t, "P").Contains(a) || !ListAt(t, "P").Contains(b) || a == b) return (int)EC.ErrorTopologyIdNotExist;
+		var hs = ListAt(AsPointer(a), "R").Concat(ListAt(AsPointer(b), "R")).SelectMany(x => ListAt(AsPointer(x), "H")).ToList();
+		var edges = hs.Select(h => EngineStore.Get<IntPtr>(AsPointer(h), "Edge")).ToList();
 		var ring = EngineStore.New<AcMapTopoRing>();
 		EngineStore.Set(ring, "Exterior", true);
-		L(ring, "H").AddRange(hs.Where(h => edges.Count(f => f == EngineStore.Get<IntPtr>(P(h), "Edge")) == 1));
-		EngineStore.Set(ring, "Area", PolygonArea(P(a)) + PolygonArea(P(b)));
-		EngineStore.Set(ring, "Length", L(ring, "H").Sum(h => EngineStore.Get<double>(P(EngineStore.Get<IntPtr>(P(h), "Edge")), "Length")));
-		L(P(a), "R").Clear(); L(P(a), "R").Add((IntPtr)ring);
-		EngineStore.Get<List<double[]>>(P(a), "Pts").AddRange(EngineStore.Get<List<double[]>>(P(b), "Pts"));
-		if (EngineStore.Get<ObjectId>(P(a), "Centroid") == ObjectId.Null) EngineStore.Set(P(a), "Centroid", EngineStore.Get<ObjectId>(P(b), "Centroid"));
-		L(t, "P").Remove(b);
+		ListAt(ring, "H").AddRange(hs.Where(h => edges.Count(f => f == EngineStore.Get<IntPtr>(AsPointer(h), "Edge")) == 1));
+		EngineStore.Set(ring, "Area", PolygonArea(AsPointer(a)) + PolygonArea(AsPointer(b)));
+		EngineStore.Set(ring, "Length", ListAt(ring, "H").Sum(h => EngineStore.Get<double>(AsPointer(EngineStore.Get<IntPtr>(AsPointer(h), "Edge")), "Length")));
+		ListAt(AsPointer(a), "R").Clear(); ListAt(AsPointer(a), "R").Add((IntPtr)ring);
+		EngineStore.Get<List<double[]>>(AsPointer(a), "Pts").AddRange(EngineStore.Get<List<double[]>>(AsPointer(b), "Pts"));
+		if (EngineStore.Get<ObjectId>(AsPointer(a), "Centroid") == ObjectId.Null) EngineStore.Set(AsPointer(a), "Centroid", EngineStore.Get<ObjectId>(AsPointer(b), "Centroid"));
+		ListAt(t, "P").Remove(b);
 		return 0;
 	}
 	internal static int Merge(void* t, IEnumerable<IntPtr> ps) { var l = ps.ToList(); for (int i = 1; i < l.Count; i++) if (Merge(t, l[0], l[i]) is int r && r != 0) return r; return 0; }
 	internal static int Merge(void* t, int a, int b) => Merge(t, Find(t, "P", a), Find(t, "P", b));
 	internal static IEnumerable<IntPtr> Children(void* p)
 	{
-		void* t = P(EngineStore.Get<IntPtr>(p, "Topo"));
-		return L(t, "P").Where(q => P(q) != p && PolygonArea(P(q)) < PolygonArea(p) && EngineStore.Get<List<double[]>>(P(q), "Pts").All(g => Contains(p, g[0], g[1])));
+		void* t = AsPointer(EngineStore.Get<IntPtr>(p, "Topo"));
+		return ListAt(t, "P").Where(q => AsPointer(q) != p && PolygonArea(AsPointer(q)) < PolygonArea(p) && EngineStore.Get<List<double[]>>(AsPointer(q), "Pts").All(g => Contains(p, g[0], g[1])));
 	}
 
 	/// <summary>Least-cost walk from a node: a half edge costs its resistance plus the resistance of the node it enters; an edge is walked only along its direction.</summary>
@@ -299,21 +299,21 @@ internal static unsafe class Topo
 		while (best.Keys.Where(n => !done.Contains(n)).OrderBy(n => best[n].c).FirstOrDefault() is IntPtr u && u != IntPtr.Zero)
 		{
 			done.Add(u);
-			foreach (var f in L(t, "F"))
+			foreach (var f in ListAt(t, "F"))
 			{
-				int dir = EngineStore.Get<int>(P(f), "Direction");
+				int dir = EngineStore.Get<int>(AsPointer(f), "Direction");
 				foreach (var fw in new[] { true, false })
 				{
-					if (EngineStore.Get<IntPtr>(P(f), fw ? "S" : "T") != u || dir == (fw ? -1 : 1)) continue;
-					var v = EngineStore.Get<IntPtr>(P(f), fw ? "T" : "S");
-					double c = best[u].c + EngineStore.Get<double>(P(EngineStore.Get<IntPtr>(P(f), fw ? "H+" : "H-")), "Resistance") + EngineStore.Get<double>(P(v), "Resistance");
+					if (EngineStore.Get<IntPtr>(AsPointer(f), fw ? "S" : "T") != u || dir == (fw ? -1 : 1)) continue;
+					var v = EngineStore.Get<IntPtr>(AsPointer(f), fw ? "T" : "S");
+					double c = best[u].c + EngineStore.Get<double>(AsPointer(EngineStore.Get<IntPtr>(AsPointer(f), fw ? "H+" : "H-")), "Resistance") + EngineStore.Get<double>(AsPointer(v), "Resistance");
 					if (!best.ContainsKey(v) || c < best[v].c) best[v] = (c, f, u);
 				}
 			}
 		}
 		return best;
 	}
-	static int Check(void* t, params IntPtr[] nodes) => Readable(t) is int r && r != 0 ? r : nodes.All(n => L(t, "N").Contains(n)) ? 0 : (int)EC.ErrorTopologyTraceNodeNotExist;
+	static int Check(void* t, params IntPtr[] nodes) => Readable(t) is int r && r != 0 ? r : nodes.All(n => ListAt(t, "N").Contains(n)) ? 0 : (int)EC.ErrorTopologyTraceNodeNotExist;
 	internal static int Flood(void* t, void* a, IntPtr s)
 	{
 		if (Check(t, s) is int r && r != 0) return r;
@@ -367,7 +367,7 @@ internal static unsafe class Topo
 		EngineStore.Set(t, "Description", description); EngineStore.Set(t, "Operation", op); EngineStore.Set(t, "Overlay", EngineStore.Get<string>(overlay, "Name")); EngineStore.Set(t, "Status", 0);
 		return 0;
 	}
-	internal static void* Markers(void* t) { var p = EngineStore.Get<IntPtr>(t, "Markers"); if (p == IntPtr.Zero) EngineStore.Set(t, "Markers", p = (IntPtr)EngineStore.New<AcMapMarkerStyles>()); return P(p); }
+	internal static void* Markers(void* t) { var p = EngineStore.Get<IntPtr>(t, "Markers"); if (p == IntPtr.Zero) EngineStore.Set(t, "Markers", p = (IntPtr)EngineStore.New<AcMapMarkerStyles>()); return AsPointer(p); }
 }
 internal unsafe partial class Module1
 {
@@ -431,7 +431,7 @@ internal unsafe partial class Module1
 	internal static bool TopologyIsPoint(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Point) != 0;
 	internal static bool TopologyIsPolygon(AcMapTopology* a0) => (EngineStore.Get<int>(a0, "Type") & (int)TT.Polygon) != 0;
 	internal static int TopologyMergePolygons(AcMapTopology* a0, AcMapTopoPolygon* a1, AcMapTopoPolygon* a2) => Topo.Merge(a0, (IntPtr)a1, (IntPtr)a2);
-	internal static int TopologyMergePolygons(AcMapTopology* a0, NativeLongList* a1) => Topo.Merge(a0, Items(a1).Select(i => Topo.L(a0, "P").FirstOrDefault(p => EngineStore.Get<int>((void*)p, "Id") == (int)i)));
+	internal static int TopologyMergePolygons(AcMapTopology* a0, NativeLongList* a1) => Topo.Merge(a0, Items(a1).Select(i => Topo.ListAt(a0, "P").FirstOrDefault(p => EngineStore.Get<int>((void*)p, "Id") == (int)i)));
 	internal static int TopologyMergePolygons(AcMapTopology* a0, NativePolygonArray* a1) => Topo.Merge(a0, Items(a1).Cast<IntPtr>());
 	internal static int TopologyMergePolygons(AcMapTopology* a0, int a1, int a2) => Topo.Merge(a0, a1, a2);
 	internal static bool TopologyNeedsRefresh(AcMapTopology* a0) => Topo.NeedsRefresh(a0);
@@ -453,14 +453,14 @@ internal unsafe partial class Module1
 	internal static int ngq(AcMapTopoHalfEdge* a0, double a1) => a1 < 0 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Resistance", a1);
 	internal static double ngr(AcMapTopoHalfEdge* a0) => EngineStore.Get<double>(a0, "Resistance");
 	internal static int nka(AcMapTopoPolygon* a0, NativePolygonArray* a1) { Items(a1).AddRange(Topo.Children(a0).Cast<object>()); return 0; }
-	internal static double nkc(AcMapTopoPolygon* a0) => Topo.L(a0, "R").Sum(r => EngineStore.Get<double>((void*)r, "Length"));
+	internal static double nkc(AcMapTopoPolygon* a0) => Topo.ListAt(a0, "R").Sum(r => EngineStore.Get<double>((void*)r, "Length"));
 	internal static double nkd(AcMapTopoPolygon* a0) => Topo.PolygonArea(a0);
-	internal static int nkf(AcMapTopoPolygon* a0, NativeRingArray* a1) { Items(a1).AddRange(Topo.L(a0, "R").Cast<object>()); return 0; }
+	internal static int nkf(AcMapTopoPolygon* a0, NativeRingArray* a1) { Items(a1).AddRange(Topo.ListAt(a0, "R").Cast<object>()); return 0; }
 	internal static double nkg(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Length");
 	internal static double nkh(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Area");
 	internal static bool nki(AcMapTopoRing* a0) => EngineStore.Get<bool>(a0, "Exterior");
 	internal static void SetOverlayDataElement(long a0, AcMapTopoOverlayData* a1) { }
-	internal static int nkk(AcMapTopoRing* a0, HalfEdgeCollectionImp* a1) { Items(a1).AddRange(Topo.L(a0, "H").Cast<object>()); return 0; }
+	internal static int nkk(AcMapTopoRing* a0, HalfEdgeCollectionImp* a1) { Items(a1).AddRange(Topo.ListAt(a0, "H").Cast<object>()); return 0; }
 	internal static AcMapTopology* TopologyByName(string name) => Topo.ByName(name);
 	internal static bool TopologyExists(string name) => Topo.Exists(name);
 	internal static int TopologyOverlay(AcMapTopology* source, string op, AcMapTopology* overlay, string name, string description) => Topo.Overlay(source, op, overlay, name, description);

@@ -90,7 +90,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
     {
       get
       {
-        Autodesk.AutoCAD.Colors.Color retValue = Dm.NewColor();
+        Autodesk.AutoCAD.Colors.Color retValue = DisplayEngine.NewColor();
         // The null check runs right after construction.
         if (null == retValue)
           throw new OutOfMemoryException();

@@ -61,7 +61,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
     {
       get
       {
-        Autodesk.AutoCAD.Colors.Color retValue = Dm.NewColor();
+        Autodesk.AutoCAD.Colors.Color retValue = DisplayEngine.NewColor();
         if (null == retValue)
           throw new OutOfMemoryException();
         unsafe
