@@ -317,7 +317,7 @@ internal partial class Module1
 
     internal static unsafe ATL.ATLImplementationDetails.CAtlStringMgrStaticInitializer* InitializeStringManagerStatics(ATL.ATLImplementationDetails.CAtlStringMgrStaticInitializer* e)
     {
-        mre();
+        AtlGetStringManager();
         return e;
     }
 
@@ -328,7 +328,7 @@ internal partial class Module1
 
     internal static unsafe void EnsureStringManagerStatics()
     {
-        mre();
+        AtlGetStringManager();
     }
 
     internal static unsafe void DestroyExceptionPtr(std.exception_ptr* e)
@@ -378,7 +378,7 @@ internal partial class Module1
 
     internal static unsafe void ReleaseAcString(AcString* e)
     {
-        msp(e);
+        AcStringDestroy(e);
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
@@ -568,7 +568,7 @@ internal partial class Module1
         // Native startup is needed when the first condition holds and startup has not yet run (hyu
         // clear), or when the second holds, hza is clear and the native startup state is still
         // zero.
-        bool result = (mvh() && !hyu) || (mvi() && !hza && (int)__scrt_current_native_startup_state == 0);
+        bool result = (HasPerProcess() && !hyu) || (HasNative() && !hza && (int)__scrt_current_native_startup_state == 0);
         return result;
     }
 
@@ -624,7 +624,7 @@ internal partial class Module1
     {
         string value = "The C++ module failed to load while attempting to initialize the default appdomain.\n";
         SetLoadFailureMessage((LanguageSupportHandle*)e, value);
-        mvl();
+        InitializeDefaultDomain();
     }
 
     [System.Diagnostics.DebuggerStepThrough]
@@ -671,12 +671,12 @@ internal partial class Module1
         if (hyw != 0 && global::System.Threading.Interlocked.Exchange(ref hyn, 1) == 0)
         {
             // hyv counts successful initializations; only the caller that brings it to zero runs
-            // mwc, so shared teardown happens once after every instance has exited.
+            // UninitializeDefaultDomain, so shared teardown happens once after every instance has exited.
             bool flag = global::System.Threading.Interlocked.Decrement(ref hyv) == 0;
             RunAppExitCallback();
             if (flag)
             {
-                mwc();
+                UninitializeDefaultDomain();
             }
         }
     }
@@ -694,7 +694,7 @@ internal partial class Module1
             RunAppExitCallback();
             if (flag)
             {
-                mwc();
+                UninitializeDefaultDomain();
             }
         }
         catch (System.Exception exception)
@@ -746,7 +746,7 @@ internal partial class Module1
             // Any failure from here on reaches the catch blocks, which first roll back the
             // instance count and then rethrow with the last message stored through
             // SetLoadFailureMessage.
-            mvz(e);
+            InitializeCppModuleCore(e);
         }
         catch (System.Exception ex)
         {
@@ -831,10 +831,10 @@ internal partial class Module1
     [System.Security.SecurityCritical]
     internal static unsafe void SetManagedState(object value)
     {
-        // iaw is cleared before mwo stores the new value, so a stale handle is never read back in
+        // iaw is cleared before _lock_Set stores the new value, so a stale handle is never read back in
         // the meantime.
         iaw = 0;
-        mwo(value);
+        _lock_Set(value);
     }
 
     [System.Diagnostics.DebuggerStepThrough]
@@ -842,7 +842,7 @@ internal partial class Module1
     [return: MarshalAs(UnmanagedType.U1)]
     internal static bool HasLockObject()
     {
-        bool result = mwp() != null;
+        bool result = _lock_Get() != null;
         return result;
     }
 
@@ -866,11 +866,11 @@ internal partial class Module1
     [System.Security.SecurityCritical]
     internal static void ExitLockScope()
     {
-        // When the depth returns to zero, mwq runs to release the state set up on first entry.
+        // When the depth returns to zero, _lock_Destruct runs to release the state set up on first entry.
         iax = iax + -1;
         if (iax == 0)
         {
-            mwq();
+            _lock_Destruct();
         }
     }
 
@@ -878,14 +878,14 @@ internal partial class Module1
     [System.Security.SecurityCritical]
     internal static void EnterMonitor()
     {
-        global::System.Threading.Monitor.Enter(mwp());
+        global::System.Threading.Monitor.Enter(_lock_Get());
     }
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
     internal static void ExitMonitor()
     {
-        global::System.Threading.Monitor.Exit(mwp());
+        global::System.Threading.Monitor.Exit(_lock_Get());
     }
 
     [System.Security.SecurityCritical]

@@ -609,7 +609,7 @@ internal partial class Module1
         // overwriting.
         if (target != source)
         {
-            mcc(target, source);
+            Point3dArrayCopyFrom(target, source);
         }
 
         return target;
@@ -647,7 +647,7 @@ internal partial class Module1
             {
                 // nBufLen is cast to ulong before the multiply. A negative nBufLen would therefore
                 // become a very large capacity, so callers must pass a non-negative length.
-                mcj(pDest, (ulong)nBufLen * 24uL, pSource, (ulong)nCount * 24uL);
+                memcpy_s(pDest, (ulong)nBufLen * 24uL, pSource, (ulong)nCount * 24uL);
             }
         }
     }
@@ -657,7 +657,7 @@ internal partial class Module1
         CheckPointCopy(false, pDest, nBufLen, pSource, nCount);
         if (nCount > 0)
         {
-            mcj(pDest, (ulong)nBufLen * 24uL, pSource, (ulong)nCount * 24uL);
+            memcpy_s(pDest, (ulong)nBufLen * 24uL, pSource, (ulong)nCount * 24uL);
         }
     }
 
@@ -673,7 +673,7 @@ internal partial class Module1
         // Self-assignment is skipped for the same reason as AssignPointArray.
         if (target != source)
         {
-            mcg(target, source);
+            ObjectIdArrayCopyFrom(target, source);
         }
 
         return target;
@@ -786,7 +786,7 @@ internal partial class Module1
             }
             else
             {
-                mdm(pDest, (ulong)nBufLen * 8uL, pSource, (ulong)nCount * 8uL);
+                memcpy_s(pDest, (ulong)nBufLen * 8uL, pSource, (ulong)nCount * 8uL);
             }
         }
     }

@@ -244,7 +244,7 @@ internal partial class Module1
 
 	internal unsafe static std.NativeBlock8N022* AssignFindResult(std.TreeBaseRef* e, std.NativeBlock8N022* result, void** _Keyval)
 	{
-		*(long*)result = (long)isz(e, _Keyval);
+		*(long*)result = (long)FindInTreeBase(e, _Keyval);
 		return result;
 	}
 
@@ -347,7 +347,7 @@ internal partial class Module1
 	{
 		// The same address is passed both as the list and as its allocator, because both views
 		// share one object.
-		ity((std.SlotRef*)((void*)e), (std.NodeAllocator*)((void*)e));
+		ReleaseTreeBaseNodes((std.SlotRef*)((void*)e), (std.NodeAllocator*)((void*)e));
 	}
 
 	internal unsafe static std.NodeBase* CastToTreeRootFromLink(std.TreeLinkRef* e)
@@ -357,7 +357,7 @@ internal partial class Module1
 
 	internal unsafe static void ResetTreeRoot(std.TreeBaseRef* e)
 	{
-		*(long*)e = (long)iua((std.NodeAllocator*)((void*)e));
+		*(long*)e = (long)AllocateTreeBaseHead((std.NodeAllocator*)((void*)e));
 	}
 
 	internal unsafe static void** ToVoidPointerPointer(std.LinkPointer* _Val)
@@ -397,10 +397,10 @@ internal partial class Module1
 	internal unsafe static std.NativeBlock48N052* AllocateNodes(std.NodeAllocator* e, ulong _Count)
 	{
 		// 384307168202282325 is ulong.MaxValue / 48 rounded down, so any larger count would make
-		// _Count * 48 wrap around; ifh is called for such counts before the multiplication.
+		// _Count * 48 wrap around; _Throw_bad_array_new_length is called for such counts before the multiplication.
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		// Example: 3 nodes take 3 * 48 = 144 bytes. Each node block is 48 bytes, the same size
 		// passed to delete in DeallocateNode.
@@ -414,11 +414,11 @@ internal partial class Module1
 		}
 		else
 		{
-			// Requests of 4096 bytes or more go through ifi and smaller ones through @new. Free
+			// Requests of 4096 bytes or more go through _Allocate_manually_vector_aligned and smaller ones through @new. Free
 			// the memory from each path the way that path expects.
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -478,7 +478,7 @@ internal partial class Module1
 			}
 			else
 			{
-				iuz((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
+				CheckedMemcpyObjectIdRegion((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
 			}
 		}
 	}
@@ -546,25 +546,25 @@ internal partial class Module1
 
 	internal unsafe static NativePolygonStorage* FinalizeNodeA(NativePolygonStorage* result)
 	{
-		ixr((std.RootNodeA*)result);
+		ConstructPolygonStorage((std.RootNodeA*)result);
 		return result;
 	}
 
 	internal unsafe static NativeFullEdgeStorage* FinalizeNodeB(NativeFullEdgeStorage* result)
 	{
-		ixp((std.RootNodeB*)result);
+		ConstructFullEdgeStorage((std.RootNodeB*)result);
 		return result;
 	}
 
 	internal unsafe static NativeHalfEdgeStorage* FinalizeNodeC(NativeHalfEdgeStorage* result)
 	{
-		ixn((std.RootNodeC*)result);
+		ConstructHalfEdgeStorage((std.RootNodeC*)result);
 		return result;
 	}
 
 	internal unsafe static NativeNodeStorage* FinalizeNodeD(NativeNodeStorage* result)
 	{
-		ixl((std.RootNodeD*)result);
+		ConstructNodeStorage((std.RootNodeD*)result);
 		return result;
 	}
 
@@ -624,22 +624,22 @@ internal partial class Module1
 
 	internal unsafe static void DestroyRootNodeA(std.NativeNodeStore* e)
 	{
-		iyu((std.RootNodePtrA*)e, (std.RootAllocatorA*)e);
+		ReleaseNodeStoreNodes((std.RootNodePtrA*)e, (std.RootAllocatorA*)e);
 	}
 
 	internal unsafe static void DestroyRootNodeB(std.NativeHalfEdgeStore* e)
 	{
-		iyv((std.RootNodePtrB*)e, (std.RootAllocatorB*)e);
+		ReleaseHalfEdgeStoreNodes((std.RootNodePtrB*)e, (std.RootAllocatorB*)e);
 	}
 
 	internal unsafe static void DestroyRootNodeC(std.NativeFullEdgeStore* e)
 	{
-		iyw((std.RootNodePtrC*)e, (std.RootAllocatorC*)e);
+		ReleaseFullEdgeStoreNodes((std.RootNodePtrC*)e, (std.RootAllocatorC*)e);
 	}
 
 	internal unsafe static void DestroyRootNodeD(std.NativePolygonStore* e)
 	{
-		iyx((std.RootNodePtrD*)e, (std.RootAllocatorD*)e);
+		ReleasePolygonStoreNodes((std.RootNodePtrD*)e, (std.RootAllocatorD*)e);
 	}
 
 	internal unsafe static std.RootNodePtrA* CastToRootNodeA(std.NativeNodeStore* e)
@@ -689,7 +689,7 @@ internal partial class Module1
 
 	internal unsafe static void AssignRootLinkA(std.NativeNodeStore* e)
 	{
-		*(long*)e = (long)izg((std.RootAllocatorA*)e);
+		*(long*)e = (long)AllocateNodeStoreHead((std.RootAllocatorA*)e);
 	}
 
 	internal unsafe static std.RootAllocatorB* CastToRootLinkF(std.RootLinkF* e)
@@ -699,7 +699,7 @@ internal partial class Module1
 
 	internal unsafe static void AssignRootLinkB(std.NativeHalfEdgeStore* e)
 	{
-		*(long*)e = (long)izh((std.RootAllocatorB*)e);
+		*(long*)e = (long)AllocateHalfEdgeStoreHead((std.RootAllocatorB*)e);
 	}
 
 	internal unsafe static std.RootAllocatorC* CastToRootLinkG(std.RootLinkG* e)
@@ -709,7 +709,7 @@ internal partial class Module1
 
 	internal unsafe static void AssignRootLinkC(std.NativeFullEdgeStore* e)
 	{
-		*(long*)e = (long)izi((std.RootAllocatorC*)e);
+		*(long*)e = (long)AllocateFullEdgeStoreHead((std.RootAllocatorC*)e);
 	}
 
 	internal unsafe static std.RootAllocatorD* CastToRootLinkH(std.RootLinkH* e)
@@ -719,7 +719,7 @@ internal partial class Module1
 
 	internal unsafe static void AssignRootLinkD(std.NativePolygonStore* e)
 	{
-		*(long*)e = (long)izj((std.RootAllocatorD*)e);
+		*(long*)e = (long)AllocatePolygonStoreHead((std.RootAllocatorD*)e);
 	}
 
 	internal unsafe static AcDbObjectId* ReadObjectIdPointer(NativeObjectIdArray* e)
@@ -779,7 +779,7 @@ internal partial class Module1
 
 	internal unsafe static std.NativeBlock8N026* AssignFindResultAlt(std.ToNodeBaseA* e, std.NativeBlock8N026* result, void** _Keyval)
 	{
-		*(long*)result = (long)jci(e, _Keyval);
+		*(long*)result = (long)FindInToNodeTree(e, _Keyval);
 		return result;
 	}
 
@@ -791,7 +791,7 @@ internal partial class Module1
 
 	internal unsafe static std.NativeBlock8N023* AssignFindResultSecond(std.ToNodeBaseB* e, std.NativeBlock8N023* result, void** _Keyval)
 	{
-		*(long*)result = (long)jcj(e, _Keyval);
+		*(long*)result = (long)FindInTbNodeTree(e, _Keyval);
 		return result;
 	}
 
@@ -816,7 +816,7 @@ internal partial class Module1
 		// in the pointer type they return.
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		ulong num = _Count * 48uL;
 		void* value;
@@ -828,7 +828,7 @@ internal partial class Module1
 		{
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -842,7 +842,7 @@ internal partial class Module1
 	{
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		ulong num = _Count * 48uL;
 		void* value;
@@ -854,7 +854,7 @@ internal partial class Module1
 		{
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -868,7 +868,7 @@ internal partial class Module1
 	{
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		ulong num = _Count * 48uL;
 		void* value;
@@ -880,7 +880,7 @@ internal partial class Module1
 		{
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -894,7 +894,7 @@ internal partial class Module1
 	{
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		ulong num = _Count * 48uL;
 		void* value;
@@ -906,7 +906,7 @@ internal partial class Module1
 		{
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -1108,7 +1108,7 @@ internal partial class Module1
 
 	internal unsafe static void DestroySrNode(std.ToNodeBaseA* e)
 	{
-		jfp((std.NodeBaseA*)e, (std.ToNode*)e);
+		ReleaseToNodeTreeNodes((std.NodeBaseA*)e, (std.ToNode*)e);
 	}
 
 	internal unsafe static std.NodeBaseB* CastToSyNodeAlt(std.ToNodeBaseB* e)
@@ -1123,7 +1123,7 @@ internal partial class Module1
 
 	internal unsafe static void DestroyStNode(std.ToNodeBaseB* e)
 	{
-		jfr((std.NodeBaseB*)e, (std.TbNode*)e);
+		ReleaseTbNodeTreeNodes((std.NodeBaseB*)e, (std.TbNode*)e);
 	}
 
 	[SpecialName]
@@ -1186,12 +1186,12 @@ internal partial class Module1
 
 	internal unsafe static void AssignToNodeLink(std.ToNodeBaseA* e)
 	{
-		*(long*)e = (long)jfu((std.ToNode*)e);
+		*(long*)e = (long)AllocateToNodeTreeHead((std.ToNode*)e);
 	}
 
 	internal unsafe static void AssignTbNodeLink(std.ToNodeBaseB* e)
 	{
-		*(long*)e = (long)jfv((std.TbNode*)e);
+		*(long*)e = (long)AllocateTbNodeTreeHead((std.TbNode*)e);
 	}
 
 	internal unsafe static QueryLibraryHandle* PassThroughQueryLibrary(QueryLibraryHandle* _Arg)
@@ -1376,7 +1376,7 @@ internal partial class Module1
 		// bound.
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		ulong num = _Count * 48uL;
 		void* value;
@@ -1388,7 +1388,7 @@ internal partial class Module1
 		{
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -1402,7 +1402,7 @@ internal partial class Module1
 	{
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		ulong num = _Count * 48uL;
 		void* value;
@@ -1414,7 +1414,7 @@ internal partial class Module1
 		{
 			if (num >= 4096L)
 			{
-				value = ifi(num);
+				value = _Allocate_manually_vector_aligned(num);
 			}
 			else
 			{
@@ -1426,12 +1426,12 @@ internal partial class Module1
 
 	internal unsafe static void DestroyUeNode(std.NativeBlock16N111* e)
 	{
-		jgn((std.TzNode*)e);
+		DestroyTzNode((std.TzNode*)e);
 	}
 
 	internal unsafe static void DestroyUfNode(std.NativeBlock16N114* e)
 	{
-		jgo((std.UcNode*)e);
+		DestroyUcNode((std.UcNode*)e);
 	}
 
 	internal unsafe static std.NodeBase* CastToOzNodeGamma(std.TxNode* e)

@@ -9,9 +9,9 @@ internal partial class Module1
 		System.UInt64 _Count)
 	{
 		// 2305843009213693951 is UInt64.MaxValue / 8. Any larger count would overflow the
-		// multiplication by 8, so such counts go to ifh before the byte size is computed.
+		// multiplication by 8, so such counts go to _Throw_bad_array_new_length before the byte size is computed.
 		if ((_Count > 2305843009213693951UL))
-		        ifh();
+		        _Throw_bad_array_new_length();
 
 		// This cannot wrap because of the guard above. For example, 3 pointers need 24 bytes.
 		System.UInt64 _Count_bytes = (_Count * 8UL);
@@ -24,7 +24,7 @@ internal partial class Module1
 		}
 		else if (_Count_bytes >= 4096UL)
 		{
-		        ret = ifi(_Count_bytes);
+		        ret = _Allocate_manually_vector_aligned(_Count_bytes);
 		}
 		else
 		{
@@ -45,7 +45,7 @@ internal partial class Module1
 		char*** _Last, 
 		char*** _Dest)
 	{
-		return lmp(_First, _Last, _Dest);
+		return _Copy_memmove(_First, _Last, _Dest);
 	}
 
 	internal static unsafe void AssignIterator(
@@ -173,7 +173,7 @@ internal partial class Module1
 		System.Int32 index, 
 		AcMapValue** value)
 	{
-		return (lnn(entries, index, value));
+		return (MapValueArraySetAt(entries, index, value));
 	}
 
 	internal static unsafe AcMapValue** PassThroughEntry(
@@ -517,14 +517,14 @@ internal partial class Module1
 
 	/// <summary>
 	/// Converts a count of 2-byte chars to bytes. Counts above Int64.MaxValue would overflow when
-	/// doubled, so they go to ifh first. For example, 10 chars become 20 bytes.
+	/// doubled, so they go to _Throw_bad_array_new_length first. For example, 10 chars become 20 bytes.
 	/// </summary>
 	internal static System.UInt64 ScaleCountByTwo(
 	    System.UInt64 _Count)
 	{
 		if ((_Count > 9223372036854775807UL))
 		{
-		        ifh();
+		        _Throw_bad_array_new_length();
 		}
 		
 		return (_Count * 2UL);
@@ -540,7 +540,7 @@ internal partial class Module1
 	{
 		if ((_Count > 9223372036854775807UL))
 		{
-		        ifh();
+		        _Throw_bad_array_new_length();
 		}
 		
 		// Cannot wrap because of the guard above. A count of 2048 gives exactly 4096 bytes and
@@ -553,7 +553,7 @@ internal partial class Module1
 		}
 		else if ((4096UL <= _Count_bytes))
 		{
-		        ret = ifi(_Count_bytes);
+		        ret = _Allocate_manually_vector_aligned(_Count_bytes);
 		}
 		else
 		{
@@ -621,7 +621,7 @@ internal partial class Module1
 	internal static unsafe char* GetStringDataFromAdapterB(
 		std.StdAllocatorAdapterB* adapter)
 	{
-		return lqg((std.StdNode*)adapter);
+		return GetStringDataPointer((std.StdNode*)adapter);
 	}
 
 	internal static unsafe int SecureMemoryCopy(

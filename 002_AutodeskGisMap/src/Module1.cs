@@ -27,7 +27,7 @@ internal partial class Module1
 			}
 			else
 			{
-				igl((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
+				CheckedMemcpyValueArrays((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
 			}
 		}
 	}
@@ -121,7 +121,7 @@ internal partial class Module1
 		}
 		if (_Bytes >= 4096uL)
 		{
-			return ifi(_Bytes);
+			return _Allocate_manually_vector_aligned(_Bytes);
 		}
 		return @new(_Bytes);
 	}
@@ -144,7 +144,7 @@ internal partial class Module1
 		}
 		else if (_Count >= 4096uL)
 		{
-			result = ifi(_Count);
+			result = _Allocate_manually_vector_aligned(_Count);
 		}
 		else
 		{
@@ -346,12 +346,12 @@ internal partial class Module1
 			}
 			else
 			{
-				igl((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
+				CheckedMemcpyValueArrays((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
 			}
 		}
 	}
 
-	internal static unsafe AcDbHandle.iw* ClearHandleValue(AcDbHandle.iw* self)
+	internal static unsafe AcDbHandle.HandleValue* ClearHandleValue(AcDbHandle.HandleValue* self)
 	{
 		*(long*)self = 0L;
 		return self;
@@ -511,12 +511,12 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Stores the node returned by ijp for the key into h. The return value is h, so calls can be
+	/// Stores the node returned by FindInKeyedMap for the key into h. The return value is h, so calls can be
 	/// chained.
 	/// </summary>
 	internal static unsafe std.NativeBlock8N019* AssignKeyedNode(std.om* self, std.NativeBlock8N019* h, void** _Keyval)
 	{
-		*(long*)h = (long)ijp(self, _Keyval);
+		*(long*)h = (long)FindInKeyedMap(self, _Keyval);
 		return h;
 	}
 
@@ -616,7 +616,7 @@ internal partial class Module1
 			}
 			else
 			{
-				ina((void*)pDest, (ulong)nBufLen * 24uL, (void*)pSource, (ulong)nCount * 24uL);
+				CheckedMemcpyElementArrays((void*)pDest, (ulong)nBufLen * 24uL, (void*)pSource, (ulong)nCount * 24uL);
 			}
 		}
 	}
@@ -635,7 +635,7 @@ internal partial class Module1
 			}
 			else
 			{
-				ina((void*)pDest, (ulong)nBufLen * 4uL, (void*)pSource, (ulong)nCount * 4uL);
+				CheckedMemcpyElementArrays((void*)pDest, (ulong)nBufLen * 4uL, (void*)pSource, (ulong)nCount * 4uL);
 			}
 		}
 	}
@@ -654,7 +654,7 @@ internal partial class Module1
 			}
 			else
 			{
-				ina((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
+				CheckedMemcpyElementArrays((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
 			}
 		}
 	}
@@ -699,7 +699,7 @@ internal partial class Module1
 
 	internal static unsafe void ClearMapNodeBase(std.om* self)
 	{
-		ila((std.op*)self, (std.os*)self);
+		ReleaseKeyedMapNodes((std.op*)self, (std.os*)self);
 	}
 
 	internal static unsafe std.NodeBase* CastPaToOz(std.pa* self)
@@ -709,7 +709,7 @@ internal partial class Module1
 
 	internal static unsafe void SetNodeHead(std.om* self)
 	{
-		*(long*)self = (long)ilc((std.os*)self);
+		*(long*)self = (long)AllocateKeyedMapHead((std.os*)self);
 	}
 
 	internal static unsafe void** ReturnVoidPtrPtr(void** _Arg)
@@ -785,15 +785,15 @@ internal partial class Module1
 	/// <summary>
 	/// 384307168202282325 is the largest count whose product with 48 fits in a ulong, so the
 	/// multiplication below cannot overflow. That count gives 18446744073709551600 bytes. Larger
-	/// counts go to ifh first.
+	/// counts go to _Throw_bad_array_new_length first.
 	/// </summary>
 	internal static unsafe std.NativeBlock48N049* AllocateNodes(std.os* self, ulong _Count)
 	{
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
-		// Zero nodes give null, and 4096 bytes or more (86 nodes) take the ifi path.
+		// Zero nodes give null, and 4096 bytes or more (86 nodes) take the _Allocate_manually_vector_aligned path.
 		ulong num = _Count * 48uL;
 		void* result;
 		if (num == 0uL)
@@ -802,7 +802,7 @@ internal partial class Module1
 		}
 		else if (num >= 4096uL)
 		{
-			result = ifi(num);
+			result = _Allocate_manually_vector_aligned(num);
 		}
 		else
 		{
@@ -813,7 +813,7 @@ internal partial class Module1
 
 	internal static unsafe void ClearPairs(std.NativeBlock16N108* self)
 	{
-		ilm((std.pg*)self);
+		DestroyKeyedMapPair((std.pg*)self);
 	}
 
 	/// <summary>
@@ -883,7 +883,7 @@ internal partial class Module1
 	{
 		if (_Count > 384307168202282325uL)
 		{
-			ifh();
+			_Throw_bad_array_new_length();
 		}
 		return _Count * 48uL;
 	}
@@ -985,26 +985,26 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// Returns the collection pointer produced by iov for chaining.
+	/// Returns the collection pointer produced by RxClassArraySetAt for chaining.
 	/// </summary>
 	internal static unsafe NativeRXClassCollection* SetRxClassElement(NativeRXClassCollection* self, int index, AcRxClass** value)
 	{
-		return iov(self, index, value);
+		return RxClassArraySetAt(self, index, value);
 	}
 
 	/// <summary>
-	/// iow returns -1 when the value is not found at or after start. In that case nothing is
+	/// RxClassArrayFindFrom returns -1 when the value is not found at or after start. In that case nothing is
 	/// removed and the result is false. Otherwise only the first match is removed.
 	/// </summary>
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static unsafe bool RemoveRxClass(NativeRXClassCollection* self, AcRxClass** value, int start)
 	{
-		int num = iow(self, value, start);
+		int num = RxClassArrayFindFrom(self, value, start);
 		if (num == -1)
 		{
 			return false;
 		}
-		inn(self, num);
+		RxClassArrayRemoveAt(self, num);
 		return true;
 	}
 
@@ -1012,7 +1012,7 @@ internal partial class Module1
 	internal static unsafe bool ContainsRxClass(NativeRXClassCollection* self, AcRxClass** value, int start)
 	{
 		int num;
-		if (iow(self, value, start) == -1)
+		if (RxClassArrayFindFrom(self, value, start) == -1)
 		{
 			num = 0;
 		}
@@ -1029,7 +1029,7 @@ internal partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static unsafe bool FindRxClassIndex(NativeRXClassCollection* self, AcRxClass** value, int* foundAt, int start)
 	{
-		int num = iow(self, value, start);
+		int num = RxClassArrayFindFrom(self, value, start);
 		if (num == -1)
 		{
 			return false;
@@ -1048,21 +1048,21 @@ internal partial class Module1
 
 	internal static unsafe ErrCodeArray* SetErrCodeElement(ErrCodeArray* self, int index, AcMapObjClass.EErrCode* value)
 	{
-		return ioz(self, index, value);
+		return ErrCodeArraySetAt(self, index, value);
 	}
 
 	/// <summary>
-	/// ipa uses -1 for "not found from start on". Only the first match is removed.
+	/// ErrCodeArrayFindFrom uses -1 for "not found from start on". Only the first match is removed.
 	/// </summary>
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static unsafe bool RemoveErrCode(ErrCodeArray* self, AcMapObjClass.EErrCode* value, int start)
 	{
-		int num = ipa(self, value, start);
+		int num = ErrCodeArrayFindFrom(self, value, start);
 		if (num == -1)
 		{
 			return false;
 		}
-		ioa(self, num);
+		ErrCodeArrayRemoveAt(self, num);
 		return true;
 	}
 
@@ -1070,7 +1070,7 @@ internal partial class Module1
 	internal static unsafe bool ContainsErrCode(ErrCodeArray* self, AcMapObjClass.EErrCode* value, int start)
 	{
 		int num;
-		if (ipa(self, value, start) == -1)
+		if (ErrCodeArrayFindFrom(self, value, start) == -1)
 		{
 			num = 0;
 		}
@@ -1087,7 +1087,7 @@ internal partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static unsafe bool FindErrCodeIndex(ErrCodeArray* self, AcMapObjClass.EErrCode* value, int* foundAt, int start)
 	{
-		int num = ipa(self, value, start);
+		int num = ErrCodeArrayFindFrom(self, value, start);
 		if (num == -1)
 		{
 			return false;
@@ -1107,21 +1107,21 @@ internal partial class Module1
 
 	internal static unsafe NativePropertyCollection* SetPropertyElement(NativePropertyCollection* self, int index, AcMapObjClassProperty** value)
 	{
-		return ipe(self, index, value);
+		return PropertyArraySetAt(self, index, value);
 	}
 
 	/// <summary>
-	/// ipf uses -1 for "not found from start on". Only the first match is removed.
+	/// PropertyArrayFindFrom uses -1 for "not found from start on". Only the first match is removed.
 	/// </summary>
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static unsafe bool RemoveProperty(NativePropertyCollection* self, AcMapObjClassProperty** value, int start)
 	{
-		int num = ipf(self, value, start);
+		int num = PropertyArrayFindFrom(self, value, start);
 		if (num == -1)
 		{
 			return false;
 		}
-		iom(self, num);
+		PropertyArrayRemoveAt(self, num);
 		return true;
 	}
 
@@ -1129,7 +1129,7 @@ internal partial class Module1
 	internal static unsafe bool ContainsProperty(NativePropertyCollection* self, AcMapObjClassProperty** value, int start)
 	{
 		int num;
-		if (ipf(self, value, start) == -1)
+		if (PropertyArrayFindFrom(self, value, start) == -1)
 		{
 			num = 0;
 		}
@@ -1146,7 +1146,7 @@ internal partial class Module1
 	[return: MarshalAs(UnmanagedType.U1)]
 	internal static unsafe bool FindPropertyIndex(NativePropertyCollection* self, AcMapObjClassProperty** value, int* foundAt, int start)
 	{
-		int num = ipf(self, value, start);
+		int num = PropertyArrayFindFrom(self, value, start);
 		if (num == -1)
 		{
 			return false;
@@ -1170,7 +1170,7 @@ internal partial class Module1
 			}
 			else
 			{
-				ipw((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
+				CheckedMemcpyPropertyArrays((void*)pDest, (ulong)nBufLen * 8uL, (void*)pSource, (ulong)nCount * 8uL);
 			}
 		}
 	}

@@ -102,7 +102,7 @@ internal enum __scrt_native_startup_state { uninitialized }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct aih { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct iy { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct qi { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct vj { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapObjectIdArrayEx { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zh { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zi { }
 namespace ATL

@@ -64,7 +64,7 @@ namespace Autodesk.Gis.Map.MapBook
 	{
 		private void mapBookReactorAddRef(long f) => Module1.ReactorAddRef(ref m_bookReactor, this, f);
 		private void mapBookReactorRelease(long f) => Module1.ReactorRelease(ref m_bookReactor, f);
-		private void pam() => Module1.ReactorFree(ref m_bookReactor);
+		private void ReleaseResources() => Module1.ReactorFree(ref m_bookReactor);
 	}
 }
 namespace Autodesk.Gis.Map.Ose

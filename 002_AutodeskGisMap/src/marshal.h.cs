@@ -134,7 +134,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe std.ConstIteratorBase* ResetIteratorHead(std.ConstIteratorBase* self) {
-        kmx((std.NativeBlock8N120*)self);
+        ResetFilterMapIteratorBase((std.NativeBlock8N120*)self);
         std.ConstIteratorBase* result = self;
         return result;
     }
@@ -145,7 +145,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe std.NativeBlock8N002* AssignKeyFromPointer(std.NativeAdapterBase* self, std.NativeBlock8N002* iterator, AcDbObjectFilter** _Keyval) {
-        *(long*)iterator = (long)knx(self, _Keyval);
+        *(long*)iterator = (long)FindInFilterMap(self, _Keyval);
         std.NativeBlock8N002* result = iterator;
         return result;
     }
@@ -157,7 +157,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe void ClearStorageState(std.NativeAdapterBase* self) {
-        knz((std.ListBase*)self, (std.AllocatorBase2*)self);
+        ReleaseFilterMapNodes((std.ListBase*)self, (std.AllocatorBase2*)self);
     }
 
     [System.Security.SecuritySafeCritical]
@@ -279,7 +279,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe void AssignTreeHeader(std.NativeAdapterBase* self) {
-        *(long*)self = (long)kog((std.AllocatorBase2*)self);
+        *(long*)self = (long)AllocateFilterMapHead((std.AllocatorBase2*)self);
     }
 
     internal static unsafe bool IsNotEqualNode(std.NativeBlock8N120* self, std.NativeBlock8N120* _Right) {
@@ -299,7 +299,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe std.NativeBlock01* ReadBufferedValue(std.NativeCallbackAdapter* self, std.NativeBlock01* output, std.ValueSlot* _Val) {
-        koq((std.NativeAdapterBase*)self, output, _Val);
+        InsertIntoFilterMap((std.NativeAdapterBase*)self, output, _Val);
         std.NativeBlock01* result = output;
         return result;
     }
@@ -354,7 +354,7 @@ internal partial class Module1 {
         // in 64 bits (18446744073709551615 / 48, rounded down). One more would wrap the multiply
         // below.
         if (_Count > (ulong)384307168202282325) {
-            ifh();
+            _Throw_bad_array_new_length();
         }
         ulong size = _Count * (ulong)48;
         void* _Ptr;
@@ -363,7 +363,7 @@ internal partial class Module1 {
         if (size == (ulong)0) {
             _Ptr = null;
         } else if (size >= (ulong)4096) {
-            _Ptr = ifi(size);
+            _Ptr = _Allocate_manually_vector_aligned(size);
         } else {
             _Ptr = @new(size);
         }
@@ -456,10 +456,10 @@ internal partial class Module1 {
     }
 
     /// <summary>
-    /// This goes through the same ring-storage release, kpr, that ReleaseTreeBase uses.
+    /// This goes through the same ring-storage release, ReleaseRingStorage, that ReleaseTreeBase uses.
     /// </summary>
     internal static unsafe void ReleaseRingBase(std.NativeBlock16N062* self) {
-        kpr((std.RingStorage*)self);
+        ReleaseRingStorage((std.RingStorage*)self);
     }
 
     internal static unsafe AcDbObjectFilter** CastValueToPointerArrayAlt(std.ValueSlot* _Val) {
@@ -468,7 +468,7 @@ internal partial class Module1 {
     }
 
     internal static unsafe void ReleaseTreeBase(std.NativeBlock16N091* self) {
-        kpr((std.RingStorage*)self);
+        ReleaseRingStorage((std.RingStorage*)self);
     }
 
     internal static unsafe ulong GetMaxNodeCount(std.NativeAdapterBase* self) {
@@ -526,7 +526,7 @@ internal partial class Module1 {
         CopyObjectIdRegionChecked(false, pDest, nBufLen, pSource, nCount);
         // A count of zero or less copies nothing.
         if (nCount > 0) {
-            kqo((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+            CheckedMemcpyObjectIds((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
         }
     }
 
@@ -608,19 +608,19 @@ internal partial class Module1 {
     }
 
     internal static unsafe NativeElementArrayEdit* SetTopoElementAt(NativeElementArrayEdit* self, int index, AcMapTopoElement** value) {
-        NativeElementArrayEdit* result = kut(self, index, value);
+        NativeElementArrayEdit* result = TopoElementArraySetAt(self, index, value);
         return result;
     }
 
     internal static unsafe bool RemoveTopoElementFirst(NativeElementArrayEdit* self, AcMapTopoElement** value, int start) {
         // The search starts at start and removes only the first match. -1 means not found, and
         // then the array is unchanged.
-        int foundIndex = kuu(self, value, start);
+        int foundIndex = TopoElementArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
         } else {
-            kse(self, foundIndex);
+            TopoElementArrayRemoveAt(self, foundIndex);
             result = true;
         }
         return result;
@@ -628,12 +628,12 @@ internal partial class Module1 {
 
     internal static unsafe bool ContainsTopoElement(NativeElementArrayEdit* self, AcMapTopoElement** value, int start) {
         // This is true when any entry from start onward matches.
-        bool result = kuu(self, value, start) != -1;
+        bool result = TopoElementArrayFindFrom(self, value, start) != -1;
         return result;
     }
 
     internal static unsafe bool TryFindTopoElement(NativeElementArrayEdit* self, AcMapTopoElement** value, int* foundAt, int start) {
-        int foundIndex = kuu(self, value, start);
+        int foundIndex = TopoElementArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
@@ -651,30 +651,30 @@ internal partial class Module1 {
     }
 
     internal static unsafe NativeHalfEdgeArrayEdit* SetHalfEdgeAt(NativeHalfEdgeArrayEdit* self, int index, AcMapTopoHalfEdge** value) {
-        NativeHalfEdgeArrayEdit* result = kva(self, index, value);
+        NativeHalfEdgeArrayEdit* result = HalfEdgeArraySetAt(self, index, value);
         return result;
     }
 
     internal static unsafe bool RemoveHalfEdgeFirst(NativeHalfEdgeArrayEdit* self, AcMapTopoHalfEdge** value, int start) {
         // Only the first match from start is removed, and -1 leaves the array unchanged.
-        int foundIndex = kvb(self, value, start);
+        int foundIndex = HalfEdgeArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
         } else {
-            ksp(self, foundIndex);
+            HalfEdgeArrayRemoveAt(self, foundIndex);
             result = true;
         }
         return result;
     }
 
     internal static unsafe bool ContainsHalfEdge(NativeHalfEdgeArrayEdit* self, AcMapTopoHalfEdge** value, int start) {
-        bool result = kvb(self, value, start) != -1;
+        bool result = HalfEdgeArrayFindFrom(self, value, start) != -1;
         return result;
     }
 
     internal static unsafe bool TryFindHalfEdge(NativeHalfEdgeArrayEdit* self, AcMapTopoHalfEdge** value, int* foundAt, int start) {
-        int foundIndex = kvb(self, value, start);
+        int foundIndex = HalfEdgeArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
@@ -692,30 +692,30 @@ internal partial class Module1 {
     }
 
     internal static unsafe NativeFullEdgeArrayEdit* SetFullEdgeAt(NativeFullEdgeArrayEdit* self, int index, AcMapTopoFullEdge** value) {
-        NativeFullEdgeArrayEdit* result = kvh(self, index, value);
+        NativeFullEdgeArrayEdit* result = FullEdgeArraySetAt(self, index, value);
         return result;
     }
 
     internal static unsafe bool RemoveFullEdgeFirst(NativeFullEdgeArrayEdit* self, AcMapTopoFullEdge** value, int start) {
         // Only the first match from start is removed, and -1 leaves the array unchanged.
-        int foundIndex = kvi(self, value, start);
+        int foundIndex = FullEdgeArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
         } else {
-            kta(self, foundIndex);
+            FullEdgeArrayRemoveAt(self, foundIndex);
             result = true;
         }
         return result;
     }
 
     internal static unsafe bool ContainsFullEdge(NativeFullEdgeArrayEdit* self, AcMapTopoFullEdge** value, int start) {
-        bool result = kvi(self, value, start) != -1;
+        bool result = FullEdgeArrayFindFrom(self, value, start) != -1;
         return result;
     }
 
     internal static unsafe bool TryFindFullEdge(NativeFullEdgeArrayEdit* self, AcMapTopoFullEdge** value, int* foundAt, int start) {
-        int foundIndex = kvi(self, value, start);
+        int foundIndex = FullEdgeArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
@@ -733,30 +733,30 @@ internal partial class Module1 {
     }
 
     internal static unsafe NativePolygonArrayEdit* SetPolygonAt(NativePolygonArrayEdit* self, int index, AcMapTopoPolygon** value) {
-        NativePolygonArrayEdit* result = kvo(self, index, value);
+        NativePolygonArrayEdit* result = PolygonArraySetAt(self, index, value);
         return result;
     }
 
     internal static unsafe bool RemovePolygonFirst(NativePolygonArrayEdit* self, AcMapTopoPolygon** value, int start) {
         // Only the first match from start is removed, and -1 leaves the array unchanged.
-        int foundIndex = kvp(self, value, start);
+        int foundIndex = PolygonArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
         } else {
-            ktl(self, foundIndex);
+            PolygonArrayRemoveAt(self, foundIndex);
             result = true;
         }
         return result;
     }
 
     internal static unsafe bool ContainsPolygon(NativePolygonArrayEdit* self, AcMapTopoPolygon** value, int start) {
-        bool result = kvp(self, value, start) != -1;
+        bool result = PolygonArrayFindFrom(self, value, start) != -1;
         return result;
     }
 
     internal static unsafe bool TryFindPolygon(NativePolygonArrayEdit* self, AcMapTopoPolygon** value, int* foundAt, int start) {
-        int foundIndex = kvp(self, value, start);
+        int foundIndex = PolygonArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
@@ -774,30 +774,30 @@ internal partial class Module1 {
     }
 
     internal static unsafe NativeNodeArrayEdit* SetNodeAt(NativeNodeArrayEdit* self, int index, AcMapTopoNode** value) {
-        NativeNodeArrayEdit* result = kvv(self, index, value);
+        NativeNodeArrayEdit* result = NodeArraySetAt(self, index, value);
         return result;
     }
 
     internal static unsafe bool RemoveNodeFirst(NativeNodeArrayEdit* self, AcMapTopoNode** value, int start) {
         // Only the first match from start is removed, and -1 leaves the array unchanged.
-        int foundIndex = kvw(self, value, start);
+        int foundIndex = NodeArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
         } else {
-            ktw(self, foundIndex);
+            NodeArrayRemoveAt(self, foundIndex);
             result = true;
         }
         return result;
     }
 
     internal static unsafe bool ContainsNode(NativeNodeArrayEdit* self, AcMapTopoNode** value, int start) {
-        bool result = kvw(self, value, start) != -1;
+        bool result = NodeArrayFindFrom(self, value, start) != -1;
         return result;
     }
 
     internal static unsafe bool TryFindNode(NativeNodeArrayEdit* self, AcMapTopoNode** value, int* foundAt, int start) {
-        int foundIndex = kvw(self, value, start);
+        int foundIndex = NodeArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
@@ -815,30 +815,30 @@ internal partial class Module1 {
     }
 
     internal static unsafe NativeRingArrayEdit* SetRingAt(NativeRingArrayEdit* self, int index, AcMapTopoRing** value) {
-        NativeRingArrayEdit* result = kwc(self, index, value);
+        NativeRingArrayEdit* result = RingArraySetAt(self, index, value);
         return result;
     }
 
     internal static unsafe bool RemoveRingFirst(NativeRingArrayEdit* self, AcMapTopoRing** value, int start) {
         // Only the first match from start is removed, and -1 leaves the array unchanged.
-        int foundIndex = kwd(self, value, start);
+        int foundIndex = RingArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
         } else {
-            kuh(self, foundIndex);
+            RingArrayRemoveAt(self, foundIndex);
             result = true;
         }
         return result;
     }
 
     internal static unsafe bool ContainsRing(NativeRingArrayEdit* self, AcMapTopoRing** value, int start) {
-        bool result = kwd(self, value, start) != -1;
+        bool result = RingArrayFindFrom(self, value, start) != -1;
         return result;
     }
 
     internal static unsafe bool TryFindRing(NativeRingArrayEdit* self, AcMapTopoRing** value, int* foundAt, int start) {
-        int foundIndex = kwd(self, value, start);
+        int foundIndex = RingArrayFindFrom(self, value, start);
         bool result;
         if (foundIndex == -1) {
             result = false;
@@ -862,14 +862,14 @@ internal partial class Module1 {
                 // nCount 4 give 80 and 32.
                 SafeCopyBytesD((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             } else {
-                kxa((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+                memcpy_s((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             }
         }
     }
 
     /// <summary>
     /// This uses the same scheme as CopyRingRange: same-buffer copies use the memmove path, others
-    /// kxa, with 8 bytes per entry.
+    /// memcpy_s, with 8 bytes per entry.
     /// </summary>
     internal static unsafe void CopyNodeRange(AcMapTopoNode** pDest, int nBufLen, AcMapTopoNode** pSource, int nCount, bool bSameBuffer) {
         PrepareNodeCopy(bSameBuffer, pDest, nBufLen, pSource, nCount);
@@ -877,7 +877,7 @@ internal partial class Module1 {
             if (bSameBuffer) {
                 SafeCopyBytesD((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             } else {
-                kxa((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+                memcpy_s((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             }
         }
     }
@@ -891,7 +891,7 @@ internal partial class Module1 {
             if (bSameBuffer) {
                 SafeCopyBytesD((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             } else {
-                kxa((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+                memcpy_s((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             }
         }
     }
@@ -905,7 +905,7 @@ internal partial class Module1 {
             if (bSameBuffer) {
                 SafeCopyBytesD((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             } else {
-                kxa((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+                memcpy_s((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             }
         }
     }
@@ -919,7 +919,7 @@ internal partial class Module1 {
             if (bSameBuffer) {
                 SafeCopyBytesD((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             } else {
-                kxa((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+                memcpy_s((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             }
         }
     }
@@ -933,7 +933,7 @@ internal partial class Module1 {
             if (bSameBuffer) {
                 SafeCopyBytesD((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             } else {
-                kxa((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
+                memcpy_s((void*)pDest, (ulong)nBufLen * 8UL, (void*)pSource, (ulong)nCount * 8UL);
             }
         }
     }

@@ -7,8 +7,8 @@ internal unsafe partial class Module1
 	static int s_errno, s_lastError;
 	internal static void* @new(ulong size) => (void*)Marshal.AllocHGlobal((IntPtr)(long)Math.Max(size, 1));
 	internal static void* @new(uint size) => @new((ulong)size);
-	internal static void* gsf(uint size) => @new((ulong)size);
-	internal static void* ifi(ulong size) => @new(size);
+	internal static void* AllocateGisElement(uint size) => @new((ulong)size);
+	internal static void* _Allocate_manually_vector_aligned(ulong size) => @new(size);
 	internal static void* AllocateLargeBlock(ulong size) => @new(size);
 	internal static void delete(void* p) { if (p != null && !EngineStore.Free(p)) Marshal.FreeHGlobal((IntPtr)p); }
 	internal static void delete(void* p, ulong size) => delete(p);
@@ -16,14 +16,14 @@ internal unsafe partial class Module1
 	internal static void FreeStringBuffer(ulong p) => delete((void*)p);
 	internal static void memmove(void* dst, void* src, ulong n) => Buffer.MemoryCopy(src, dst, n, n);
 	static void CopyChecked(void* dst, ulong dstSize, void* src, ulong n) { if (n > dstSize) throw new IndexOutOfRangeException(); memmove(dst, src, n); }
-	internal static void igl(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void ina(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void ipw(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void iuz(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void kqo(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void kxa(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void mcj(AcGePoint3d* d, ulong ds, AcGePoint3d* s, ulong n) => CopyChecked(d, ds, s, n);
-	internal static void mdm(AcDbObject** d, ulong ds, AcDbObject** s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void CheckedMemcpyValueArrays(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void CheckedMemcpyElementArrays(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void CheckedMemcpyPropertyArrays(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void CheckedMemcpyObjectIdRegion(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void CheckedMemcpyObjectIds(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void memcpy_s(void* d, ulong ds, void* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void memcpy_s(AcGePoint3d* d, ulong ds, AcGePoint3d* s, ulong n) => CopyChecked(d, ds, s, n);
+	internal static void memcpy_s(AcDbObject** d, ulong ds, AcDbObject** s, ulong n) => CopyChecked(d, ds, s, n);
 	internal static int* _errno() { fixed (int* p = &s_errno) return p; }
 	internal static void _invalid_parameter_noinfo() { }
 	internal static void* EncodePointer(void* p) => p;
@@ -68,9 +68,9 @@ internal unsafe partial class Module1
 	internal static void _cexit() { }
 	internal static void _exit_callback() { }
 	internal static void far() { }
-	internal static void fml(vj* a0) { }
-	internal static void fmq(vj* a0, int a1) { }
-	internal static void fmv(vj* a0, int a1) { }
+	internal static void ObjectIdArrayExDestroy(AcMapObjectIdArrayEx* a0) { }
+	internal static void ObjectIdArrayExRemoveAt(AcMapObjectIdArrayEx* a0, int a1) { }
+	internal static void ObjectIdArrayExSetLength(AcMapObjectIdArrayEx* a0, int a1) { }
 	internal static char* hbh ;
 	internal static bool hbi ;
 	internal static int hyn ;
@@ -90,52 +90,52 @@ internal unsafe partial class Module1
 	internal static int iaw ;
 	internal static int iax ;
 	internal static delegate*<void>* iay ;
-	internal static void ifh() { }
-	internal static long ijp(std.om* a0, void** a1) => default;
-	internal static void ila(std.op* a0, std.os* a1) { }
-	internal static long ilc(std.os* a0) => default;
-	internal static void ilm(std.pg* a0) { }
-	internal static long isz(std.TreeBaseRef* a0, void** a1) => default;
-	internal static void ity(std.SlotRef* a0, std.NodeAllocator* a1) { }
-	internal static long iua(std.NodeAllocator* a0) => default;
-	internal static void ixl(std.RootNodeD* a0) { }
-	internal static void ixn(std.RootNodeC* a0) { }
-	internal static void ixp(std.RootNodeB* a0) { }
-	internal static void ixr(std.RootNodeA* a0) { }
-	internal static void iyu(std.RootNodePtrA* a0, std.RootAllocatorA* a1) { }
-	internal static void iyv(std.RootNodePtrB* a0, std.RootAllocatorB* a1) { }
-	internal static void iyw(std.RootNodePtrC* a0, std.RootAllocatorC* a1) { }
-	internal static void iyx(std.RootNodePtrD* a0, std.RootAllocatorD* a1) { }
-	internal static long izg(std.RootAllocatorA* a0) => default;
-	internal static long izh(std.RootAllocatorB* a0) => default;
-	internal static long izi(std.RootAllocatorC* a0) => default;
-	internal static long izj(std.RootAllocatorD* a0) => default;
-	internal static long jci(std.ToNodeBaseA* a0, void** a1) => default;
-	internal static long jcj(std.ToNodeBaseB* a0, void** a1) => default;
-	internal static void jfp(std.NodeBaseA* a0, std.ToNode* a1) { }
-	internal static void jfr(std.NodeBaseB* a0, std.TbNode* a1) { }
-	internal static long jfu(std.ToNode* a0) => default;
-	internal static long jfv(std.TbNode* a0) => default;
-	internal static void jgn(std.TzNode* a0) { }
-	internal static void jgo(std.UcNode* a0) { }
-	internal static void kmx(std.NativeBlock8N120* a0) { }
-	internal static long knx(std.NativeAdapterBase* a0, AcDbObjectFilter** a1) => default;
-	internal static void knz(std.ListBase* a0, std.AllocatorBase2* a1) { }
-	internal static long kog(std.AllocatorBase2* a0) => default;
-	internal static void koq(std.NativeAdapterBase* a0, std.NativeBlock01* a1, std.ValueSlot* a2) { }
-	internal static void kpr(std.RingStorage* a0) { }
-	internal static char*** lmp(char*** a0, char*** a1, char*** a2) => default;
-	internal static char* lqg(std.StdNode* a0) => default;
-	internal static void mre() { }
+	internal static void _Throw_bad_array_new_length() { }
+	internal static long FindInKeyedMap(std.om* a0, void** a1) => default;
+	internal static void ReleaseKeyedMapNodes(std.op* a0, std.os* a1) { }
+	internal static long AllocateKeyedMapHead(std.os* a0) => default;
+	internal static void DestroyKeyedMapPair(std.pg* a0) { }
+	internal static long FindInTreeBase(std.TreeBaseRef* a0, void** a1) => default;
+	internal static void ReleaseTreeBaseNodes(std.SlotRef* a0, std.NodeAllocator* a1) { }
+	internal static long AllocateTreeBaseHead(std.NodeAllocator* a0) => default;
+	internal static void ConstructNodeStorage(std.RootNodeD* a0) { }
+	internal static void ConstructHalfEdgeStorage(std.RootNodeC* a0) { }
+	internal static void ConstructFullEdgeStorage(std.RootNodeB* a0) { }
+	internal static void ConstructPolygonStorage(std.RootNodeA* a0) { }
+	internal static void ReleaseNodeStoreNodes(std.RootNodePtrA* a0, std.RootAllocatorA* a1) { }
+	internal static void ReleaseHalfEdgeStoreNodes(std.RootNodePtrB* a0, std.RootAllocatorB* a1) { }
+	internal static void ReleaseFullEdgeStoreNodes(std.RootNodePtrC* a0, std.RootAllocatorC* a1) { }
+	internal static void ReleasePolygonStoreNodes(std.RootNodePtrD* a0, std.RootAllocatorD* a1) { }
+	internal static long AllocateNodeStoreHead(std.RootAllocatorA* a0) => default;
+	internal static long AllocateHalfEdgeStoreHead(std.RootAllocatorB* a0) => default;
+	internal static long AllocateFullEdgeStoreHead(std.RootAllocatorC* a0) => default;
+	internal static long AllocatePolygonStoreHead(std.RootAllocatorD* a0) => default;
+	internal static long FindInToNodeTree(std.ToNodeBaseA* a0, void** a1) => default;
+	internal static long FindInTbNodeTree(std.ToNodeBaseB* a0, void** a1) => default;
+	internal static void ReleaseToNodeTreeNodes(std.NodeBaseA* a0, std.ToNode* a1) { }
+	internal static void ReleaseTbNodeTreeNodes(std.NodeBaseB* a0, std.TbNode* a1) { }
+	internal static long AllocateToNodeTreeHead(std.ToNode* a0) => default;
+	internal static long AllocateTbNodeTreeHead(std.TbNode* a0) => default;
+	internal static void DestroyTzNode(std.TzNode* a0) { }
+	internal static void DestroyUcNode(std.UcNode* a0) { }
+	internal static void ResetFilterMapIteratorBase(std.NativeBlock8N120* a0) { }
+	internal static long FindInFilterMap(std.NativeAdapterBase* a0, AcDbObjectFilter** a1) => default;
+	internal static void ReleaseFilterMapNodes(std.ListBase* a0, std.AllocatorBase2* a1) { }
+	internal static long AllocateFilterMapHead(std.AllocatorBase2* a0) => default;
+	internal static void InsertIntoFilterMap(std.NativeAdapterBase* a0, std.NativeBlock01* a1, std.ValueSlot* a2) { }
+	internal static void ReleaseRingStorage(std.RingStorage* a0) { }
+	internal static char*** _Copy_memmove(char*** a0, char*** a1, char*** a2) => default;
+	internal static char* GetStringDataPointer(std.StdNode* a0) => default;
+	internal static void AtlGetStringManager() { }
 	internal static void mtu(ATL.AtlAwfPointer* a0) { }
-	internal static bool mvh() => default;
-	internal static bool mvi() => default;
-	internal static void mvl() { }
-	internal static void mvz(b.LanguageSupport* a0) { }
-	internal static void mwc() { }
-	internal static void mwo(object a0) { }
-	internal static object mwp() => default;
-	internal static void mwq() { }
+	internal static bool HasPerProcess() => default;
+	internal static bool HasNative() => default;
+	internal static void InitializeDefaultDomain() { }
+	internal static void InitializeCppModuleCore(b.LanguageSupport* a0) { }
+	internal static void UninitializeDefaultDomain() { }
+	internal static void _lock_Set(object a0) { }
+	internal static object _lock_Get() => default;
+	internal static void _lock_Destruct() { }
 	internal static void __ehvec_ctor(void* a0, ulong a1, ulong a2, delegate*<void*, void> a3, delegate*<void*, void> a4) { }
 	internal static void __ehvec_dtor(void* a0, ulong a1, ulong a2, delegate*<void*, void> a3) { }
 	internal static void ClearFullEdgeStorage(NativeFullEdgeStorage* a0) => EngineStore.Set(a0, "FullEdgeStorage", null);

@@ -335,11 +335,11 @@ namespace AcDb
 }
 internal unsafe partial class Module1
 {
-	internal static AcMapDMGisElement* gvk(AcMapDMGisElement* a0) => DisplayEngine.Made(a0);
-	internal static AcMapDMGisDataSourceDescriptor* gvl(AcMapDMGisDataSourceDescriptor* a0) => DisplayEngine.Made(a0);
-	internal static AcMapDMGisGridElement* gvo(AcMapDMGisGridElement* a0) => DisplayEngine.Made(a0);
-	internal static void lvh(AcMapDMThematicTableRow* a0) { }
-	internal static void nwd(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
+	internal static AcMapDMGisElement* GisElementConstruct(AcMapDMGisElement* a0) => DisplayEngine.Made(a0);
+	internal static AcMapDMGisDataSourceDescriptor* GisDataSourceDescriptorConstruct(AcMapDMGisDataSourceDescriptor* a0) => DisplayEngine.Made(a0);
+	internal static AcMapDMGisGridElement* GisGridElementConstruct(AcMapDMGisGridElement* a0) => DisplayEngine.Made(a0);
+	internal static void ThematicTableRowInitialize(AcMapDMThematicTableRow* a0) { }
+	internal static void ThematicTableItemAnnotationAssign(AcMapDMThematicTableItemAnnotation* a0, AcMapDMThematicTableItemAnnotation* a1) { }
 }
 
 /// <summary>Each project's display-management data (maps, current map, style library of categories of styles), the engine commands that change it, and the project reactor callbacks the changes fire.</summary>

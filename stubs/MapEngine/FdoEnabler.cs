@@ -9,17 +9,17 @@ using System.Runtime.InteropServices;
 internal unsafe partial class Module1
 {
 	internal static int AcMapObjectIdEx__get_SubEntityId(AcMapObjectIdEx* a0) => default;
-	internal static char* hig(AcMapFdoCreateSdf* a0) => default;
-	internal static char* hih(AcMapFdoCreateSdf* a0) => default;
-	internal static void hii(AcMapFdoCreateSdf* a0, double a1) { }
-	internal static double hij(AcMapFdoCreateSdf* a0) => default;
-	internal static void hik(AcMapFdoCreateSdf* a0, double a1) { }
-	internal static double hil(AcMapFdoCreateSdf* a0) => default;
-	internal static char* hin(AcMapFdoCreateSdf* a0) => default;
-	internal static char* hip(AcMapFdoCreateSdf* a0) => default;
-	internal static char* hir(AcMapFdoCreateSdf* a0) => default;
-	internal static char* hit(AcMapFdoCreateSdf* a0) => default;
-	internal static AcMapFdoCreateSdf* hiw(AcMapFdoCreateSdf* a0) => default;
-	internal static AcMapFdoCreateSdf* hiw(AcMapFdoCreateSdf* a0, AcDbDatabase* a1) => default;
-	internal static AcMapFdoCreateSdf* hiw(AcMapFdoCreateSdf* a0, AcMapFdoCreateSdf* a1) => default;
+	internal static char* FdoCreateSdfGetMapCoordinateSystemDescription(AcMapFdoCreateSdf* a0) => default;
+	internal static char* FdoCreateSdfGetMapCoordinateSystem(AcMapFdoCreateSdf* a0) => default;
+	internal static void FdoCreateSdfSetZTolerance(AcMapFdoCreateSdf* a0, double a1) { }
+	internal static double FdoCreateSdfGetZTolerance(AcMapFdoCreateSdf* a0) => default;
+	internal static void FdoCreateSdfSetXYTolerance(AcMapFdoCreateSdf* a0, double a1) { }
+	internal static double FdoCreateSdfGetXYTolerance(AcMapFdoCreateSdf* a0) => default;
+	internal static char* FdoCreateSdfGetCoordinateSystemWkt(AcMapFdoCreateSdf* a0) => default;
+	internal static char* FdoCreateSdfGetSpatialContextDescription(AcMapFdoCreateSdf* a0) => default;
+	internal static char* FdoCreateSdfGetSpatialContextName(AcMapFdoCreateSdf* a0) => default;
+	internal static char* FdoCreateSdfGetFileName(AcMapFdoCreateSdf* a0) => default;
+	internal static AcMapFdoCreateSdf* FdoCreateSdfConstruct(AcMapFdoCreateSdf* a0) => default;
+	internal static AcMapFdoCreateSdf* FdoCreateSdfConstruct(AcMapFdoCreateSdf* a0, AcDbDatabase* a1) => default;
+	internal static AcMapFdoCreateSdf* FdoCreateSdfConstruct(AcMapFdoCreateSdf* a0, AcMapFdoCreateSdf* a1) => default;
 }

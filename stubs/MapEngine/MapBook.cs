@@ -52,11 +52,11 @@ using Autodesk.Gis.Map.Constants;
 internal unsafe partial class Module1
 {
 	/// <summary>Whether the engine holds map books for the database.</summary>
-	internal static bool nzm(AcDbDatabase* a0) => EngineStore.Get<List<object>>(a0, "MapBooks")?.Count > 0;
+	internal static bool BookManagerHasMapBookData(AcDbDatabase* a0) => EngineStore.Get<List<object>>(a0, "MapBooks")?.Count > 0;
 	/// <summary>The tile generator settings and the book the engine's next map book work uses.</summary>
-	internal static int nzq(AcMapMbTileGeneratorSettings* a0) => EngineStore.Set(AcMapGetSession(), "MapBookDMEnvironment", (IntPtr)a0);
-	internal static int nzr(AcMapMbMapBook* a0) => EngineStore.Set(AcMapGetSession(), "MapBookEnvironment", (IntPtr)a0);
-	internal static char* odp(AcMapMbTileNameGeneratorSettingsGrid* a0) => default;
+	internal static int BookManagerSetMapBookDMEnvironment(AcMapMbTileGeneratorSettings* a0) => EngineStore.Set(AcMapGetSession(), "MapBookDMEnvironment", (IntPtr)a0);
+	internal static int BookManagerSetMapBookEnvironment(AcMapMbMapBook* a0) => EngineStore.Set(AcMapGetSession(), "MapBookEnvironment", (IntPtr)a0);
+	internal static char* TileNameGeneratorSettingsGridGetSeparator(AcMapMbTileNameGeneratorSettingsGrid* a0) => default;
 }
 internal static unsafe class MapBookNative
 {

@@ -20,8 +20,8 @@ internal unsafe partial class Module1
 		l.Insert(position < 0 || position > l.Count ? l.Count : position, (IntPtr)c);
 		return 0;
 	}
-	internal static void nch(AcMapODTableRecord* a0) => EngineStore.State(a0).Clear();
-	internal static int nci(AcMapODTableRecord* a0) => default;
-	internal static AcMapProject* ncj(AcMapODTableRecord* a0) => (AcMapProject*)EngineStore.Ptr(a0, "Project");
-	internal static void nck(AcMapODTableRecord* a0, AcMapProject* a1) => EngineStore.Set(a0, "Project", (IntPtr)a1);
+	internal static void RecordInit(AcMapODTableRecord* a0) => EngineStore.State(a0).Clear();
+	internal static int RecordGetCount(AcMapODTableRecord* a0) => default;
+	internal static AcMapProject* RecordGetProject(AcMapODTableRecord* a0) => (AcMapProject*)EngineStore.Ptr(a0, "Project");
+	internal static void RecordSetProject(AcMapODTableRecord* a0, AcMapProject* a1) => EngineStore.Set(a0, "Project", (IntPtr)a1);
 }

@@ -24,34 +24,34 @@ using System.Runtime.InteropServices;
 }
 internal unsafe partial class Module1
 {
-	internal static void* ikj(AcMapOSEConnection* a0) => default;
-	internal static char* ikk(AcMapOSEConnection* a0) => default;
-	internal static char* ikl(AcMapOSEConnection* a0) => default;
-	internal static char* ikm(AcMapOSEConnection* a0) => default;
-	internal static bool iko(AcMapOSEConnection* a0) => default;
-	internal static bool ikp(AcMapOSEConnection* a0) => default;
-	internal static bool ikq(AcMapOSEConnection* a0) => default;
-	internal static bool iks(AcMapOSEConnection* a0) => default;
-	internal static bool jfq(AcMapOSEExport* a0, AcDbDatabase* a1) => default;
-	internal static bool jfs(AcMapOSEExport* a0, AcDbObjectIdArray* a1) => default;
-	internal static bool jfu(AcMapOSEImport* a0, AcMapOSEQuery* a1) => default;
-	internal static char* jfy(AcMapOSEQuery* a0) => default;
-	internal static void jgb(AcMapOSEQuery* a0) { }
-	internal static bool jgc(AcMapOSEQuery* a0, AcDbDatabase* a1) => default;
-	internal static bool jgg(AcMapOSEObject* a0) => default;
-	internal static bool jgh(AcMapOSEObject* a0) => default;
-	internal static bool jgi(AcMapOSEObject* a0) => default;
-	internal static bool jgj(AcMapOSEObject* a0) => default;
-	internal static bool jgk(AcMapOSEObject* a0) => default;
-	internal static bool jgl(AcMapOSEObject* a0) => default;
-	internal static char* jgm(AcMapOSEObject* a0) => default;
-	internal static void* jgo(AcMapOSEObject* a0) => default;
-	internal static bool jgs(AcMapOSEProject* a0, AcDbDatabase* a1) => default;
+	internal static void* OseConnectionGetDatabase(AcMapOSEConnection* a0) => default;
+	internal static char* OseConnectionGetUserName(AcMapOSEConnection* a0) => default;
+	internal static char* OseConnectionGetSchema(AcMapOSEConnection* a0) => default;
+	internal static char* OseConnectionGetService(AcMapOSEConnection* a0) => default;
+	internal static bool OseConnectionIsSchemaValid(AcMapOSEConnection* a0) => default;
+	internal static bool OseConnectionRefreshSchema(AcMapOSEConnection* a0) => default;
+	internal static bool OseConnectionDisconnect(AcMapOSEConnection* a0) => default;
+	internal static bool OseConnectionIsConnected(AcMapOSEConnection* a0) => default;
+	internal static bool OseExportExportObjectsAll(AcMapOSEExport* a0, AcDbDatabase* a1) => default;
+	internal static bool OseExportExportObjects(AcMapOSEExport* a0, AcDbObjectIdArray* a1) => default;
+	internal static bool OseImportImport(AcMapOSEImport* a0, AcMapOSEQuery* a1) => default;
+	internal static char* OseQueryGetSqlString(AcMapOSEQuery* a0) => default;
+	internal static void OseQueryClear(AcMapOSEQuery* a0) { }
+	internal static bool OseQueryInitWithCurrent(AcMapOSEQuery* a0, AcDbDatabase* a1) => default;
+	internal static bool OseObjectIsErased(AcMapOSEObject* a0) => default;
+	internal static bool OseObjectIsModified(AcMapOSEObject* a0) => default;
+	internal static bool OseObjectIsUpToDate(AcMapOSEObject* a0) => default;
+	internal static bool OseObjectRemoveFromEditSet(AcMapOSEObject* a0) => default;
+	internal static bool OseObjectAddToEditSet(AcMapOSEObject* a0) => default;
+	internal static bool OseObjectIsInEditSet(AcMapOSEObject* a0) => default;
+	internal static char* OseObjectGetFeatureName(AcMapOSEObject* a0) => default;
+	internal static void* OseObjectGetOracleId(AcMapOSEObject* a0) => default;
+	internal static bool OseProjectInit(AcMapOSEProject* a0, AcDbDatabase* a1) => default;
 }
 internal unsafe partial class Module1
 {
 	/// <summary>The connection reactors' constructors: the reactor keeps the connection whose events it raises.</summary>
-	internal static CConnectionReactorImpl* hgc(CConnectionReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
-	internal static CImportReactorImpl* hgm(CImportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
-	internal static CExportReactorImpl* hgt(CExportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
+	internal static CConnectionReactorImpl* OseConnectionReactorConstruct(CConnectionReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
+	internal static CImportReactorImpl* OseImportReactorConstruct(CImportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
+	internal static CExportReactorImpl* OseExportReactorConstruct(CExportReactorImpl* p, Autodesk.Gis.Map.Ose.Connection c) { EngineStore.Set(p, "owner", c); return p; }
 }

@@ -10,7 +10,7 @@ using System.Runtime.InteropServices;
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbEntity { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbHandle
 {
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct iw { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct HandleValue { }
 }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcDbStub { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapAliases { }
@@ -90,7 +90,7 @@ internal unsafe partial class Module1
 	internal static void __dtor(GisStringP* a0) { }
 	internal static Acad.ErrorStatus acdbOpenObject(AcDbObject** a0, AcDbObjectId a1, AcDb.OpenMode a2, bool a3, long a4) => default;
 	internal static void acutDelBuffer(void** a0) { }
-	internal static void msp(AcString* a0) { }
+	internal static void AcStringDestroy(AcString* a0) { }
 }
 internal static unsafe class ProjectNative
 {

@@ -445,22 +445,22 @@ internal unsafe partial class Module1
 	internal static int TopologyTraceBestPath(AcMapTopology* a0, NativeElementArray* a1, AcMapTopoNode* a2, AcMapTopoNode* a3, NativeNodeArray* a4, AcMapTraceParameters* a5) => Topo.BestPath(a0, a1, (IntPtr)a2, (IntPtr)a3, Items(a4).Cast<IntPtr>().ToList());
 	internal static int TopologyTraceFlood(AcMapTopology* a0, NativeElementArray* a1, AcMapTopoNode* a2, AcMapFloodParameters* a3) => Topo.Flood(a0, a1, (IntPtr)a2);
 	internal static int TopologyTraceLeastCostPath(AcMapTopology* a0, NativeElementArray* a1, AcMapTopoNode* a2, AcMapTopoNode* a3, AcMapTraceParameters* a4) => Topo.LeastCost(a0, a1, (IntPtr)a2, (IntPtr)a3);
-	internal static Autodesk.Gis.Map.Topology.FullEdgeDirection ngf(AcMapTopoFullEdge* a0) => (Autodesk.Gis.Map.Topology.FullEdgeDirection)EngineStore.Get<int>(a0, "Direction");
-	internal static int ngg(AcMapTopoFullEdge* a0, AcMapTopoFullEdge.EDirection a1) => (int)a1 < -1 || (int)a1 > 1 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Direction", (int)a1);
-	internal static double ngh(AcMapTopoFullEdge* a0, bool a1) => EngineStore.Get<double>((void*)EngineStore.Get<IntPtr>(a0, a1 ? "H+" : "H-"), "Resistance");
-	internal static int ngi(AcMapTopoFullEdge* a0, bool a1, double a2) => ngq((AcMapTopoHalfEdge*)EngineStore.Get<IntPtr>(a0, a1 ? "H+" : "H-"), a2);
-	internal static double ngj(AcMapTopoFullEdge* a0) => EngineStore.Get<double>(a0, "Length");
-	internal static int ngq(AcMapTopoHalfEdge* a0, double a1) => a1 < 0 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Resistance", a1);
-	internal static double ngr(AcMapTopoHalfEdge* a0) => EngineStore.Get<double>(a0, "Resistance");
-	internal static int nka(AcMapTopoPolygon* a0, NativePolygonArray* a1) { Items(a1).AddRange(Topo.Children(a0).Cast<object>()); return 0; }
-	internal static double nkc(AcMapTopoPolygon* a0) => Topo.ListAt(a0, "R").Sum(r => EngineStore.Get<double>((void*)r, "Length"));
-	internal static double nkd(AcMapTopoPolygon* a0) => Topo.PolygonArea(a0);
-	internal static int nkf(AcMapTopoPolygon* a0, NativeRingArray* a1) { Items(a1).AddRange(Topo.ListAt(a0, "R").Cast<object>()); return 0; }
-	internal static double nkg(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Length");
-	internal static double nkh(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Area");
-	internal static bool nki(AcMapTopoRing* a0) => EngineStore.Get<bool>(a0, "Exterior");
+	internal static Autodesk.Gis.Map.Topology.FullEdgeDirection FullEdgeGetDirection(AcMapTopoFullEdge* a0) => (Autodesk.Gis.Map.Topology.FullEdgeDirection)EngineStore.Get<int>(a0, "Direction");
+	internal static int FullEdgeSetDirection(AcMapTopoFullEdge* a0, AcMapTopoFullEdge.EDirection a1) => (int)a1 < -1 || (int)a1 > 1 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Direction", (int)a1);
+	internal static double FullEdgeGetResistance(AcMapTopoFullEdge* a0, bool a1) => EngineStore.Get<double>((void*)EngineStore.Get<IntPtr>(a0, a1 ? "H+" : "H-"), "Resistance");
+	internal static int FullEdgeSetResistance(AcMapTopoFullEdge* a0, bool a1, double a2) => HalfEdgeSetResistance((AcMapTopoHalfEdge*)EngineStore.Get<IntPtr>(a0, a1 ? "H+" : "H-"), a2);
+	internal static double FullEdgeGetLength(AcMapTopoFullEdge* a0) => EngineStore.Get<double>(a0, "Length");
+	internal static int HalfEdgeSetResistance(AcMapTopoHalfEdge* a0, double a1) => a1 < 0 ? (int)EC.ErrorBadInput : Topo.SetAttr(a0, "Resistance", a1);
+	internal static double HalfEdgeGetResistance(AcMapTopoHalfEdge* a0) => EngineStore.Get<double>(a0, "Resistance");
+	internal static int PolygonGetHierarchicalChildren(AcMapTopoPolygon* a0, NativePolygonArray* a1) { Items(a1).AddRange(Topo.Children(a0).Cast<object>()); return 0; }
+	internal static double PolygonGetPerimeter(AcMapTopoPolygon* a0) => Topo.ListAt(a0, "R").Sum(r => EngineStore.Get<double>((void*)r, "Length"));
+	internal static double PolygonGetArea(AcMapTopoPolygon* a0) => Topo.PolygonArea(a0);
+	internal static int PolygonGetBoundary(AcMapTopoPolygon* a0, NativeRingArray* a1) { Items(a1).AddRange(Topo.ListAt(a0, "R").Cast<object>()); return 0; }
+	internal static double RingGetLength(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Length");
+	internal static double RingGetArea(AcMapTopoRing* a0) => EngineStore.Get<double>(a0, "Area");
+	internal static bool RingIsExterior(AcMapTopoRing* a0) => EngineStore.Get<bool>(a0, "Exterior");
 	internal static void SetOverlayDataElement(long a0, AcMapTopoOverlayData* a1) { }
-	internal static int nkk(AcMapTopoRing* a0, HalfEdgeCollectionImp* a1) { Items(a1).AddRange(Topo.ListAt(a0, "H").Cast<object>()); return 0; }
+	internal static int RingGetEdges(AcMapTopoRing* a0, HalfEdgeCollectionImp* a1) { Items(a1).AddRange(Topo.ListAt(a0, "H").Cast<object>()); return 0; }
 	internal static AcMapTopology* TopologyByName(string name) => Topo.ByName(name);
 	internal static bool TopologyExists(string name) => Topo.Exists(name);
 	internal static int TopologyOverlay(AcMapTopology* source, string op, AcMapTopology* overlay, string name, string description) => Topo.Overlay(source, op, overlay, name, description);

@@ -28,7 +28,7 @@ namespace Autodesk.Gis.Map.DisplayManagement
             {
                 if (ptr != null)
                 {
-                    ptr2 = Module1.gvl(ptr);
+                    ptr2 = Module1.GisDataSourceDescriptorConstruct(ptr);
                 }
                 else
                 {

@@ -27,12 +27,12 @@ namespace Autodesk.Gis.Map.DisplayManagement
         /// </summary>
         public static unsafe GisElement Create()
         {
-            void* ptr = Module1.gsf(12u);
+            void* ptr = Module1.AllocateGisElement(12u);
             AcMapDMGisElement* ptr3;
             try
             {
                 AcMapDMGisElement* ptr2 = (AcMapDMGisElement*)ptr;
-                ptr3 = Module1.gvk(ptr2);
+                ptr3 = Module1.GisElementConstruct(ptr2);
             }
             catch
             {

@@ -27,12 +27,12 @@ namespace Autodesk.Gis.Map.DisplayManagement
         /// </summary>
         public static unsafe GisGridElement Create()
         {
-            void* ptr = Module1.gsf(12u);
+            void* ptr = Module1.AllocateGisElement(12u);
             AcMapDMGisGridElement* ptr3;
             try
             {
                 AcMapDMGisGridElement* ptr2 = (AcMapDMGisGridElement*)ptr;
-                ptr3 = Module1.gvo(ptr2);
+                ptr3 = Module1.GisGridElementConstruct(ptr2);
             }
             catch
             {

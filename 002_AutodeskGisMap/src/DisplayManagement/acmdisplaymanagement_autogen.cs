@@ -31,7 +31,7 @@ namespace Autodesk.Gis.Map.DisplayManagement {
         {
           { AcMapDMThematicTableItemAnnotation* ip = GetImpObj();
             AcMapDMThematicTableItemAnnotation* arg1 = other.GetImpObj();
-              Module1.nwd(ip, arg1);
+              Module1.ThematicTableItemAnnotationAssign(ip, arg1);
             System.GC.KeepAlive(this);
           };
         }
@@ -169,7 +169,7 @@ namespace Autodesk.Gis.Map.DisplayManagement {
         public unsafe void Initialize()
         {
           { AcMapDMThematicTableRow* ip = GetImpObj();
-            Module1.lvh(ip);
+            Module1.ThematicTableRowInitialize(ip);
  // The Null id means a cell has no item. Callers should test IsNull before opening the id.
  Autodesk.AutoCAD.DatabaseServices.ObjectId targ1 = Autodesk.AutoCAD.DatabaseServices.ObjectId.Null;
               this._cellItemDataValueId = targ1;

@@ -33,7 +33,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 				{
 					// A null other throws here inside the try, so the block is freed before the
 					// exception leaves.
-					ptr2 = Module1.hiw(ptr, other.GetImpObj());
+					ptr2 = Module1.FdoCreateSdfConstruct(ptr, other.GetImpObj());
 				}
 				else
 				{
@@ -63,7 +63,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 				{
 					// Likewise, a null value throws inside the try and the block is freed.
 					void* ptr3 = value.UnmanagedObject.ToPointer();
-					ptr2 = Module1.hiw(ptr, (AcDbDatabase*)ptr3);
+					ptr2 = Module1.FdoCreateSdfConstruct(ptr, (AcDbDatabase*)ptr3);
 				}
 				else
 				{
@@ -91,7 +91,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 			{
 				if (ptr != null)
 				{
-					ptr2 = Module1.hiw(ptr);
+					ptr2 = Module1.FdoCreateSdfConstruct(ptr);
 				}
 				else
 				{
@@ -117,7 +117,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 			{
 				// new string copies up to the first null character, and a null pointer gives an
 				// empty string, so these getters never return null.
-				char* ptr = Module1.hit(GetImpObj());
+				char* ptr = Module1.FdoCreateSdfGetFileName(GetImpObj());
 				return new string(ptr);
 			}
 		}
@@ -126,7 +126,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				char* ptr = Module1.hir(GetImpObj());
+				char* ptr = Module1.FdoCreateSdfGetSpatialContextName(GetImpObj());
 				return new string(ptr);
 			}
 		}
@@ -135,7 +135,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				char* ptr = Module1.hip(GetImpObj());
+				char* ptr = Module1.FdoCreateSdfGetSpatialContextDescription(GetImpObj());
 				return new string(ptr);
 			}
 		}
@@ -144,7 +144,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				char* ptr = Module1.hin(GetImpObj());
+				char* ptr = Module1.FdoCreateSdfGetCoordinateSystemWkt(GetImpObj());
 				return new string(ptr);
 			}
 		}
@@ -157,11 +157,11 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				return Module1.hil(GetImpObj());
+				return Module1.FdoCreateSdfGetXYTolerance(GetImpObj());
 			}
 			set
 			{
-				Module1.hik(GetImpObj(), value);
+				Module1.FdoCreateSdfSetXYTolerance(GetImpObj(), value);
 			}
 		}
 
@@ -169,11 +169,11 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				return Module1.hij(GetImpObj());
+				return Module1.FdoCreateSdfGetZTolerance(GetImpObj());
 			}
 			set
 			{
-				Module1.hii(GetImpObj(), value);
+				Module1.FdoCreateSdfSetZTolerance(GetImpObj(), value);
 			}
 		}
 
@@ -181,7 +181,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				char* ptr = Module1.hih(GetImpObj());
+				char* ptr = Module1.FdoCreateSdfGetMapCoordinateSystem(GetImpObj());
 				return new string(ptr);
 			}
 		}
@@ -190,7 +190,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			get
 			{
-				char* ptr = Module1.hig(GetImpObj());
+				char* ptr = Module1.FdoCreateSdfGetMapCoordinateSystemDescription(GetImpObj());
 				return new string(ptr);
 			}
 		}

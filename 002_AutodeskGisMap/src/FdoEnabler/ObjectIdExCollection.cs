@@ -16,7 +16,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 			/// </summary>
 			private object m_mgdCol;
 
-			private unsafe vj* m_col;
+			private unsafe AcMapObjectIdArrayEx* m_col;
 
 			private int m_i;
 
@@ -41,7 +41,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 			public unsafe ObjectIdExEnumerator(IntPtr col, object mgdCol)
 			{
 				m_mgdCol = mgdCol;
-				m_col = (vj*)col.ToPointer();
+				m_col = (AcMapObjectIdArrayEx*)col.ToPointer();
 				m_i = -1;
 			}
 
@@ -61,18 +61,18 @@ namespace Autodesk.Gis.Map.FdoEnabler
 		{
 			// Entries are cleared before the native array is released and deleted.
 			Clear();
-			vj* impObj = GetImpObj();
+			AcMapObjectIdArrayEx* impObj = GetImpObj();
 			if (impObj != null)
 			{
-				Module1.fml(impObj);
+				Module1.ObjectIdArrayExDestroy(impObj);
 				Module1.delete(impObj);
 			}
 		}
 
-		internal unsafe vj* GetImpObj()
+		internal unsafe AcMapObjectIdArrayEx* GetImpObj()
 		{
 			IntPtr unmanagedObject = base.UnmanagedObject;
-			return (vj*)unmanagedObject.ToPointer();
+			return (AcMapObjectIdArrayEx*)unmanagedObject.ToPointer();
 		}
 
 		internal ObjectIdExCollection(IntPtr unmanagedPointer, [MarshalAs(UnmanagedType.U1)] bool autoDelete)
@@ -162,12 +162,12 @@ namespace Autodesk.Gis.Map.FdoEnabler
 
 		public unsafe void RemoveAt(int index)
 		{
-			Module1.fmq(GetImpObj(), index);
+			Module1.ObjectIdArrayExRemoveAt(GetImpObj(), index);
 		}
 
 		public unsafe void Clear()
 		{
-			Module1.fmv(GetImpObj(), 0);
+			Module1.ObjectIdArrayExSetLength(GetImpObj(), 0);
 		}
 
 		public unsafe int Count
@@ -181,7 +181,7 @@ namespace Autodesk.Gis.Map.FdoEnabler
 
 		public unsafe IEnumerator GetEnumerator()
 		{
-			vj* impObj = GetImpObj();
+			AcMapObjectIdArrayEx* impObj = GetImpObj();
 			return new ObjectIdExEnumerator((IntPtr)impObj, this);
 		}
 

@@ -143,7 +143,7 @@ namespace Autodesk.Gis.Map.MapBook
         public static unsafe void SetMapBookEnvironment(Book mapBook)
         {
             // Interop.Check turns a failing native status into an exception.
-            Autodesk.AutoCAD.Runtime.Interop.Check(Module1.nzr(mapBook.GetImpObj()));
+            Autodesk.AutoCAD.Runtime.Interop.Check(Module1.BookManagerSetMapBookEnvironment(mapBook.GetImpObj()));
         }
 
         /// <summary>
@@ -152,7 +152,7 @@ namespace Autodesk.Gis.Map.MapBook
         /// <param name="tileGeneratorSettings">The setting parameter for the tile generator.</param>
         public static unsafe void SetMapBookDMEnvironment(TileGeneratorSettings tileGeneratorSettings)
         {
-            Autodesk.AutoCAD.Runtime.Interop.Check(Module1.nzq(tileGeneratorSettings.GetImpObj()));
+            Autodesk.AutoCAD.Runtime.Interop.Check(Module1.BookManagerSetMapBookDMEnvironment(tileGeneratorSettings.GetImpObj()));
         }
 
         /// <summary>
@@ -165,7 +165,7 @@ namespace Autodesk.Gis.Map.MapBook
             IntPtr dbPtr = database.UnmanagedObject;
             // Passes the native pointer straight through; database is dereferenced with no null
             // check.
-            return Module1.nzm((AcDbDatabase*)(void*)dbPtr);
+            return Module1.BookManagerHasMapBookData((AcDbDatabase*)(void*)dbPtr);
         }
 
         /// <summary>

@@ -436,7 +436,7 @@ namespace Autodesk.Gis.Map.MapBook
         protected void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
         {
             if (A_0)
-                this.pam();
+                this.ReleaseResources();
         }
 
         public void Dispose()

@@ -231,14 +231,14 @@ namespace Autodesk.Gis.Map.MapBook
     public unsafe void RemoveAt(int index)
     {
       // The index is not checked here; range handling is left to the native call.
-      Module1.kcw(this.GetImpObj(), index);
+      Module1.TileIdCollectionRemoveAt(this.GetImpObj(), index);
       GC.KeepAlive((object) this);
     }
 
     public unsafe void Clear()
     {
       // Passes 0 to the native call, which is the whole of the clear step here.
-      Module1.kdb(this.GetImpObj(), 0);
+      Module1.TileIdCollectionSetLength(this.GetImpObj(), 0);
       GC.KeepAlive((object) this);
     }
 

@@ -23,7 +23,7 @@ public sealed class TileNameGeneratorSettingsGrid : TileNameGeneratorSettings
   /// <summary>
   /// A new managed string is built on every read, so repeated reads return distinct copies.
   /// </summary>
-  public unsafe string Separator => new string(Module1.odp(this.GetImpObj()));
+  public unsafe string Separator => new string(Module1.TileNameGeneratorSettingsGridGetSeparator(this.GetImpObj()));
 
   /// <summary>
   /// Unknown holds value zero, so an unset or default order reads as Unknown rather than a real

@@ -41,7 +41,7 @@ namespace Autodesk.Gis.Map.ObjectData
 			get {
 				// The native call returns a raw project pointer; Create wraps it so callers never
 				// see the pointer.
-				AcMapProject* tmpRetVal = Module1.ncj(this.GetImpObj());
+				AcMapProject* tmpRetVal = Module1.RecordGetProject(this.GetImpObj());
 				ProjectModel __retObj1 = Autodesk.Gis.Map.Project.ProjectModel.Create((IntPtr) tmpRetVal);
 				GC.KeepAlive(this);
 				return __retObj1;
@@ -50,7 +50,7 @@ namespace Autodesk.Gis.Map.ObjectData
 			set {
 				// value is dereferenced at once, so a null project throws here instead of clearing
 				// the link.
-				Module1.nck(this.GetImpObj(), value.GetImpObj());
+				Module1.RecordSetProject(this.GetImpObj(), value.GetImpObj());
 				GC.KeepAlive(this);
 			}
 		}
@@ -69,7 +69,7 @@ namespace Autodesk.Gis.Map.ObjectData
 		public unsafe int Count
 		{
 			get {
-				int res = Module1.nci(this.GetImpObj());
+				int res = Module1.RecordGetCount(this.GetImpObj());
 				GC.KeepAlive(this);
 				return res;
 			}
@@ -77,7 +77,7 @@ namespace Autodesk.Gis.Map.ObjectData
 		
 		public unsafe void Init()
 		{
-			Module1.nch(this.GetImpObj());
+			Module1.RecordInit(this.GetImpObj());
 			GC.KeepAlive(this);
 		}
 	}

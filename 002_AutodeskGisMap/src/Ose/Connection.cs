@@ -60,25 +60,25 @@ namespace Autodesk.Gis.Map.Ose
         // The native bool is marshalled as one byte, matching a C++ bool.
         [return : System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
         get {
-            return(Autodesk.Gis.Map.Ose.Module1.iks((AcMapOSEConnection*) GetImpObj()))
+            return(Autodesk.Gis.Map.Ose.Module1.OseConnectionIsConnected((AcMapOSEConnection*) GetImpObj()))
 ;
         }
     }
 
     public unsafe  void Disconnect()
     {
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.ikq((AcMapOSEConnection*) GetImpObj()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseConnectionDisconnect((AcMapOSEConnection*) GetImpObj()));
     }
 
     public unsafe  void RefreshSchema()
     {
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.ikp((AcMapOSEConnection*) GetImpObj()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseConnectionRefreshSchema((AcMapOSEConnection*) GetImpObj()));
     }
 
     public unsafe  bool IsSchemaValid  { 
         [return : System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
         get {
-            return(Autodesk.Gis.Map.Ose.Module1.iko((AcMapOSEConnection*) GetImpObj()))
+            return(Autodesk.Gis.Map.Ose.Module1.OseConnectionIsSchemaValid((AcMapOSEConnection*) GetImpObj()))
 ;
         }
     }
@@ -87,19 +87,19 @@ namespace Autodesk.Gis.Map.Ose
         get {
             // new string(char*) copies the native null-terminated text into a managed string. A
             // null pointer yields an empty string.
-            return new string(Autodesk.Gis.Map.Ose.Module1.ikm((AcMapOSEConnection*) GetImpObj()));
+            return new string(Autodesk.Gis.Map.Ose.Module1.OseConnectionGetService((AcMapOSEConnection*) GetImpObj()));
         }
     }
 
     public unsafe  string Schema  { 
         get {
-            return new string(Autodesk.Gis.Map.Ose.Module1.ikl((AcMapOSEConnection*) GetImpObj()));
+            return new string(Autodesk.Gis.Map.Ose.Module1.OseConnectionGetSchema((AcMapOSEConnection*) GetImpObj()));
         }
     }
 
     public unsafe  string UserName  { 
         get {
-            return new string(Autodesk.Gis.Map.Ose.Module1.ikk((AcMapOSEConnection*) GetImpObj()));
+            return new string(Autodesk.Gis.Map.Ose.Module1.OseConnectionGetUserName((AcMapOSEConnection*) GetImpObj()));
         }
     }
 
@@ -110,7 +110,7 @@ namespace Autodesk.Gis.Map.Ose
     public unsafe  System.IntPtr Database  { 
         get {
             System.IntPtr ret;
-            ret = new System.IntPtr((void*) Autodesk.Gis.Map.Ose.Module1.ikj((AcMapOSEConnection*) GetImpObj()));
+            ret = new System.IntPtr((void*) Autodesk.Gis.Map.Ose.Module1.OseConnectionGetDatabase((AcMapOSEConnection*) GetImpObj()));
             return ret;
         }
     }
@@ -517,7 +517,7 @@ namespace Autodesk.Gis.Map.Ose
             try
             {
                 if(impl != null)
-                    m_ConnectionReactor = Autodesk.Gis.Map.Ose.Module1.hgc((CConnectionReactorImpl*) impl, (Autodesk.Gis.Map.Ose.Connection) this);
+                    m_ConnectionReactor = Autodesk.Gis.Map.Ose.Module1.OseConnectionReactorConstruct((CConnectionReactorImpl*) impl, (Autodesk.Gis.Map.Ose.Connection) this);
                 else
                     m_ConnectionReactor = null;
                 // This is set only after construction returns. Any exception skips it and triggers
@@ -550,7 +550,7 @@ namespace Autodesk.Gis.Map.Ose
             try
             {
                 if(impl != null)
-                    m_ImportReactor = Autodesk.Gis.Map.Ose.Module1.hgm((CImportReactorImpl*) impl, (Autodesk.Gis.Map.Ose.Connection) this);
+                    m_ImportReactor = Autodesk.Gis.Map.Ose.Module1.OseImportReactorConstruct((CImportReactorImpl*) impl, (Autodesk.Gis.Map.Ose.Connection) this);
                 else
                     m_ImportReactor = null;
                 constructed = true;
@@ -578,7 +578,7 @@ namespace Autodesk.Gis.Map.Ose
             try
             {
                 if(impl != null)
-                    m_ExportReactor = Autodesk.Gis.Map.Ose.Module1.hgt((CExportReactorImpl*) impl, (Autodesk.Gis.Map.Ose.Connection) this);
+                    m_ExportReactor = Autodesk.Gis.Map.Ose.Module1.OseExportReactorConstruct((CExportReactorImpl*) impl, (Autodesk.Gis.Map.Ose.Connection) this);
                 else
                     m_ExportReactor = null;
                 constructed = true;

@@ -44,7 +44,7 @@ namespace Autodesk.Gis.Map.Ose
         arr = (AcDbObjectIdArray*) p.ToPointer();
         
         // A false native result is turned into an exception by CheckBool.
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jfs((AcMapOSEExport*) GetImpObj(), arr));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseExportExportObjects((AcMapOSEExport*) GetImpObj(), arr));
     }
 
     /// <summary>
@@ -54,7 +54,7 @@ namespace Autodesk.Gis.Map.Ose
     public unsafe  void ExportObjectsAll(Autodesk.AutoCAD.DatabaseServices.Database database)
     {
         System.IntPtr p = ((DisposableWrapper) database).UnmanagedObject;
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jfq((AcMapOSEExport*) GetImpObj(), (AcDbDatabase*) p.ToPointer()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseExportExportObjectsAll((AcMapOSEExport*) GetImpObj(), (AcDbDatabase*) p.ToPointer()));
     }
 
     /// <summary>

@@ -31,7 +31,7 @@ namespace Autodesk.Gis.Map.Ose
     /// </summary>
     public unsafe  void Import(Query queryImport)
     {
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jfu((AcMapOSEImport*) GetImpObj(), (AcMapOSEQuery*) queryImport.GetImpObj()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseImportImport((AcMapOSEImport*) GetImpObj(), (AcMapOSEQuery*) queryImport.GetImpObj()));
     }
 }
 }

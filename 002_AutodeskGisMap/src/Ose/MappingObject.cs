@@ -31,7 +31,7 @@ namespace Autodesk.Gis.Map.Ose
     public unsafe  System.IntPtr OracleID  { 
         get {
             System.IntPtr ret;
-            ret = new System.IntPtr((void*) Autodesk.Gis.Map.Ose.Module1.jgo((AcMapOSEObject*) GetImpObj()));
+            ret = new System.IntPtr((void*) Autodesk.Gis.Map.Ose.Module1.OseObjectGetOracleId((AcMapOSEObject*) GetImpObj()));
             return ret;
         }
     }
@@ -41,7 +41,7 @@ namespace Autodesk.Gis.Map.Ose
     /// </summary>
     public unsafe  string FeatureName  { 
         get {
-            return new string(Autodesk.Gis.Map.Ose.Module1.jgm((AcMapOSEObject*) GetImpObj()));
+            return new string(Autodesk.Gis.Map.Ose.Module1.OseObjectGetFeatureName((AcMapOSEObject*) GetImpObj()));
         }
     }
 
@@ -49,7 +49,7 @@ namespace Autodesk.Gis.Map.Ose
         // The native bool is marshalled as one byte.
         [return : System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
         get {
-            return(Autodesk.Gis.Map.Ose.Module1.jgl((AcMapOSEObject*) GetImpObj()))
+            return(Autodesk.Gis.Map.Ose.Module1.OseObjectIsInEditSet((AcMapOSEObject*) GetImpObj()))
 ;
         }
     }
@@ -59,7 +59,7 @@ namespace Autodesk.Gis.Map.Ose
     /// </summary>
     public unsafe  void AddToEditSet()
     {
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jgk((AcMapOSEObject*) GetImpObj()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseObjectAddToEditSet((AcMapOSEObject*) GetImpObj()));
     }
 
     /// <summary>
@@ -67,13 +67,13 @@ namespace Autodesk.Gis.Map.Ose
     /// </summary>
     public unsafe  void RemoveFromEditSet()
     {
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jgj((AcMapOSEObject*) GetImpObj()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseObjectRemoveFromEditSet((AcMapOSEObject*) GetImpObj()));
     }
 
     public unsafe  bool UpToDate  { 
         [return : System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
         get {
-            return(Autodesk.Gis.Map.Ose.Module1.jgi((AcMapOSEObject*) GetImpObj()))
+            return(Autodesk.Gis.Map.Ose.Module1.OseObjectIsUpToDate((AcMapOSEObject*) GetImpObj()))
 ;
         }
     }
@@ -81,7 +81,7 @@ namespace Autodesk.Gis.Map.Ose
     public unsafe  bool Modified  { 
         [return : System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
         get {
-            return(Autodesk.Gis.Map.Ose.Module1.jgh((AcMapOSEObject*) GetImpObj()))
+            return(Autodesk.Gis.Map.Ose.Module1.OseObjectIsModified((AcMapOSEObject*) GetImpObj()))
 ;
         }
     }
@@ -89,7 +89,7 @@ namespace Autodesk.Gis.Map.Ose
     public unsafe  bool Erased  { 
         [return : System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
         get {
-            return(Autodesk.Gis.Map.Ose.Module1.jgg((AcMapOSEObject*) GetImpObj()))
+            return(Autodesk.Gis.Map.Ose.Module1.OseObjectIsErased((AcMapOSEObject*) GetImpObj()))
 ;
         }
     }

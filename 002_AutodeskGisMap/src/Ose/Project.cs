@@ -32,7 +32,7 @@ namespace Autodesk.Gis.Map.Ose
     {
         System.IntPtr p = ((DisposableWrapper) database).UnmanagedObject;
         AcDbDatabase* pDb = (AcDbDatabase*) p.ToPointer();
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jgs((AcMapOSEProject*) GetImpObj(), (AcDbDatabase*) pDb));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseProjectInit((AcMapOSEProject*) GetImpObj(), (AcDbDatabase*) pDb));
     }
     
     /// <summary>

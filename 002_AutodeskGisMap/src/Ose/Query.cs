@@ -28,7 +28,7 @@ namespace Autodesk.Gis.Map.Ose
     /// </summary>
     public unsafe  void InitWithCurrent()
     {
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jgc((AcMapOSEQuery*) GetImpObj(), (AcDbDatabase*) 0));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseQueryInitWithCurrent((AcMapOSEQuery*) GetImpObj(), (AcDbDatabase*) 0));
     }
 
     /// <summary>
@@ -38,18 +38,18 @@ namespace Autodesk.Gis.Map.Ose
     public unsafe  void InitWithCurrent(Database database)
     {
         System.IntPtr p = ((DisposableWrapper) database).UnmanagedObject;
-        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.jgc((AcMapOSEQuery*) GetImpObj(), (AcDbDatabase*) p.ToPointer()));
+        Autodesk.Gis.Map.Interop.CheckBool(Autodesk.Gis.Map.Ose.Module1.OseQueryInitWithCurrent((AcMapOSEQuery*) GetImpObj(), (AcDbDatabase*) p.ToPointer()));
     }
 
     public unsafe  void Clear()
     {
         // The native result is ignored here, unlike the other calls, which use CheckBool.
-        Autodesk.Gis.Map.Ose.Module1.jgb((AcMapOSEQuery*) GetImpObj());
+        Autodesk.Gis.Map.Ose.Module1.OseQueryClear((AcMapOSEQuery*) GetImpObj());
     }
 
     public unsafe  string SqlString  { 
         get {
-            return new string(Autodesk.Gis.Map.Ose.Module1.jfy((AcMapOSEQuery*) GetImpObj()));
+            return new string(Autodesk.Gis.Map.Ose.Module1.OseQueryGetSqlString((AcMapOSEQuery*) GetImpObj()));
         }
     }
 }

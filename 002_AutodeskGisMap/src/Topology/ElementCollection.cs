@@ -174,13 +174,13 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void RemoveAt(int index)
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.kse((NativeElementArrayEdit*)GetImpObj(), index);
+			global::Autodesk.Gis.Map.Topology.Module1.TopoElementArrayRemoveAt((NativeElementArrayEdit*)GetImpObj(), index);
 			global::System.GC.KeepAlive(this);
 		}
 
 		unsafe public void Clear()
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.krn(GetImpObj());
+			global::Autodesk.Gis.Map.Topology.Module1.TopoElementArrayClear(GetImpObj());
 			global::System.GC.KeepAlive(this);
 		}
 

@@ -24,7 +24,7 @@ namespace Autodesk.Gis.Map.Topology
 		{
 			get
 			{
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.ngj(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.FullEdgeGetLength(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -37,7 +37,7 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void SetResistance(bool goForward, double resistance)
 		{
-			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngi(GetImpObj(), goForward, resistance));
+			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.FullEdgeSetResistance(GetImpObj(), goForward, resistance));
 
 			global::System.GC.KeepAlive(this);
 		}
@@ -48,7 +48,7 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public double GetResistance(bool goForward)
 		{
-			var ret = global::Autodesk.Gis.Map.Topology.Module1.ngh(GetImpObj(), goForward);
+			var ret = global::Autodesk.Gis.Map.Topology.Module1.FullEdgeGetResistance(GetImpObj(), goForward);
 
 			global::System.GC.KeepAlive(this);
 			
@@ -59,7 +59,7 @@ namespace Autodesk.Gis.Map.Topology
 		{
 			get
 			{
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.ngf(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.FullEdgeGetDirection(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -71,7 +71,7 @@ namespace Autodesk.Gis.Map.Topology
 			{
 				// The value is cast straight to the native enum, so a number outside the named
 				// members is passed on unchanged.
-				global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngg(GetImpObj(), (AcMapTopoFullEdge.EDirection)value));
+				global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.FullEdgeSetDirection(GetImpObj(), (AcMapTopoFullEdge.EDirection)value));
 
 				global::System.GC.KeepAlive(this);
 			}

@@ -174,13 +174,13 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void RemoveAt(int index)
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.kta((NativeFullEdgeArrayEdit*)GetImpObj(), index);
+			global::Autodesk.Gis.Map.Topology.Module1.FullEdgeArrayRemoveAt((NativeFullEdgeArrayEdit*)GetImpObj(), index);
 			global::System.GC.KeepAlive(this);
 		}
 
 		unsafe public void Clear()
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.krt(GetImpObj());
+			global::Autodesk.Gis.Map.Topology.Module1.FullEdgeArrayClear(GetImpObj());
 			global::System.GC.KeepAlive(this);
 		}
 

@@ -28,7 +28,7 @@ namespace Autodesk.Gis.Map.Topology
 			get
 			{
 				// The getter returns the native value directly, with no result-code check.
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.ngr(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.HalfEdgeGetResistance(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -38,7 +38,7 @@ namespace Autodesk.Gis.Map.Topology
 			{
 				// The setter passes the native result code through CheckMapError, unlike the
 				// getter.
-				global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.ngq(GetImpObj(), value));
+				global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.HalfEdgeSetResistance(GetImpObj(), value));
 
 				// Keeps the wrapper alive until the native setter has returned.
 				global::System.GC.KeepAlive(this);

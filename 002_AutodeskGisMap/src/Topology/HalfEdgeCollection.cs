@@ -174,13 +174,13 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void RemoveAt(int index)
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.ksp((NativeHalfEdgeArrayEdit*)GetImpObj(), index);
+			global::Autodesk.Gis.Map.Topology.Module1.HalfEdgeArrayRemoveAt((NativeHalfEdgeArrayEdit*)GetImpObj(), index);
 			global::System.GC.KeepAlive(this);
 		}
 
 		unsafe public void Clear()
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.krv(GetImpObj());
+			global::Autodesk.Gis.Map.Topology.Module1.HalfEdgeArrayClear(GetImpObj());
 			global::System.GC.KeepAlive(this);
 		}
 

@@ -174,13 +174,13 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void RemoveAt(int index)
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.ktw((NativeNodeArrayEdit*)GetImpObj(), index);
+			global::Autodesk.Gis.Map.Topology.Module1.NodeArrayRemoveAt((NativeNodeArrayEdit*)GetImpObj(), index);
 			global::System.GC.KeepAlive(this);
 		}
 
 		unsafe public void Clear()
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.krr(GetImpObj());
+			global::Autodesk.Gis.Map.Topology.Module1.NodeArrayClear(GetImpObj());
 			global::System.GC.KeepAlive(this);
 		}
 

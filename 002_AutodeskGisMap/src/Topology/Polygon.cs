@@ -33,7 +33,7 @@ namespace Autodesk.Gis.Map.Topology
 			var outVar = retVar.GetImpObj();
 			// outVar must point at the freshly created native array that retVar owns, so the
 			// native call fills the collection the caller receives.
-			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.nkf(thisVar, outVar));
+			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.PolygonGetBoundary(thisVar, outVar));
 
 			global::System.GC.KeepAlive(this);
 
@@ -46,7 +46,7 @@ namespace Autodesk.Gis.Map.Topology
 			get
 			{
 				// Area and Perimeter return native values directly, with no result-code check.
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.nkd(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.PolygonGetArea(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -58,7 +58,7 @@ namespace Autodesk.Gis.Map.Topology
 		{
 			get
 			{
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.nkc(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.PolygonGetPerimeter(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -81,7 +81,7 @@ namespace Autodesk.Gis.Map.Topology
 			var outVar = retVar.GetImpObj();
 			// retVar's native array is the output target, so retVar must stay the object that is
 			// returned.
-			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.nka(thisVar, outVar));
+			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.PolygonGetHierarchicalChildren(thisVar, outVar));
 
 			global::System.GC.KeepAlive(this);
 			

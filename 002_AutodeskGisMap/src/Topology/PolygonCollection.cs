@@ -181,13 +181,13 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void RemoveAt(int index)
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.ktl((NativePolygonArrayEdit*)GetImpObj(), index);
+			global::Autodesk.Gis.Map.Topology.Module1.PolygonArrayRemoveAt((NativePolygonArrayEdit*)GetImpObj(), index);
 			global::System.GC.KeepAlive(this);
 		}
 
 		unsafe public void Clear()
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.krp(GetImpObj());
+			global::Autodesk.Gis.Map.Topology.Module1.PolygonArrayClear(GetImpObj());
 			global::System.GC.KeepAlive(this);
 		}
 

@@ -39,7 +39,7 @@ namespace Autodesk.Gis.Map.Topology
 			var outVar = retVar.GetImpObj();
 			// outVar is retVar's own native array, so the edges land in the collection the caller
 			// receives.
-			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.nkk(thisVar, outVar));
+			global::Autodesk.Gis.Map.Interop.CheckMapError(global::Autodesk.Gis.Map.Topology.Module1.RingGetEdges(thisVar, outVar));
 
 			global::System.GC.KeepAlive(this);
 
@@ -53,7 +53,7 @@ namespace Autodesk.Gis.Map.Topology
 			[return: global::System.Runtime.InteropServices.MarshalAsAttribute(global::System.Runtime.InteropServices.UnmanagedType.U1)]
 			get
 			{
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.nki(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.RingIsExterior(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -66,7 +66,7 @@ namespace Autodesk.Gis.Map.Topology
 			get
 			{
 				// Area and Length return native values directly, with no result-code check.
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.nkh(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.RingGetArea(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				
@@ -78,7 +78,7 @@ namespace Autodesk.Gis.Map.Topology
 		{
 			get
 			{
-				var ret = global::Autodesk.Gis.Map.Topology.Module1.nkg(GetImpObj());
+				var ret = global::Autodesk.Gis.Map.Topology.Module1.RingGetLength(GetImpObj());
 
 				global::System.GC.KeepAlive(this);
 				

@@ -181,13 +181,13 @@ namespace Autodesk.Gis.Map.Topology
 		/// </summary>
 		unsafe public void RemoveAt(int index)
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.kuh((NativeRingArrayEdit*)GetImpObj(), index);
+			global::Autodesk.Gis.Map.Topology.Module1.RingArrayRemoveAt((NativeRingArrayEdit*)GetImpObj(), index);
 			global::System.GC.KeepAlive(this);
 		}
 
 		unsafe public void Clear()
 		{
-			global::Autodesk.Gis.Map.Topology.Module1.krx(GetImpObj());
+			global::Autodesk.Gis.Map.Topology.Module1.RingArrayClear(GetImpObj());
 			global::System.GC.KeepAlive(this);
 		}
 

@@ -124,7 +124,7 @@ namespace Autodesk.Gis.Map.Topology
 			{
 				throw new ArgumentException();
 			}
-			Module1.lhz(GetImpObj(), num);
+			Module1.TopologySourceArrayRemoveAt(GetImpObj(), num);
 			GC.KeepAlive(this);
 		}
 
