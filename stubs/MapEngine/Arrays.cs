@@ -65,7 +65,7 @@ internal unsafe partial class Module1
 	internal static NativePropertyCollection* PropertyArraySetAt(NativePropertyCollection* a0, int a1, AcMapObjClassProperty** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
 	internal static int PropertyArrayFindFrom(NativePropertyCollection* a0, AcMapObjClassProperty** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
 	internal static void TileIdCollectionRemoveAt(NativeTileIdCollection* a0, int a1) => Items(a0).RemoveAt(a1);
-	internal static void TileIdCollectionSetLength(NativeTileIdCollection* a0, int a1) => Items(a0).RemoveAt(a1);
+	internal static void TileIdCollectionSetLength(NativeTileIdCollection* a0, int a1) { var l = Items(a0); l.RemoveRange(a1, l.Count - a1); }
 	internal static void TopoElementArrayRemoveAt(NativeElementArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
 	internal static void HalfEdgeArrayRemoveAt(NativeHalfEdgeArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
 	internal static void FullEdgeArrayRemoveAt(NativeFullEdgeArrayEdit* a0, int a1) => Items(a0).RemoveAt(a1);
