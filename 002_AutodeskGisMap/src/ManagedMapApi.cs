@@ -521,22 +521,22 @@ internal partial class Module1
 
     internal static void ThrowNestedLoadFailure(System.Exception innerException, System.Exception nestedException)
     {
-        throw new b.ModuleLoadExceptionHandlerException("A nested exception occurred after the primary exception that caused the C++ module to fail to load.\n", innerException, nestedException);
+        throw new CrtImplementationDetails.ModuleLoadExceptionHandlerException("A nested exception occurred after the primary exception that caused the C++ module to fail to load.\n", innerException, nestedException);
     }
 
     internal static void ThrowModuleLoadFailure(string errorMessage)
     {
-        throw new b.ModuleLoadException(errorMessage);
+        throw new CrtImplementationDetails.ModuleLoadException(errorMessage);
     }
 
     internal static void ThrowModuleLoadFailureWithInner(string errorMessage, System.Exception innerException)
     {
-        throw new b.ModuleLoadException(errorMessage, innerException);
+        throw new CrtImplementationDetails.ModuleLoadException(errorMessage, innerException);
     }
 
     internal static void RegisterUninitializeHandler(EventHandler handler)
     {
-        b.ModuleUninitializer._ModuleUninitializer.AddHandler(handler);
+        CrtImplementationDetails.ModuleUninitializer._ModuleUninitializer.AddHandler(handler);
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
@@ -565,62 +565,62 @@ internal partial class Module1
     [return: MarshalAs(UnmanagedType.U1)]
     internal static bool ShouldRunNativeStartup()
     {
-        // Native startup is needed when the first condition holds and startup has not yet run (hyu
-        // clear), or when the second holds, hza is clear and the native startup state is still
+        // Native startup is needed when the first condition holds and startup has not yet run (PerProcessInitialized
+        // clear), or when the second holds, NativeInitialized is clear and the native startup state is still
         // zero.
-        bool result = (HasPerProcess() && !hyu) || (HasNative() && !hza && (int)__scrt_current_native_startup_state == 0);
+        bool result = (HasPerProcess() && !PerProcessInitialized) || (HasNative() && !NativeInitialized && (int)__scrt_current_native_startup_state == 0);
         return result;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
     internal static bool IsNativeStartupDone()
     {
-        return hys;
+        return NativeStartupDone;
     }
 
     internal static void ResetPendingUnloadCount()
     {
-        hyw = 0;
+        PendingUnloadCount = 0;
     }
 
     internal static void ClearUnloadGuard()
     {
-        hyn = 0;
+        UnloadGuard = 0;
     }
 
     internal static void ResetUnloadFlag()
     {
-        hyy = false;
+        UnloadFlag = false;
     }
 
     internal static void ResetLoadProgress()
     {
-        b.Progress num = b.Progress.not_started;
-        hyz = num;
+        CrtImplementationDetails.Progress num = CrtImplementationDetails.Progress.not_started;
+        LoadProgress = num;
     }
 
     internal static void ResetStartupProgress()
     {
         {
-            b.Progress num = b.Progress.not_started;
-            hyp = num;
+            CrtImplementationDetails.Progress num = CrtImplementationDetails.Progress.not_started;
+            StartupProgress = num;
         }
     }
 
     internal static void ResetUnloadProgress()
     {
-        b.Progress num = b.Progress.not_started;
-        hzb = num;
+        CrtImplementationDetails.Progress num = CrtImplementationDetails.Progress.not_started;
+        UnloadProgress = num;
     }
 
     internal static void ResetInitProgress()
     {
-        b.Progress num = b.Progress.not_started;
-        hyr = num;
+        CrtImplementationDetails.Progress num = CrtImplementationDetails.Progress.not_started;
+        InitProgress = num;
     }
 
     [System.Security.SecuritySafeCritical]
-    internal static unsafe void OnAppDomainInitFailed(b.LanguageSupport* e)
+    internal static unsafe void OnAppDomainInitFailed(CrtImplementationDetails.LanguageSupport* e)
     {
         string value = "The C++ module failed to load while attempting to initialize the default appdomain.\n";
         SetLoadFailureMessage((LanguageSupportHandle*)e, value);
@@ -629,7 +629,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe void RegisterUnloadEvents(b.LanguageSupport* e)
+    internal static unsafe void RegisterUnloadEvents(CrtImplementationDetails.LanguageSupport* e)
     {
         SetLoadFailureMessage((LanguageSupportHandle*)e, "The C++ module failed to load during registration for the unload events.\n");
         RegisterUninitializeHandler(OnProcessExit);
@@ -643,20 +643,20 @@ internal partial class Module1
 
     /// <summary>
     /// Order matters: exit callbacks run before _cexit, and the native startup state is reset to
-    /// uninitialized only when hyx shows this path owns it, so a later load can initialize again.
+    /// uninitialized only when OwnsNativeStartup shows this path owns it, so a later load can initialize again.
     /// </summary>
     [System.Security.SecurityCritical]
     internal static unsafe int ExitCallbackCleanup(void* cookie)
     {
         _exit_callback();
-        hyu = false;
-        if (hyx)
+        PerProcessInitialized = false;
+        if (OwnsNativeStartup)
         {
             _cexit();
             __scrt_current_native_startup_state = __scrt_native_startup_state.uninitialized;
-            hyx = false;
+            OwnsNativeStartup = false;
         }
-        hza = false;
+        NativeInitialized = false;
         return 0;
     }
 
@@ -665,14 +665,14 @@ internal partial class Module1
     [System.Security.SecurityCritical]
     internal static void OnProcessExit(object A_0, EventArgs A_1)
     {
-        // Runs only when a pending unload count is set, and the exchange on hyn lets exactly one
-        // caller through even if several exit events race; the decrement of hyv then tells whether
+        // Runs only when a pending unload count is set, and the exchange on UnloadGuard lets exactly one
+        // caller through even if several exit events race; the decrement of InitializedModuleCount then tells whether
         // this was the last loaded instance.
-        if (hyw != 0 && global::System.Threading.Interlocked.Exchange(ref hyn, 1) == 0)
+        if (PendingUnloadCount != 0 && global::System.Threading.Interlocked.Exchange(ref UnloadGuard, 1) == 0)
         {
-            // hyv counts successful initializations; only the caller that brings it to zero runs
+            // InitializedModuleCount counts successful initializations; only the caller that brings it to zero runs
             // UninitializeDefaultDomain, so shared teardown happens once after every instance has exited.
-            bool flag = global::System.Threading.Interlocked.Decrement(ref hyv) == 0;
+            bool flag = global::System.Threading.Interlocked.Decrement(ref InitializedModuleCount) == 0;
             RunAppExitCallback();
             if (flag)
             {
@@ -684,13 +684,13 @@ internal partial class Module1
     [System.Diagnostics.DebuggerStepThrough]
     [System.Runtime.ConstrainedExecution.ReliabilityContract(System.Runtime.ConstrainedExecution.Consistency.WillNotCorruptState, System.Runtime.ConstrainedExecution.Cer.Success)]
     [System.Security.SecurityCritical]
-    internal static unsafe void HandleUnloadFailure(b.LanguageSupport* e, System.Exception innerException)
+    internal static unsafe void HandleUnloadFailure(CrtImplementationDetails.LanguageSupport* e, System.Exception innerException)
     {
         // Cleanup after a failed load; if cleanup itself throws, both the original and the new
         // exception are wrapped together so neither is lost.
         try
         {
-            bool flag = global::System.Threading.Interlocked.Decrement(ref hyv) == 0;
+            bool flag = global::System.Threading.Interlocked.Decrement(ref InitializedModuleCount) == 0;
             RunAppExitCallback();
             if (flag)
             {
@@ -708,14 +708,14 @@ internal partial class Module1
     }
 
     [System.Security.SecurityCritical]
-    internal static unsafe b.LanguageSupport* AllocateHandleCookie(b.LanguageSupport* e)
+    internal static unsafe CrtImplementationDetails.LanguageSupport* AllocateHandleCookie(CrtImplementationDetails.LanguageSupport* e)
     {
         AllocGcHandleCookie((LanguageSupportHandle*)e);
         return e;
     }
 
     [System.Security.SecurityCritical]
-    internal static unsafe void FreeHandleCookie(b.LanguageSupport* e)
+    internal static unsafe void FreeHandleCookie(CrtImplementationDetails.LanguageSupport* e)
     {
         FreeGcHandleCookie((LanguageSupportHandle*)e);
     }
@@ -723,7 +723,7 @@ internal partial class Module1
     [System.Diagnostics.DebuggerStepThrough]
     [System.Runtime.ConstrainedExecution.ReliabilityContract(System.Runtime.ConstrainedExecution.Consistency.WillNotCorruptState, System.Runtime.ConstrainedExecution.Cer.Success)]
     [System.Security.SecurityCritical]
-    internal static unsafe void InitializeCppModule(b.LanguageSupport* e)
+    internal static unsafe void InitializeCppModule(CrtImplementationDetails.LanguageSupport* e)
     {
         bool flag = false;
         global::System.Runtime.CompilerServices.RuntimeHelpers.PrepareConstrainedRegions();
@@ -740,7 +740,7 @@ internal partial class Module1
                 // The increment sits in a finally block so it cannot be torn by an asynchronous
                 // abort; flag records that it happened so the catch blocks undo it only when it
                 // really took place.
-                global::System.Threading.Interlocked.Increment(ref hyv);
+                global::System.Threading.Interlocked.Increment(ref InitializedModuleCount);
                 flag = true;
             }
             // Any failure from here on reaches the catch blocks, which first roll back the
@@ -750,7 +750,7 @@ internal partial class Module1
         }
         catch (System.Exception ex)
         {
-            // HandleUnloadFailure decrements hyv and runs the exit callbacks; skipping it when
+            // HandleUnloadFailure decrements InitializedModuleCount and runs the exit callbacks; skipping it when
             // flag is false keeps the count from going below the number of real increments.
             if (flag)
             {
@@ -817,10 +817,10 @@ internal partial class Module1
     [System.Security.SecurityCritical]
     internal static unsafe ValueType GetManagedState()
     {
-        // A zero iaw means no state has been stored, and null is returned then.
-        if (iaw != 0)
+        // A zero ManagedStateHandle means no state has been stored, and null is returned then.
+        if (ManagedStateHandle != 0)
         {
-            nint value = new IntPtr(iaw);
+            nint value = new IntPtr(ManagedStateHandle);
             return (ValueType)GCHandle.FromIntPtr(value);
         }
 
@@ -831,9 +831,9 @@ internal partial class Module1
     [System.Security.SecurityCritical]
     internal static unsafe void SetManagedState(object value)
     {
-        // iaw is cleared before _lock_Set stores the new value, so a stale handle is never read back in
+        // ManagedStateHandle is cleared before _lock_Set stores the new value, so a stale handle is never read back in
         // the meantime.
-        iaw = 0;
+        ManagedStateHandle = 0;
         _lock_Set(value);
     }
 
@@ -856,10 +856,10 @@ internal partial class Module1
         {
             {
                 SetManagedState(new object());
-                iax = 0;
+                LockScopeDepth = 0;
             }
         }
-        iax = iax + 1;
+        LockScopeDepth = LockScopeDepth + 1;
     }
 
     [System.Diagnostics.DebuggerStepThrough]
@@ -867,8 +867,8 @@ internal partial class Module1
     internal static void ExitLockScope()
     {
         // When the depth returns to zero, _lock_Destruct runs to release the state set up on first entry.
-        iax = iax + -1;
-        if (iax == 0)
+        LockScopeDepth = LockScopeDepth + -1;
+        if (LockScopeDepth == 0)
         {
             _lock_Destruct();
         }
@@ -948,9 +948,9 @@ internal partial class Module1
             nint value = Marshal.AllocHGlobal(256);
             // The stored start pointer is encoded; begin and end start out equal, meaning the list
             // is empty.
-            iau = (delegate*<void>*)EncodePointer(value.ToPointer());
-            iay = iau;
-            iav = 32;
+            __onexitbegin_m = (delegate*<void>*)EncodePointer(value.ToPointer());
+            __onexitend_m = __onexitbegin_m;
+            __exit_list_size_m = 32;
             result = 1;
         }
         return result;
@@ -981,7 +981,7 @@ internal partial class Module1
     [System.Diagnostics.DebuggerStepThrough]
     internal static ModuleHandle GetThisModuleHandle()
     {
-        return typeof(b.ThisModule).Module.ModuleHandle;
+        return typeof(CrtImplementationDetails.ThisModule).Module.ModuleHandle;
     }
 
     [System.Diagnostics.DebuggerStepThrough]

@@ -1219,16 +1219,16 @@ internal partial class Module1
     {
         // The module is unloaded only when the flag is set and the linker reports it as loaded.
         // Unloading an unloaded module is never attempted.
-        if (hbi)
+        if (UnloadModuleRequested)
         {
             var dynamicLinker = Autodesk.AutoCAD.Runtime.SystemObjects.DynamicLinker;
             // A new string is built from the native character buffer each time it is needed. The
             // buffer must be null-terminated.
-            var str = new string(hbh);
+            var str = new string(UnloadModuleName);
             if (dynamicLinker.IsModuleLoaded(str))
             {
                 var dynamicLinker2 = Autodesk.AutoCAD.Runtime.SystemObjects.DynamicLinker;
-                str = new string(hbh);
+                str = new string(UnloadModuleName);
                 // The second argument true is passed as the unload flag of UnloadModule.
                 dynamicLinker2.UnloadModule(str, true);
             }

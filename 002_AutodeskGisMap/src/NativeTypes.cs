@@ -148,7 +148,7 @@ namespace Clr
 {
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct __clr_placement_new_t { }
 }
-namespace b
+namespace CrtImplementationDetails
 {
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct LanguageSupport { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ThisModule { }
@@ -327,7 +327,7 @@ namespace std
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zn { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zo { }
 }
-namespace b
+namespace CrtImplementationDetails
 {
 	internal enum Progress { not_started, started, initialized }
 	internal class ModuleLoadException : Exception { public ModuleLoadException(string m) : base(m) { } public ModuleLoadException(string m, Exception inner) : base(m, inner) { } }

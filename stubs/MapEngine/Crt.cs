@@ -71,25 +71,25 @@ internal unsafe partial class Module1
 	internal static void ObjectIdArrayExDestroy(AcMapObjectIdArrayEx* a0) { }
 	internal static void ObjectIdArrayExRemoveAt(AcMapObjectIdArrayEx* a0, int a1) { }
 	internal static void ObjectIdArrayExSetLength(AcMapObjectIdArrayEx* a0, int a1) { }
-	internal static char* hbh ;
-	internal static bool hbi ;
-	internal static int hyn ;
-	internal static b.Progress hyp ;
-	internal static b.Progress hyr ;
-	internal static bool hys ;
-	internal static bool hyu ;
-	internal static int hyv ;
-	internal static int hyw ;
-	internal static bool hyx ;
-	internal static bool hyy ;
-	internal static b.Progress hyz ;
-	internal static bool hza ;
-	internal static b.Progress hzb ;
-	internal static delegate*<void>* iau ;
-	internal static int iav ;
-	internal static int iaw ;
-	internal static int iax ;
-	internal static delegate*<void>* iay ;
+	internal static char* UnloadModuleName ;
+	internal static bool UnloadModuleRequested ;
+	internal static int UnloadGuard ;
+	internal static CrtImplementationDetails.Progress StartupProgress ;
+	internal static CrtImplementationDetails.Progress InitProgress ;
+	internal static bool NativeStartupDone ;
+	internal static bool PerProcessInitialized ;
+	internal static int InitializedModuleCount ;
+	internal static int PendingUnloadCount ;
+	internal static bool OwnsNativeStartup ;
+	internal static bool UnloadFlag ;
+	internal static CrtImplementationDetails.Progress LoadProgress ;
+	internal static bool NativeInitialized ;
+	internal static CrtImplementationDetails.Progress UnloadProgress ;
+	internal static delegate*<void>* __onexitbegin_m ;
+	internal static int __exit_list_size_m ;
+	internal static int ManagedStateHandle ;
+	internal static int LockScopeDepth ;
+	internal static delegate*<void>* __onexitend_m ;
 	internal static void _Throw_bad_array_new_length() { }
 	internal static long FindInKeyedMap(std.om* a0, void** a1) => default;
 	internal static void ReleaseKeyedMapNodes(std.op* a0, std.os* a1) { }
@@ -131,7 +131,7 @@ internal unsafe partial class Module1
 	internal static bool HasPerProcess() => default;
 	internal static bool HasNative() => default;
 	internal static void InitializeDefaultDomain() { }
-	internal static void InitializeCppModuleCore(b.LanguageSupport* a0) { }
+	internal static void InitializeCppModuleCore(CrtImplementationDetails.LanguageSupport* a0) { }
 	internal static void UninitializeDefaultDomain() { }
 	internal static void _lock_Set(object a0) { }
 	internal static object _lock_Get() => default;
