@@ -400,7 +400,7 @@ internal partial class Module1
         return e;
     }
 
-    internal static unsafe void CopyJl(std.AllocatorAdapter* e, std.AllocatorAdapter* _Right)
+    internal static unsafe void CopyAllocatorAdapter(std.AllocatorAdapter* e, std.AllocatorAdapter* _Right)
     {
     }
 

@@ -172,7 +172,7 @@ internal partial class Module1
     }
 
     [System.Security.SecuritySafeCritical]
-    internal static unsafe Autodesk.Gis.Map.ImportExport.Exporter GetRootTarget(zi* root)
+    internal static unsafe Autodesk.Gis.Map.ImportExport.Exporter GetRootTarget(ExporterGcRoot* root)
     {
         // The root stores a GCHandle value, not an object pointer. It is turned back into the
         // handle and its Target is read. Target is null if the handle was set to null, and the
@@ -184,7 +184,7 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool IteratorsDiffer(std.ze* _Left, std.ze* _Right)
+    internal static unsafe bool IteratorsDiffer(std.ExporterTreeConstIterator* _Left, std.ExporterTreeConstIterator* _Right)
     {
         // This returns true when the two iterators hold different 64-bit positions. Only the
         // stored pointer is compared, not the containers.
@@ -192,32 +192,32 @@ internal partial class Module1
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool IteratorsDiffer(std.zo* _Left, std.zo* _Right)
+    internal static unsafe bool IteratorsDiffer(std.ExporterTreeUncheckedIterator* _Left, std.ExporterTreeUncheckedIterator* _Right)
     {
         return (byte)((byte)((*(long*)_Left == *(long*)_Right) ? 1 : 0) == 0 ? 1 : 0) != 0;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool IteratorsEqual(std.zo* _It, std.zo* _Last)
+    internal static unsafe bool IteratorsEqual(std.ExporterTreeUncheckedIterator* _It, std.ExporterTreeUncheckedIterator* _Last)
     {
         // Iterators are equal when their stored 64-bit positions match. Reaching the end position
         // stops iteration.
         return (byte)((*(long*)_It == *(long*)_Last) ? 1 : 0) != 0;
     }
 
-    internal static unsafe std.ahs* InitIterator(std.ahs* iterator, std.NativeBlock48N050* pointer, std.zk* container)
+    internal static unsafe std.ExporterTreeIterator* InitIterator(std.ExporterTreeIterator* iterator, std.NativeBlock48N050* pointer, std.ExporterTreeValue* container)
     {
         *(long*)iterator = (long)pointer;
         return iterator;
     }
 
-    internal static unsafe void AdoptPointer(std.zk* container, std.NativeBlock48N050* _Ptr)
+    internal static unsafe void AdoptPointer(std.ExporterTreeValue* container, std.NativeBlock48N050* _Ptr)
     {
     }
 
-    internal static unsafe std.zo* UnwrapIterator(std.zo* _It) => _It;
+    internal static unsafe std.ExporterTreeUncheckedIterator* UnwrapIterator(std.ExporterTreeUncheckedIterator* _It) => _It;
 
-    internal static unsafe void VerifyRange(std.zo* _First, std.zo* _Last)
+    internal static unsafe void VerifyRange(std.ExporterTreeUncheckedIterator* _First, std.ExporterTreeUncheckedIterator* _Last)
     {
     }
 
@@ -286,43 +286,43 @@ internal partial class Module1
     }
 
     [System.Security.SecuritySafeCritical]
-    internal static unsafe Autodesk.Gis.Map.ImportExport.Importer GetRootTarget(zh* root)
+    internal static unsafe Autodesk.Gis.Map.ImportExport.Importer GetRootTarget(ImporterGcRoot* root)
     {
         var target = (System.Runtime.InteropServices.GCHandle)new System.IntPtr(*(long*)root);
         return (Autodesk.Gis.Map.ImportExport.Importer)target.Target;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool IteratorsDiffer(std.zd* _Left, std.zd* _Right)
+    internal static unsafe bool IteratorsDiffer(std.ImporterTreeConstIterator* _Left, std.ImporterTreeConstIterator* _Right)
     {
         return (byte)((byte)((*(long*)_Left == *(long*)_Right) ? 1 : 0) == 0 ? 1 : 0) != 0;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool IteratorsDiffer(std.zn* _Left, std.zn* _Right)
+    internal static unsafe bool IteratorsDiffer(std.ImporterTreeUncheckedIterator* _Left, std.ImporterTreeUncheckedIterator* _Right)
     {
         return (byte)((byte)((*(long*)_Left == *(long*)_Right) ? 1 : 0) == 0 ? 1 : 0) != 0;
     }
 
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
-    internal static unsafe bool IteratorsEqual(std.zn* _It, std.zn* _Last)
+    internal static unsafe bool IteratorsEqual(std.ImporterTreeUncheckedIterator* _It, std.ImporterTreeUncheckedIterator* _Last)
     {
         return (byte)((*(long*)_It == *(long*)_Last) ? 1 : 0) != 0;
     }
 
-    internal static unsafe std.ahw* InitIterator(std.ahw* iterator, std.NativeBlock48N051* pointer, std.zm* container)
+    internal static unsafe std.ImporterTreeIterator* InitIterator(std.ImporterTreeIterator* iterator, std.NativeBlock48N051* pointer, std.ImporterTreeValue* container)
     {
         *(long*)iterator = (long)pointer;
         return iterator;
     }
 
-    internal static unsafe void AdoptPointer(std.zm* container, std.NativeBlock48N051* _Ptr)
+    internal static unsafe void AdoptPointer(std.ImporterTreeValue* container, std.NativeBlock48N051* _Ptr)
     {
     }
 
-    internal static unsafe std.zn* UnwrapIterator(std.zn* _It) => _It;
+    internal static unsafe std.ImporterTreeUncheckedIterator* UnwrapIterator(std.ImporterTreeUncheckedIterator* _It) => _It;
 
-    internal static unsafe void VerifyRange(std.zn* _First, std.zn* _Last)
+    internal static unsafe void VerifyRange(std.ImporterTreeUncheckedIterator* _First, std.ImporterTreeUncheckedIterator* _Last)
     {
     }
 
@@ -470,7 +470,7 @@ internal partial class Module1
     }
 
     [System.Security.SecuritySafeCritical]
-    internal static unsafe Autodesk.Gis.Map.PE.GeometryPE GetRootTarget(ahy* root)
+    internal static unsafe Autodesk.Gis.Map.PE.GeometryPE GetRootTarget(GeometryPEGcRoot* root)
     {
         var target = (System.Runtime.InteropServices.GCHandle)new System.IntPtr(*(long*)root);
         return (Autodesk.Gis.Map.PE.GeometryPE)target.Target;
@@ -478,7 +478,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe ahy* SetRootTarget(ahy* root, Autodesk.Gis.Map.PE.GeometryPE value)
+    internal static unsafe GeometryPEGcRoot* SetRootTarget(GeometryPEGcRoot* root, Autodesk.Gis.Map.PE.GeometryPE value)
     {
         // SetRootTarget swaps the object inside the existing handle rather than allocating a new
         // one. Native code holding this root sees the new value with no realloc and no free. The
@@ -493,7 +493,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe void FreeRoot(ahy* root)
+    internal static unsafe void FreeRoot(GeometryPEGcRoot* root)
     {
         // The first eight bytes of the root hold the GCHandle value written by InitRoot. FreeRoot
         // releases that handle and then zeroes the slot, so a later GetRootTarget or FreeRoot on
@@ -506,7 +506,7 @@ internal partial class Module1
         *(long*)root = 0L;
     }
 
-    internal static unsafe ahy* InitRoot(ahy* root, Autodesk.Gis.Map.PE.GeometryPE value)
+    internal static unsafe GeometryPEGcRoot* InitRoot(GeometryPEGcRoot* root, Autodesk.Gis.Map.PE.GeometryPE value)
     {
         // GCHandle.Alloc without a type gives a normal, non-pinning handle. The object stays alive
         // while native code holds the root, but it may move, so only the handle, never an object
@@ -566,7 +566,7 @@ internal partial class Module1
     }
 
     [System.Security.SecuritySafeCritical]
-    internal static unsafe Autodesk.Gis.Map.PE.QueryPE GetRootTarget(ahz* root)
+    internal static unsafe Autodesk.Gis.Map.PE.QueryPE GetRootTarget(QueryPEGcRoot* root)
     {
         var target = (System.Runtime.InteropServices.GCHandle)new System.IntPtr(*(long*)root);
         return (Autodesk.Gis.Map.PE.QueryPE)target.Target;
@@ -574,7 +574,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe ahz* SetRootTarget(ahz* root, Autodesk.Gis.Map.PE.QueryPE value)
+    internal static unsafe QueryPEGcRoot* SetRootTarget(QueryPEGcRoot* root, Autodesk.Gis.Map.PE.QueryPE value)
     {
         // The existing handle is reused, and only its target is replaced.
         var handle = new System.Runtime.InteropServices.HandleRef(null, new System.IntPtr(*(long*)root));
@@ -585,7 +585,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe void FreeRoot(ahz* root)
+    internal static unsafe void FreeRoot(QueryPEGcRoot* root)
     {
         // The handle is freed and then the slot is zeroed, so a second use of the root sees zero.
         var handle = new System.Runtime.InteropServices.HandleRef(null, new System.IntPtr(*(long*)root));
@@ -594,16 +594,16 @@ internal partial class Module1
         *(long*)root = 0L;
     }
 
-    internal static unsafe ahz* InitRoot(ahz* root, Autodesk.Gis.Map.PE.QueryPE value)
+    internal static unsafe QueryPEGcRoot* InitRoot(QueryPEGcRoot* root, Autodesk.Gis.Map.PE.QueryPE value)
     {
         // This has the same pairing rule as the GeometryPE root. One Alloc here must be matched by
-        // one FreeRoot(ahz*).
+        // one FreeRoot(QueryPEGcRoot*).
         var pValue = (System.IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(value);
         *(long*)root = (long)pValue.ToPointer();
         return root;
     }
 
-    internal static unsafe qi* AssignPointArray(qi* target, qi* source)
+    internal static unsafe NativePoint3dArray* AssignPointArray(NativePoint3dArray* target, NativePoint3dArray* source)
     {
         // Self-assignment is skipped, so the copy routine never reads from a buffer it is
         // overwriting.
@@ -615,12 +615,12 @@ internal partial class Module1
         return target;
     }
 
-    internal static unsafe qi* GetImpObj(Autodesk.AutoCAD.Geometry.Point3dCollection pObj)
+    internal static unsafe NativePoint3dArray* GetImpObj(Autodesk.AutoCAD.Geometry.Point3dCollection pObj)
     {
         // The Point3dCollection wrapper must outlive the returned pointer, or the native array may
         // already be released when it is used.
         var unmanagedObject = ((Autodesk.AutoCAD.Runtime.DisposableWrapper)pObj).UnmanagedObject;
-        return (qi*)unmanagedObject.ToPointer();
+        return (NativePoint3dArray*)unmanagedObject.ToPointer();
     }
 
     internal static unsafe void CopyPoints(AcGePoint3d* pDest, int nBufLen, AcGePoint3d* pSource, int nCount,
@@ -744,7 +744,7 @@ internal partial class Module1
     }
 
     [System.Security.SecuritySafeCritical]
-    internal static unsafe Autodesk.Gis.Map.MapBook.CMgdMapBookEventImpl GetRootTarget(aid* root)
+    internal static unsafe Autodesk.Gis.Map.MapBook.CMgdMapBookEventImpl GetRootTarget(MapBookEventGcRoot* root)
     {
         var target = (System.Runtime.InteropServices.GCHandle)new System.IntPtr(*(long*)root);
         return (Autodesk.Gis.Map.MapBook.CMgdMapBookEventImpl)target.Target;
@@ -752,7 +752,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe void FreeRoot(aid* root)
+    internal static unsafe void FreeRoot(MapBookEventGcRoot* root)
     {
         var handle = new System.Runtime.InteropServices.HandleRef(null, new System.IntPtr(*(long*)root));
         var gchandle = (System.Runtime.InteropServices.GCHandle)handle.Handle;
@@ -764,7 +764,7 @@ internal partial class Module1
     /// This root also holds a non-pinning handle. The event object stays reachable until FreeRoot
     /// on this root runs.
     /// </summary>
-    internal static unsafe aid* InitRoot(aid* root, Autodesk.Gis.Map.MapBook.CMgdMapBookEventImpl value)
+    internal static unsafe MapBookEventGcRoot* InitRoot(MapBookEventGcRoot* root, Autodesk.Gis.Map.MapBook.CMgdMapBookEventImpl value)
     {
         var pValue = (System.IntPtr)System.Runtime.InteropServices.GCHandle.Alloc(value);
         *(long*)root = (long)pValue.ToPointer();
@@ -1237,7 +1237,7 @@ internal partial class Module1
 
     [System.Diagnostics.DebuggerStepThrough]
     [System.Security.SecurityCritical]
-    internal static unsafe void FreeRoot(aih* root)
+    internal static unsafe void FreeRoot(DisposableWrapperGcRoot* root)
     {
         var handle = new System.Runtime.InteropServices.HandleRef(null, new System.IntPtr(*(long*)root));
         var gchandle = (System.Runtime.InteropServices.GCHandle)handle.Handle;
@@ -1251,7 +1251,7 @@ internal partial class Module1
     /// other, and each root must be freed exactly once.
     /// </summary>
     [System.Runtime.CompilerServices.SpecialName]
-    internal static unsafe aih* CopyRoot(aih* root, aih* source)
+    internal static unsafe DisposableWrapperGcRoot* CopyRoot(DisposableWrapperGcRoot* root, DisposableWrapperGcRoot* source)
     {
         // The source root must still hold a live, non-zero handle here. Converting zero or an
         // already freed value to GCHandle and reading Target throws instead of copying.
@@ -1262,7 +1262,7 @@ internal partial class Module1
         return root;
     }
 
-    internal static unsafe aih* InitRoot(aih* root, Autodesk.AutoCAD.Runtime.DisposableWrapper value)
+    internal static unsafe DisposableWrapperGcRoot* InitRoot(DisposableWrapperGcRoot* root, Autodesk.AutoCAD.Runtime.DisposableWrapper value)
     {
         // The handle keeps any DisposableWrapper alive. It is released only through FreeRoot on
         // this same root.

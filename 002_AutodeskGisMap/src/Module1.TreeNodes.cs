@@ -1116,7 +1116,7 @@ internal partial class Module1
 		return (std.NodeBaseB*)e;
 	}
 
-	internal unsafe static std.NodeBase* CastToOzNode(std.ToNodeBaseB* e)
+	internal unsafe static std.NodeBase* CastToNodeBase(std.ToNodeBaseB* e)
 	{
 		return (std.NodeBase*)e;
 	}
@@ -1174,7 +1174,7 @@ internal partial class Module1
 		return (std.ToNode*)e;
 	}
 
-	internal unsafe static std.NodeBase* CastToOzNodeAlt(std.OzNodeRef* e)
+	internal unsafe static std.NodeBase* CastToNodeBaseAlt(std.NodeBaseRef* e)
 	{
 		return (std.NodeBase*)e;
 	}
@@ -1365,7 +1365,7 @@ internal partial class Module1
 		return (void**)((void*)_Val);
 	}
 
-	internal unsafe static std.NodeBase* CastToOzNodeBeta(std.ToNodeBaseA* e)
+	internal unsafe static std.NodeBase* CastToNodeBaseBeta(std.ToNodeBaseA* e)
 	{
 		return (std.NodeBase*)e;
 	}
@@ -1434,7 +1434,7 @@ internal partial class Module1
 		DestroyUcNode((std.UcNode*)e);
 	}
 
-	internal unsafe static std.NodeBase* CastToOzNodeGamma(std.TxNode* e)
+	internal unsafe static std.NodeBase* CastToNodeBaseGamma(std.TxNode* e)
 	{
 		return (std.NodeBase*)e;
 	}

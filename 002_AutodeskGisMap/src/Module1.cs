@@ -67,12 +67,12 @@ internal partial class Module1
 		return 18446744073709551615uL;
 	}
 
-	internal static unsafe std.Allocator* CastNeToAllocator(std.AllocatorBase* self)
+	internal static unsafe std.Allocator* CastAllocatorBaseToAllocator(std.AllocatorBase* self)
 	{
 		return (std.Allocator*)self;
 	}
 
-	internal static unsafe std.Allocator* CastJlToAllocator(std.AllocatorAdapter* self)
+	internal static unsafe std.Allocator* CastAllocatorAdapterToAllocator(std.AllocatorAdapter* self)
 	{
 		return (std.Allocator*)self;
 	}
@@ -194,12 +194,12 @@ internal partial class Module1
 		*(long*)_Obj = *(long*)value;
 	}
 
-	internal static unsafe std.Allocator* CastNeToAllocatorAlt(std.AllocatorBase* self)
+	internal static unsafe std.Allocator* CastAllocatorBaseToAllocatorAlt(std.AllocatorBase* self)
 	{
 		return (std.Allocator*)self;
 	}
 
-	internal static unsafe std.Allocator* CastJlToAllocatorAlt(std.AllocatorAdapter* self)
+	internal static unsafe std.Allocator* CastAllocatorAdapterToAllocatorAlt(std.AllocatorAdapter* self)
 	{
 		return (std.Allocator*)self;
 	}
@@ -283,7 +283,7 @@ internal partial class Module1
 	/// The array's first 8 bytes hold the base address of its elements. Element i lives at base + i
 	/// * 8. The index is not bounds-checked.
 	/// </summary>
-	internal static unsafe char** ElementAddress(iy* self, int index)
+	internal static unsafe char** ElementAddress(NativeCharPtrArray* self, int index)
 	{
 		return (char**)(index * 8L + *(long*)self);
 	}
@@ -485,19 +485,19 @@ internal partial class Module1
 	/// <summary>
 	/// Returns the address 32 bytes past the pointer stored in the first 8 bytes of the block.
 	/// </summary>
-	internal static unsafe std.ok* AddressOffset32(std.NativeBlock8N019* self)
+	internal static unsafe std.KeyedMapEntry* AddressOffset32(std.NativeBlock8N019* self)
 	{
-		return (std.ok*)(*(long*)self + 32L);
+		return (std.KeyedMapEntry*)(*(long*)self + 32L);
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal static unsafe bool NotEqualIterators(std.ol* self, std.ol* _Right)
+	internal static unsafe bool NotEqualIterators(std.KeyedMapConstIterator* self, std.KeyedMapConstIterator* _Right)
 	{
 		return *(long*)self != *(long*)_Right;
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal static unsafe bool EqualIterators(std.ol* self, std.ol* _Right)
+	internal static unsafe bool EqualIterators(std.KeyedMapConstIterator* self, std.KeyedMapConstIterator* _Right)
 	{
 		return *(long*)self == *(long*)_Right;
 	}
@@ -514,91 +514,91 @@ internal partial class Module1
 	/// Stores the node returned by FindInKeyedMap for the key into h. The return value is h, so calls can be
 	/// chained.
 	/// </summary>
-	internal static unsafe std.NativeBlock8N019* AssignKeyedNode(std.om* self, std.NativeBlock8N019* h, void** _Keyval)
+	internal static unsafe std.NativeBlock8N019* AssignKeyedNode(std.KeyedMapBase* self, std.NativeBlock8N019* h, void** _Keyval)
 	{
 		*(long*)h = (long)FindInKeyedMap(self, _Keyval);
 		return h;
 	}
 
-	internal static unsafe std.NativeBlock8N019* AssignFromNode(std.om* self, std.NativeBlock8N019* h)
+	internal static unsafe std.NativeBlock8N019* AssignFromNode(std.KeyedMapBase* self, std.NativeBlock8N019* h)
 	{
 		*(long*)h = *(long*)self;
 		return h;
 	}
 
-	internal static unsafe std.NativeBlock8N019* AssignNodeHead(std.NativeBlock8N019* self, std.NativeBlock48N049* _Ptr, std.op* _Plist)
+	internal static unsafe std.NativeBlock8N019* AssignNodeHead(std.NativeBlock8N019* self, std.NativeBlock48N049* _Ptr, std.KeyedMapTreeValue* _Plist)
 	{
 		*(long*)self = (long)_Ptr;
 		return self;
 	}
 
-	internal static unsafe std.ol* AssignNodeIterator(std.ol* self, std.NativeBlock48N049* _Pnode, std.op* _Plist)
+	internal static unsafe std.KeyedMapConstIterator* AssignNodeIterator(std.KeyedMapConstIterator* self, std.NativeBlock48N049* _Pnode, std.KeyedMapTreeValue* _Plist)
 	{
 		*(long*)self = (long)_Pnode;
 		return self;
 	}
 
-	internal static unsafe std.ok* NodeOffset32(std.ol* self)
+	internal static unsafe std.KeyedMapEntry* NodeOffset32(std.KeyedMapConstIterator* self)
 	{
-		return (std.ok*)(*(long*)self + 32L);
+		return (std.KeyedMapEntry*)(*(long*)self + 32L);
 	}
 
-	internal static unsafe std.oe* AssignNodeRange(std.oe* self, std.NativeBlock48N049* _Pnode, std.op* _Plist)
+	internal static unsafe std.KeyedMapUncheckedIterator* AssignNodeRange(std.KeyedMapUncheckedIterator* self, std.NativeBlock48N049* _Pnode, std.KeyedMapTreeValue* _Plist)
 	{
 		*(long*)self = (long)_Pnode;
 		return self;
 	}
 
-	internal static unsafe std.op* CastToListPointer(std.om* self)
+	internal static unsafe std.KeyedMapTreeValue* CastToListPointer(std.KeyedMapBase* self)
 	{
-		return (std.op*)self;
+		return (std.KeyedMapTreeValue*)self;
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal static unsafe bool NotEqualListIterators(std.oe* self, std.oe* _Right)
+	internal static unsafe bool NotEqualListIterators(std.KeyedMapUncheckedIterator* self, std.KeyedMapUncheckedIterator* _Right)
 	{
 		return *(long*)self != *(long*)_Right;
 	}
 
 	[return: MarshalAs(UnmanagedType.U1)]
-	internal static unsafe bool EqualListIterators(std.oe* self, std.oe* _Right)
+	internal static unsafe bool EqualListIterators(std.KeyedMapUncheckedIterator* self, std.KeyedMapUncheckedIterator* _Right)
 	{
 		return *(long*)self == *(long*)_Right;
 	}
 
-	internal static unsafe std.oq* AssignNodeRef(std.oq* self, std.NativeBlock48N049* node, std.op* list)
+	internal static unsafe std.KeyedMapNodeRef* AssignNodeRef(std.KeyedMapNodeRef* self, std.NativeBlock48N049* node, std.KeyedMapTreeValue* list)
 	{
 		*(long*)self = (long)node;
 		return self;
 	}
 
-	internal static unsafe void DestroyNode(std.op* self, std.NativeBlock48N049* _Ptr)
+	internal static unsafe void DestroyNode(std.KeyedMapTreeValue* self, std.NativeBlock48N049* _Ptr)
 	{
 	}
 
-	internal static unsafe std.os* CastMapToOs(std.om* self)
+	internal static unsafe std.KeyedMapNodeAllocator* CastMapToKeyedMapNodeAllocator(std.KeyedMapBase* self)
 	{
-		return (std.os*)self;
+		return (std.KeyedMapNodeAllocator*)self;
 	}
 
-	internal static unsafe std.os* CastTreeToOs(std.ot* self)
+	internal static unsafe std.KeyedMapNodeAllocator* CastTreeToKeyedMapNodeAllocator(std.KeyedMapAllocatorHolder* self)
 	{
-		return (std.os*)self;
+		return (std.KeyedMapNodeAllocator*)self;
 	}
 
-	internal static unsafe std.op* ReturnPointerValue(std.op* _Val)
+	internal static unsafe std.KeyedMapTreeValue* ReturnPointerValue(std.KeyedMapTreeValue* _Val)
 	{
 		return _Val;
 	}
 
-	internal static unsafe std.oe* ReturnListIterator(std.oe* _It)
+	internal static unsafe std.KeyedMapUncheckedIterator* ReturnListIterator(std.KeyedMapUncheckedIterator* _It)
 	{
 		return _It;
 	}
 
-	internal static unsafe void ClearMapNode(std.ov* self)
+	internal static unsafe void ClearMapNode(std.KeyedMap* self)
 	{
-		ClearMapNodeBase((std.om*)self);
+		ClearMapNodeBase((std.KeyedMapBase*)self);
 	}
 
 	/// <summary>
@@ -687,29 +687,29 @@ internal partial class Module1
 		return (ulong)(*(long*)_Left) < (ulong)(*(long*)_Right);
 	}
 
-	internal static unsafe std.op* CastToListPointerAlt(std.om* self)
+	internal static unsafe std.KeyedMapTreeValue* CastToListPointerAlt(std.KeyedMapBase* self)
 	{
-		return (std.op*)self;
+		return (std.KeyedMapTreeValue*)self;
 	}
 
-	internal static unsafe std.NodeBase* CastMapToOz(std.om* self)
+	internal static unsafe std.NodeBase* CastMapToNodeBase(std.KeyedMapBase* self)
 	{
 		return (std.NodeBase*)self;
 	}
 
-	internal static unsafe void ClearMapNodeBase(std.om* self)
+	internal static unsafe void ClearMapNodeBase(std.KeyedMapBase* self)
 	{
-		ReleaseKeyedMapNodes((std.op*)self, (std.os*)self);
+		ReleaseKeyedMapNodes((std.KeyedMapTreeValue*)self, (std.KeyedMapNodeAllocator*)self);
 	}
 
-	internal static unsafe std.NodeBase* CastPaToOz(std.pa* self)
+	internal static unsafe std.NodeBase* CastKeyedMapCompareHolderToNodeBase(std.KeyedMapCompareHolder* self)
 	{
 		return (std.NodeBase*)self;
 	}
 
-	internal static unsafe void SetNodeHead(std.om* self)
+	internal static unsafe void SetNodeHead(std.KeyedMapBase* self)
 	{
-		*(long*)self = (long)AllocateKeyedMapHead((std.os*)self);
+		*(long*)self = (long)AllocateKeyedMapHead((std.KeyedMapNodeAllocator*)self);
 	}
 
 	internal static unsafe void** ReturnVoidPtrPtr(void** _Arg)
@@ -722,17 +722,17 @@ internal partial class Module1
 		return _Arg;
 	}
 
-	internal static unsafe std.ok* ReturnNodeOffset(std.ok* _Arg)
+	internal static unsafe std.KeyedMapEntry* ReturnNodeOffset(std.KeyedMapEntry* _Arg)
 	{
 		return _Arg;
 	}
 
-	internal static unsafe void** CastToVoidPtrPtr(std.ok* _Val)
+	internal static unsafe void** CastToVoidPtrPtr(std.KeyedMapEntry* _Val)
 	{
 		return (void**)_Val;
 	}
 
-	internal static unsafe void NoOpListRange(std.oe* _First, std.oe* _Last)
+	internal static unsafe void NoOpListRange(std.KeyedMapUncheckedIterator* _First, std.KeyedMapUncheckedIterator* _Last)
 	{
 	}
 
@@ -747,7 +747,7 @@ internal partial class Module1
 		return (std.NativeBlock48N049*)result;
 	}
 
-	internal static unsafe std.ok* ReturnNodeOffsetAlt(std.ok* _Val)
+	internal static unsafe std.KeyedMapEntry* ReturnNodeOffsetAlt(std.KeyedMapEntry* _Val)
 	{
 		return _Val;
 	}
@@ -755,7 +755,7 @@ internal partial class Module1
 	/// <summary>
 	/// The 48-byte size must match the per-node size used in AllocateNodes and NodeBytes.
 	/// </summary>
-	internal static unsafe void DeallocateNode48(std.os* _Al, std.NativeBlock48N049* _Ptr)
+	internal static unsafe void DeallocateNode48(std.KeyedMapNodeAllocator* _Al, std.NativeBlock48N049* _Ptr)
 	{
 		delete((void*)_Ptr, 48uL);
 	}
@@ -772,12 +772,12 @@ internal partial class Module1
 	{
 	}
 
-	internal static unsafe std.op* ReturnListPointer(std.op* _Val)
+	internal static unsafe std.KeyedMapTreeValue* ReturnListPointer(std.KeyedMapTreeValue* _Val)
 	{
 		return _Val;
 	}
 
-	internal static unsafe void** CastToVoidPtrPtrAlt(std.ok* _Val)
+	internal static unsafe void** CastToVoidPtrPtrAlt(std.KeyedMapEntry* _Val)
 	{
 		return (void**)_Val;
 	}
@@ -787,7 +787,7 @@ internal partial class Module1
 	/// multiplication below cannot overflow. That count gives 18446744073709551600 bytes. Larger
 	/// counts go to _Throw_bad_array_new_length first.
 	/// </summary>
-	internal static unsafe std.NativeBlock48N049* AllocateNodes(std.os* self, ulong _Count)
+	internal static unsafe std.NativeBlock48N049* AllocateNodes(std.KeyedMapNodeAllocator* self, ulong _Count)
 	{
 		if (_Count > 384307168202282325uL)
 		{
@@ -813,33 +813,33 @@ internal partial class Module1
 
 	internal static unsafe void ClearPairs(std.NativeBlock16N108* self)
 	{
-		DestroyKeyedMapPair((std.pg*)self);
+		DestroyKeyedMapPair((std.KeyedMapPair*)self);
 	}
 
 	/// <summary>
 	/// Same limit as AllocateNodes: the largest node count whose byte size fits in a ulong.
 	/// </summary>
-	internal static unsafe ulong MaxNodeCount(std.om* self)
+	internal static unsafe ulong MaxNodeCount(std.KeyedMapBase* self)
 	{
 		return 384307168202282325uL;
 	}
 
-	internal static unsafe std.os* CastMapToOsAlt(std.om* self)
+	internal static unsafe std.KeyedMapNodeAllocator* CastMapToKeyedMapNodeAllocatorAlt(std.KeyedMapBase* self)
 	{
-		return (std.os*)self;
+		return (std.KeyedMapNodeAllocator*)self;
 	}
 
-	internal static unsafe ulong MaxNodeCountOs(std.os* allocator)
+	internal static unsafe ulong MaxNodeCountKeyedMapNodeAllocator(std.KeyedMapNodeAllocator* allocator)
 	{
 		return 384307168202282325uL;
 	}
 
-	internal static unsafe std.os* CastTreeToOsAlt(std.ot* self)
+	internal static unsafe std.KeyedMapNodeAllocator* CastTreeToKeyedMapNodeAllocatorAlt(std.KeyedMapAllocatorHolder* self)
 	{
-		return (std.os*)self;
+		return (std.KeyedMapNodeAllocator*)self;
 	}
 
-	internal static unsafe std.ok* ReturnOffset(std.ok* _Arg)
+	internal static unsafe std.KeyedMapEntry* ReturnOffset(std.KeyedMapEntry* _Arg)
 	{
 		return _Arg;
 	}
@@ -858,7 +858,7 @@ internal partial class Module1
 	{
 	}
 
-	internal static unsafe std.NodeBase* ReturnOz(std.NodeBase* _Arg)
+	internal static unsafe std.NodeBase* ReturnNodeBase(std.NodeBase* _Arg)
 	{
 		return _Arg;
 	}
@@ -888,7 +888,7 @@ internal partial class Module1
 		return _Count * 48uL;
 	}
 
-	internal static unsafe std.os* ReturnOs(std.os* self)
+	internal static unsafe std.KeyedMapNodeAllocator* ReturnKeyedMapNodeAllocator(std.KeyedMapNodeAllocator* self)
 	{
 		return self;
 	}

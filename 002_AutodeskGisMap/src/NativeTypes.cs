@@ -96,15 +96,15 @@ internal enum ETopologyMarkType {  }
 [StructLayout(LayoutKind.Sequential, Size = 40)] internal unsafe struct _RTL_CRITICAL_SECTION { }
 internal enum __scrt_native_startup_state { uninitialized }
 [StructLayout(LayoutKind.Sequential, Size = 24)] internal unsafe struct _variant_t { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ahy { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ahz { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct aid { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct aih { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct iy { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct qi { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct GeometryPEGcRoot { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct QueryPEGcRoot { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct MapBookEventGcRoot { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct DisposableWrapperGcRoot { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativeCharPtrArray { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NativePoint3dArray { }
 [StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AcMapObjectIdArrayEx { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zh { }
-[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zi { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ImporterGcRoot { }
+[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ExporterGcRoot { }
 namespace ATL
 {
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct AtlAwfPointer { }
@@ -237,7 +237,7 @@ namespace std
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NodeStoreIteratorBase { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NodeStoreStorageCore { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NodeStoreTreeValue { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct OzNodeRef { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct NodeBaseRef { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct PolygonStoreConstIterator { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct PolygonStoreIteratorBase { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct PolygonStoreStorageCore { }
@@ -306,26 +306,26 @@ namespace std
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct _Iterator_base0 { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct _Iterator_base12 { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct _Zero_then_variadic_args_t { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ahs { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ahw { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ExporterTreeIterator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ImporterTreeIterator { }
 	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct exception_ptr { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct oe { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ok { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ol { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct om { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct op { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct oq { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct os { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ot { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ov { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct pa { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct pg { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zd { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ze { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zk { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zm { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zn { }
-	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct zo { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapUncheckedIterator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapEntry { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapConstIterator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapBase { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapTreeValue { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapNodeRef { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapNodeAllocator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapAllocatorHolder { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMap { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapCompareHolder { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct KeyedMapPair { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ImporterTreeConstIterator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ExporterTreeConstIterator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ExporterTreeValue { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ImporterTreeValue { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ImporterTreeUncheckedIterator { }
+	[StructLayout(LayoutKind.Sequential, Size = 8)] internal unsafe struct ExporterTreeUncheckedIterator { }
 }
 namespace CrtImplementationDetails
 {

@@ -85,7 +85,7 @@ internal unsafe partial class Module1
 	internal static NativeRingArrayEdit* RingArraySetAt(NativeRingArrayEdit* a0, int a1, AcMapTopoRing** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
 	internal static int RingArrayFindFrom(NativeRingArrayEdit* a0, AcMapTopoRing** a1, int a2) => FindFrom(a0, (IntPtr)(*a1), a2);
 	internal static EntryArray* MapValueArraySetAt(EntryArray* a0, int a1, AcMapValue** a2) { Items(a0)[a1] = (IntPtr)(*a2); return a0; }
-	internal static void Point3dArrayCopyFrom(qi* a0, qi* a1) { Items(a0).Clear(); Items(a0).AddRange(Items(a1)); }
+	internal static void Point3dArrayCopyFrom(NativePoint3dArray* a0, NativePoint3dArray* a1) { Items(a0).Clear(); Items(a0).AddRange(Items(a1)); }
 	internal static void ObjectIdArrayCopyFrom(NativeObjectIdArray* a0, NativeObjectIdArray* a1) { Items(a0).Clear(); Items(a0).AddRange(Items(a1)); }
 	internal static void RemoveOverlayDataAt(NativeOverlayDataArray* a0, int a1) => Items(a0).RemoveAt(a1);
 	internal static void TopoElementArrayClear(NativeElementArray* a0) => Items(a0).Clear();

@@ -91,10 +91,10 @@ internal unsafe partial class Module1
 	internal static int LockScopeDepth ;
 	internal static delegate*<void>* __onexitend_m ;
 	internal static void _Throw_bad_array_new_length() { }
-	internal static long FindInKeyedMap(std.om* a0, void** a1) => default;
-	internal static void ReleaseKeyedMapNodes(std.op* a0, std.os* a1) { }
-	internal static long AllocateKeyedMapHead(std.os* a0) => default;
-	internal static void DestroyKeyedMapPair(std.pg* a0) { }
+	internal static long FindInKeyedMap(std.KeyedMapBase* a0, void** a1) => default;
+	internal static void ReleaseKeyedMapNodes(std.KeyedMapTreeValue* a0, std.KeyedMapNodeAllocator* a1) { }
+	internal static long AllocateKeyedMapHead(std.KeyedMapNodeAllocator* a0) => default;
+	internal static void DestroyKeyedMapPair(std.KeyedMapPair* a0) { }
 	internal static long FindInTreeBase(std.TreeBaseRef* a0, void** a1) => default;
 	internal static void ReleaseTreeBaseNodes(std.SlotRef* a0, std.NodeAllocator* a1) { }
 	internal static long AllocateTreeBaseHead(std.NodeAllocator* a0) => default;
