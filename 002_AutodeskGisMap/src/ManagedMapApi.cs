@@ -663,7 +663,7 @@ internal partial class Module1
     [System.Runtime.ConstrainedExecution.ReliabilityContract(System.Runtime.ConstrainedExecution.Consistency.WillNotCorruptState, System.Runtime.ConstrainedExecution.Cer.Success)]
     [System.Runtime.ConstrainedExecution.PrePrepareMethod]
     [System.Security.SecurityCritical]
-    internal static void OnProcessExit(object A_0, EventArgs A_1)
+    internal static void OnProcessExit(object sender, EventArgs e)
     {
         // Runs only when a pending unload count is set, and the exchange on UnloadGuard lets exactly one
         // caller through even if several exit events race; the decrement of InitializedModuleCount then tells whether

@@ -574,9 +574,9 @@ namespace Autodesk.Gis.Map
     /// Both paths release the reactors first and then call base.Dispose in a finally block, so the
     /// base is disposed even if that release throws.
     /// </summary>
-    protected sealed override void Dispose([MarshalAs(UnmanagedType.I1)] bool A_0)
+    protected sealed override void Dispose([MarshalAs(UnmanagedType.I1)] bool disposing)
     {
-      if (A_0) 
+      if (disposing) 
       {
          try 
          {

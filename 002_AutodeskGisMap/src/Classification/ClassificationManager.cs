@@ -390,9 +390,9 @@ namespace Autodesk.Gis.Map.Classification
 		/// Each branch calls the base Dispose in finally, so the base wrapper is released even if
 		/// the local cleanup throws.
 		/// </summary>
-		protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+		protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
 		{
-			if (A_0)
+			if (disposing)
 			{
 				try
 				{

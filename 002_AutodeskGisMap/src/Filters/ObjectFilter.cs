@@ -45,9 +45,9 @@ namespace Autodesk.Gis.Map.Filters
         /// native object is still released if that cleanup throws. Finalizer-path calls skip the
         /// managed cleanup.
         /// </summary>
-        protected override void Dispose(bool A_0)
+        protected override void Dispose(bool disposing)
         {
-            if (A_0)
+            if (disposing)
             {
                 try
                 {
@@ -217,9 +217,9 @@ namespace Autodesk.Gis.Map.Filters
         private void DoDispose()
         {
         }
-        protected sealed override void Dispose(bool A_0)
+        protected sealed override void Dispose(bool disposing)
         {
-            if (A_0)
+            if (disposing)
             {
                 try
                 {
@@ -275,9 +275,9 @@ namespace Autodesk.Gis.Map.Filters
         }
         #endregion
 
-        protected sealed override void Dispose(bool A_0)
+        protected sealed override void Dispose(bool disposing)
         {
-            if (A_0)
+            if (disposing)
             {
                 try
                 {

@@ -251,9 +251,9 @@ namespace Autodesk.Gis.Map.ImportExport
     /// Both paths release the reactor first and then call base.Dispose in a finally block, so the
     /// base is disposed even if releasing the reactor throws.
     /// </summary>
-    protected sealed override void Dispose([MarshalAs(UnmanagedType.I1)] bool A_0)
+    protected sealed override void Dispose([MarshalAs(UnmanagedType.I1)] bool disposing)
     {
-        if (A_0) 
+        if (disposing) 
         {
             try 
             {

@@ -358,9 +358,9 @@ namespace Autodesk.Gis.Map.MapBook
         /// On explicit disposal the goodbye handler is detached first, and base disposal runs even
         /// if detaching throws.
         /// </summary>
-        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+        protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (A_0)
+            if (disposing)
             {
                 try
                 {

@@ -433,9 +433,9 @@ namespace Autodesk.Gis.Map.MapBook
         /// <summary>
         /// Native clean-up runs only on explicit disposal; there is no finalizer path.
         /// </summary>
-        protected void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+        protected void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (A_0)
+            if (disposing)
                 this.ReleaseResources();
         }
 

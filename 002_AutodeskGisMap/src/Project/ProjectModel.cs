@@ -1498,11 +1498,11 @@ namespace Autodesk.Gis.Map.Project
     // The overridden version of Dispose might be called more than once, which should be safe.
     // *************************
 
-    protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+    protected sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
     {
       // true is the explicit path and false the finalizer path; in both the base Dispose runs in
       // finally, even if the local cleanup throws.
-      if (A_0)
+      if (disposing)
       {
         try
         {

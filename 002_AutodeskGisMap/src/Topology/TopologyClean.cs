@@ -143,9 +143,9 @@ namespace Autodesk.Gis.Map.Topology
       Interop.CheckTopologyError(Module1.tpm_cleancancel(this.m_dID));
     }
 
-    protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+    protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
     {
-      if (A_0)
+      if (disposing)
         this.OnDispose();
       else
         this.OnFinalize();

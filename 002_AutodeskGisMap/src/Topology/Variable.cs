@@ -113,9 +113,9 @@ namespace Autodesk.Gis.Map.Topology
       return Module1.tpm_cleanactionlistgetat(dID, index, did);
     }
 
-    protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+    protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
     {
-      if (A_0)
+      if (disposing)
         this.OnDispose();
       else
         this.OnFinalize();
