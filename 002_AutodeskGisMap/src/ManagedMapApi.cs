@@ -83,117 +83,117 @@ internal partial class Module1
         return 0;
     }
 
-    internal static unsafe ATL.FlagCell* ToAllPointer(ATL.FlagCell* e, char* A_0)
+    internal static unsafe ATL.FlagCell* ToFlagCellPointer(ATL.FlagCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.WeightCell* ToAlnPointer(ATL.WeightCell* e, char* A_0)
+    internal static unsafe ATL.WeightCell* ToWeightCellPointer(ATL.WeightCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.PositionCell* ToAlpPointer(ATL.PositionCell* e, char* A_0)
+    internal static unsafe ATL.PositionCell* ToPositionCellPointer(ATL.PositionCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.RegionCell* ToAlrPointer(ATL.RegionCell* e, char* A_0)
+    internal static unsafe ATL.RegionCell* ToRegionCellPointer(ATL.RegionCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.LimitCell* ToAltPointer(ATL.LimitCell* e, char* A_0)
+    internal static unsafe ATL.LimitCell* ToLimitCellPointer(ATL.LimitCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.LevelCell* ToAlvPointer(ATL.LevelCell* e, char* A_0)
+    internal static unsafe ATL.LevelCell* ToLevelCellPointer(ATL.LevelCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.RankCell* ToAlxPointer(ATL.RankCell* e, char* A_0)
+    internal static unsafe ATL.RankCell* ToRankCellPointer(ATL.RankCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.ThresholdCell* ToAlzPointer(ATL.ThresholdCell* e, char* A_0)
+    internal static unsafe ATL.ThresholdCell* ToThresholdCellPointer(ATL.ThresholdCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.HandleCell* ToAmbPointer(ATL.HandleCell* e, char* A_0)
+    internal static unsafe ATL.HandleCell* ToHandleCellPointer(ATL.HandleCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.CodeCell* ToAmdPointer(ATL.CodeCell* e, char* A_0)
+    internal static unsafe ATL.CodeCell* ToCodeCellPointer(ATL.CodeCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.MaskCell* ToAmfPointer(ATL.MaskCell* e, char* A_0)
+    internal static unsafe ATL.MaskCell* ToMaskCellPointer(ATL.MaskCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.IndexCell* ToAmhPointer(ATL.IndexCell* e, char* A_0)
+    internal static unsafe ATL.IndexCell* ToIndexCellPointer(ATL.IndexCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.ModeCell* ToAmjPointer(ATL.ModeCell* e, char* A_0)
+    internal static unsafe ATL.ModeCell* ToModeCellPointer(ATL.ModeCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.MarkCell* ToAmlPointer(ATL.MarkCell* e, char* A_0)
+    internal static unsafe ATL.MarkCell* ToMarkCellPointer(ATL.MarkCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.ScoreCell* ToAmnPointer(ATL.ScoreCell* e, char* A_0)
+    internal static unsafe ATL.ScoreCell* ToScoreCellPointer(ATL.ScoreCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.PriorityCell* ToAmpPointer(ATL.PriorityCell* e, char* A_0)
+    internal static unsafe ATL.PriorityCell* ToPriorityCellPointer(ATL.PriorityCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.RoleCell* ToAmrPointer(ATL.RoleCell* e, char* A_0)
+    internal static unsafe ATL.RoleCell* ToRoleCellPointer(ATL.RoleCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.RatioCell* ToAmtPointer(ATL.RatioCell* e, char* A_0)
+    internal static unsafe ATL.RatioCell* ToRatioCellPointer(ATL.RatioCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.ValueCell* ToAmvPointer(ATL.ValueCell* e, char* A_0)
+    internal static unsafe ATL.ValueCell* ToValueCellPointer(ATL.ValueCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.StateCell* ToAmxPointer(ATL.StateCell* e, char* A_0)
+    internal static unsafe ATL.StateCell* ToStateCellPointer(ATL.StateCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.TagCell* ToAmzPointer(ATL.TagCell* e, char* A_0)
+    internal static unsafe ATL.TagCell* ToTagCellPointer(ATL.TagCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.SlotCell* ToAnbPointer(ATL.SlotCell* e, char* A_0)
+    internal static unsafe ATL.SlotCell* ToSlotCellPointer(ATL.SlotCell* e, char* A_0)
     {
         return e;
     }
 
-    internal static unsafe ATL.KindCell* ToAnePointer(ATL.KindCell* e, char* A_0)
+    internal static unsafe ATL.KindCell* ToKindCellPointer(ATL.KindCell* e, char* A_0)
     {
         return e;
     }
