@@ -324,6 +324,7 @@ namespace Autodesk.AutoCAD.Interop.Common
     public class AcadAttributeReference : AcadEntity
     {
         internal AcadAttributeReference(AcadDocument d) : base(d, "AcDbAttribute") { }
+        public double Height { get; set; }
         public string TagString { get; set; }
         public string TextString { get; set; }
     }
@@ -333,7 +334,7 @@ namespace Autodesk.AutoCAD.Interop.Common
         readonly AcadAttributeReference[] atts;
         internal AcadBlockReference(AcadDocument d, AcadBlock b) : base(d, "AcDbBlockReference")
         {
-            Name = b.Name; atts = b.L.Select(a => new AcadAttributeReference(d) { TagString = a.TagString, TextString = a.TextString }).ToArray();
+            Name = b.Name; atts = b.L.Select(a => new AcadAttributeReference(d) { Height = a.Height, TagString = a.TagString, TextString = a.TextString }).ToArray();
         }
         public string Name { get; }
         public double[] InsertionPoint { get; set; }

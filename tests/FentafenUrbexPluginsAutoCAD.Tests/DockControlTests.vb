@@ -43,6 +43,8 @@ Public Class DockControlTests
         Measure("42", 2, "Height", {"50,60"}, "Yes", "3")
         Dim b = Ents(Of AcadBlockReference).Single(), att As AcadAttributeReference = b.GetAttributes()(0)
         Assert.Equal({"Height", "50 60 0", "Height", "42"}, {b.Name, Xy(b.InsertionPoint), att.TagString, att.TextString})
+        Measure("43", 2, "Height", {"70,80"}, "Yes", "3")
+        Assert.Equal({"Height=42", "Height=43"}, Ents(Of AcadBlockReference).Select(Function(r) String.Join(" ", CType(r.GetAttributes(), AcadAttributeReference()).Select(Function(x) x.TagString & "=" & x.TextString))))
         Dim region = Ents(Of AcadRegion).Single(), line = Ents(Of AcadLine)("B")(0)
         Assert.Single(Measure("8", 3, "<Save as extrusion (only for heights)>", {region.Handle & " " & line.Handle, ""}, "Yes"))
         Assert.Equal(8.0, Ents(Of Acad3DSolid).Single().Height)

@@ -15,13 +15,14 @@ Public Class RuleTests
     End Sub
 
     <Fact> Sub PensComeFromTheLayerOrTheEntitysOwnColourAndWeight()
+        Host.Start(Drawing(Base.Append("LINE C w=30 400,400 450,450").ToArray()))
         DockControlTests.OverlaysOn()
         V.LayoutBox.SelectedIndex = 0
         Dim a = V.Views(1).Layers.Single(Function(l) l.Name = "A"), c = V.Views(1).Layers.Single(Function(l) l.Name = "C")
         Assert.Equal("255,0,0 w9", Pen(a.Pens.Single()))
         Assert.Equal("0,128,255 w20", Pen(c.Pens.Single()))
         Assert.All(a.Features, Sub(f) Assert.True(f.ByLayer))
-        Assert.Equal({"ByLayer", "255,127,127 w9", "10,200,30 w2"}, c.Features.Select(Function(f) Pen(f.Pen)))
+        Assert.Equal({"ByLayer", "255,127,127 w9", "10,200,30 w2", "0,128,255 w10"}, c.Features.Select(Function(f) Pen(f.Pen)))
         Assert.Equal({"500 500", "600 600"}, c.Features.Where(Function(f) f.Kind = "POINTS").Select(Function(f) Xy(f.Points(0))))
     End Sub
 

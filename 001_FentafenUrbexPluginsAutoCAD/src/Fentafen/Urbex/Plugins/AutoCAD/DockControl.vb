@@ -914,12 +914,15 @@ Err_Handler:
         prompt = ""
 
         Dim pick = doc.Utility.GetPoint(, "Enter a point for block with attribute: ")
-        If Not (blk Is Nothing) Then
-            ' The attribute definition sits at the block origin, 0,0,0; the block is then inserted
-            ' at the picked point with scale 1 and no rotation.
+        If Not (attribute) Then
+            ' The attribute definition sits at the block origin, 0,0,0, and is added once, when the
+            ' block is made; the block is then inserted at the picked point with scale 1 and no
+            ' rotation, and its attribute takes this measure and height.
             Attr = blk.AddAttribute(height, Flags, prompt, pt, fieldname, measure)
         End If
         BlkRef = doc.ModelSpace.InsertBlock(pick, fieldname, 1, 1, 1, 0)
+        Dim AttRef As AcadAttributeReference = BlkRef.GetAttributes()(0)
+        AttRef.TextString = measure : AttRef.Height = height
         Exit Sub
 Err_Handler:
         If Err.Number Then
@@ -1320,6 +1323,8 @@ Err_Handler:
         width = 2
 
         color = elem.TrueColor
+        ' A colour set by layer, index 256, has no row in the colour table; the layer's colour is used.
+        If color.ColorMethod = AcColorMethod.acColorMethodByLayer Then color = GetLayerByName(elem.Layer).TrueColor
 
         red = aColors.AcadColorToRed(color)
         green = aColors.AcadColorToGreen(color)
