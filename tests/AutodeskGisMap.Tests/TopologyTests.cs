@@ -50,6 +50,7 @@ public class TopologyTests
         Assert.Same(Topologies["lines"], Topologies["lines"]);
         Assert.Equal("lines", Topologies["lines"].Name);
         Assert.False(Topologies.Exists("other"));
+        Assert.False((CreateOptions.HighlightErrors | CreateOptions.StopAtMultipleCentroid).HasFlag(CreateOptions.HighlightSliverPolygons));
         Assert.Throws<IndexOutOfRangeException>(() => Topologies["other"]);
         Assert.Equal((int)ErrorCode.ErrorTopologyExist, Code(() => Topologies.Create("lines", Ids(ac), TopologyTypes.Linear)));
         Assert.Equal((int)ErrorCode.ErrorTopologyInvalidEntityType, Code(() => Topologies.Create("bad", Ids(ab), Ids(c1), Ids(ac), TopologyTypes.Polygon)));

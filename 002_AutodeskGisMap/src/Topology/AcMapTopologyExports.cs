@@ -25,11 +25,7 @@ public enum CreateOptions
 	IgnoreIncompleteArea = 2,
 	HighlightErrors = 4,
 	UsePersistentMarkers = 8,
-	/// <summary>
-	/// This shares the value 4 with HighlightErrors, so the two flags cannot be told apart once
-	/// combined.
-	/// </summary>
-	HighlightSliverPolygons = 4
+	HighlightSliverPolygons = 16
 }
 
 /// <summary>
