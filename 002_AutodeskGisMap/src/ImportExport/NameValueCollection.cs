@@ -6,7 +6,7 @@ namespace Autodesk.Gis.Map.ImportExport {
     public sealed partial class NameValueCollection : Autodesk.AutoCAD.Runtime.DisposableWrapper, System.Collections.IList
     {
         /// <summary>
-        /// m_nCount is a snapshot taken in the constructor. It does not change after Add or Remove.
+        /// m_nCount is counted in the constructor and kept in step by Add, Remove and Clear.
         /// </summary>
         private int m_nCount;
         internal unsafe AcMapIENameValueIterator* GetImpObj()

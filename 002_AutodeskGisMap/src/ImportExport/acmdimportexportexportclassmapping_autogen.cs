@@ -26,8 +26,8 @@ namespace Autodesk.Gis.Map.ImportExport {
     public sealed partial class ExpressionTargetCollection : Autodesk.AutoCAD.Runtime.DisposableWrapper, System.Collections.IList
     {
         /// <summary>
-        /// Count is worked out once in the constructor and is never updated afterwards. Add, Remove
-        /// and Set leave it stale until a new wrapper is built.
+        /// Count is worked out once in the constructor and kept in step by Add, Remove and Clear; Set
+        /// changes no count.
         /// </summary>
         private int m_nCount;
         internal unsafe AcMapIEExpressionTargetIterator* GetImpObj()
