@@ -1162,9 +1162,8 @@ internal unsafe partial class Module1 {
   ///<summary>Copy a _variant_t.</summary>
   [System.Runtime.CompilerServices.SpecialName()]
   internal static unsafe _variant_t* AssignVariant(_variant_t* e, _variant_t* varSrc) {
-    // The destination is initialised to VT_EMPTY before VariantCopy, so VariantCopy does not try
-    // to clear whatever bytes were already there.
-    VariantInit((tagVARIANT*) (e));
+    // VariantCopy frees what the destination held before it copies, and leaves a variant
+    // assigned to itself as it is.
     int hr = VariantCopy((tagVARIANT*) (e), (tagVARIANT*) (varSrc));
     // A negative HRESULT from VariantCopy is raised as a COM error, so callers never see a partly
     // copied variant returned normally.

@@ -32,7 +32,6 @@ internal unsafe partial class Module1
 	internal static void AfxThrowMemoryException() => throw new OutOfMemoryException();
 	internal static void AfxThrowOleException(int hr) => Marshal.ThrowExceptionForHR(hr);
 	internal static void _com_issue_error(int hr) => Marshal.ThrowExceptionForHR(hr);
-	internal static void VariantInit(tagVARIANT* v) => *v = default;
 	internal static void VariantClear(tagVARIANT* v) { Marshal.GetObjectForNativeVariant((IntPtr)v); *v = default; }
 	internal static int VariantCopy(tagVARIANT* d, tagVARIANT* s) { Marshal.GetNativeVariantForObject(Marshal.GetObjectForNativeVariant((IntPtr)s), (IntPtr)d); return 0; }
 	internal static char* SysAllocStringByteLen(long s, uint len) { byte* b = (byte*)@new(len + 6); *(uint*)b = len; if (s != 0) memmove(b + 4, (void*)s, len); b[len + 4] = b[len + 5] = 0; return (char*)(b + 4); }
